@@ -1,0 +1,56 @@
+Partial Class CAMView
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents DateiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NeuToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OeffnenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpeichernToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpeichernUnterToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BeendenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnsichtToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZoomToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZoomToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EinpassenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BearbeitenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuswahlToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RückgängigToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WiederherstellenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AuswahlPunktToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuswahlEckpunktToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuswahlElementToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuswahlKonturToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnpassenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BemassungToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlatzierungToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HilfeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HintergrundToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FilterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KonturenErkennenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StanzbildToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZeichnenToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RechteckToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LinieToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PolylinieToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KurveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PolykurveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KreisMittelpunktToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KreisMittelpunktRadiusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Kreis3PunkteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TextToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BarcodeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BlockToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RundenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VerlängernToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DehnenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AdditionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SubtraktionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SkalierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KopierenVerschiebenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VerschiebenAufUrsprungToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutomatischAufUrsprungToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

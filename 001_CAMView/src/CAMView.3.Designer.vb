@@ -1,0 +1,61 @@
+Partial Class CAMView
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MinimaleHöheToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LinearToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HorizToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VertikalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WinkelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RadiusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnzeigenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VerbergenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ElementToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KommentarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ÜberToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ÜberToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAMViewImWebToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSFile As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents TSAnsicht As System.Windows.Forms.ToolStrip
+    Friend WithEvents TSBearbeiten As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem15 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem16 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem17 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem18 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TSHintergrund As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripMenuItem22 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem23 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem24 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem25 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PropertiePanel As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents GBEigenschaften As System.Windows.Forms.GroupBox
+    Friend WithEvents GBKoordinaten As System.Windows.Forms.GroupBox
+    Friend WithEvents StatusPanel As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents BottomToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents TopToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents RightToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents LeftToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents ContentPanel As System.Windows.Forms.ToolStripContentPanel
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents ProgressBar As System.Windows.Forms.ProgressBar
+    Friend WithEvents lblInfo As System.Windows.Forms.Label
+    Friend WithEvents TSZeichnen As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripMenuItem26 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem27 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem28 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem29 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem30 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem31 As System.Windows.Forms.ToolStripButton
+
+End Class
