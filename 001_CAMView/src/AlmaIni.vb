@@ -51,7 +51,7 @@ Module AlmaIni
       Dim astr As String = Trim(sr.ReadLine)
       Dim inserted As Integer
 
-      Do While sr.EndOfStream = False
+      Do While astr <> "" OrElse sr.EndOfStream = False
         If astr <> "" Then
           Dim TmpText = Trim(LCase(astr))
           If TmpText = "/pa" Then

@@ -124,7 +124,7 @@ FileError:
                 ElseIf Filter1 = "microstep-din" Then
                     Suffixes = Split("*.CNC", ";")
                 ElseIf Filter1 = "messer-din" Then
-                    Suffixes = Split("*.txt;*.cnc;*.prg", ";")
+                    Suffixes = Split("*.txt;*.din;*.cnc;*.prg", ";")
                 ElseIf Filter1 = "dorvetia-csv" Then
                     Suffixes = Split("*.csv", ";")
                 End If
@@ -438,8 +438,8 @@ BackupFileError:
     ''' cmdOk_Click. The directory part of aDir becomes the import folder.
     ''' </summary>
     Private Sub TextBox1_DoubleClick(sender As Object, e As EventArgs) Handles txtDir1.DoubleClick
-        Dim aDir As String = txtDir1.Text
-        txtFilter1.Text = Utils.FileOpen(False, False, aDir, Me.Text)
+        Dim aDir As String = ""
+        txtFilter1.Text = Utils.FileOpen(False, False, aDir, txtDir1.Text)
         If aDir <> "" Then
             txtDir1.Text = Path.GetDirectoryName(aDir)
             Me.Refresh()
@@ -450,8 +450,8 @@ BackupFileError:
     End Sub
 
     Private Sub txtDir2_DoubleClick(sender As Object, e As EventArgs) Handles txtDir2.DoubleClick
-        Dim aDir As String = txtDir1.Text
-        txtFilter2.Text = Utils.FileOpen(False, False, aDir, Me.Text)
+        Dim aDir As String = ""
+        txtFilter2.Text = Utils.FileOpen(False, False, aDir, txtDir2.Text)
         If aDir <> "" Then
             txtDir2.Text = Path.GetDirectoryName(aDir)
             Me.Refresh()

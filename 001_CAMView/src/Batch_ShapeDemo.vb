@@ -137,7 +137,7 @@ Fehler:
                     Case Is = "microstep-din"
                         Suffixes = Split("*.CNC", ";")
                     Case Is = "messer-din"
-                        Suffixes = Split("*.txt;*.cnc;*.prg", ";")
+                        Suffixes = Split("*.txt;*.din;*.cnc;*.prg", ";")
                     Case Is = "dorvetia-csv"
                         Suffixes = Split("*.csv", ";")
                     Case Is = "demoshapes-csv"
@@ -466,10 +466,10 @@ Fehler:
 
 #Region "LoadSaveDoubleClick"
     Private Sub TextBox1_DoubleClick(sender As Object, e As EventArgs) Handles txtDir1.DoubleClick
-        Dim tmp As String = txtDir1.Text
+        Dim tmp As String = ""
         ' The value returned by the dialog helper becomes the filter name that cmdOk_Click matches
         ' against its list.
-        txtFilter1.Text = Utils.FileOpen(False, False, tmp, Me.Text)
+        txtFilter1.Text = Utils.FileOpen(False, False, tmp, txtDir1.Text)
         If Not tmp = "" Then
             txtDir1.Text = Path.GetDirectoryName(tmp)
             Me.Refresh()
@@ -478,8 +478,8 @@ Fehler:
         Filter1 = txtFilter1.Text
     End Sub
     Private Sub txtDir2_DoubleClick(sender As Object, e As EventArgs) Handles txtDir2.DoubleClick
-        Dim tmp As String = txtDir1.Text
-        txtFilter2.Text = Utils.FileOpen(False, False, tmp, Me.Text)
+        Dim tmp As String = ""
+        txtFilter2.Text = Utils.FileOpen(False, False, tmp, txtDir2.Text)
         If Not tmp = "" Then
             txtDir2.Text = Path.GetDirectoryName(tmp)
             Me.Refresh()

@@ -11,7 +11,7 @@ Partial Public Class CAMView
     ''' <summary>
     ''' Programmende
     ''' </summary>
-    Private Sub CAMView_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CAMView_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.HandleDestroyed
         ' SaveSettings catches its own errors. This Try covers anything raised outside it.
         Try
             SaveSettings()
@@ -73,7 +73,7 @@ Partial Public Class CAMView
         End Try
     End Sub
 
-    Private Sub CAMView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CAMView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Any failing statement is reported, and Resume Next continues with the statement after
         ' it. Loading therefore goes on past a failed step.
         On Error GoTo Fehler
@@ -82,7 +82,7 @@ Partial Public Class CAMView
 
         Dim Starten As Boolean = True
         GetLicences()
-        InitApp(True)
+        InitProgram(True)
 
         ' Scale multiplies sizes and positions of the form and its current child controls by
         ' AppScale. For example, 1.25 turns an 800-pixel-wide form into 1000.
@@ -185,7 +185,7 @@ Fehler:
 
     End Sub
 
-    Private Sub CAMView_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CAMView_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         ' ResizeEnd fires once when the user finishes dragging the border, not for every
         ' intermediate size. The view is therefore redrawn once per resize.
         FuncHintergrund.ZoomIn(1)

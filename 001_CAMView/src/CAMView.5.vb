@@ -600,7 +600,7 @@ ErrorHandler:
         ' A new PPC_General is created on every click, even when ClearControl returns True and the
         ' panel is not added.
         Dim Trumpf As PPC_General = New PPC_General(New PPC_Draft)
-        If ClearControl("General") = False Then
+        If ClearControl("PPC_General") = False Then
             GBEigenschaften.Controls.Add(Trumpf)
             Trumpf.Dock = DockStyle.Fill
         End If

@@ -131,12 +131,12 @@ Partial Public Class CAMView
     ''' </summary>
     Public actContourNumber As Integer
     ''' <summary>
-    ''' These form fields are declared without New, so each stays Nothing until an instance is
-    ''' assigned. Check for Nothing before using one. Being Public, they can also be replaced from
+    ''' Coordform and Drawform are created with the form. The other form fields are declared
+    ''' without New, so each stays Nothing until an instance is assigned. Check for Nothing before using one. Being Public, they can also be replaced from
     ''' anywhere in the assembly.
     ''' </summary>
-    Public Coordform As Coordinaten
-    Public Drawform As Drawing_Properties
+    Public Coordform As New Coordinaten
+    Public Drawform As New Drawing_Properties
     Public ColorSelection As Color_Definition
     Public MultiFilesForm As Multifiles
     Public DefaultFontSelector As DefaultFontSelection

@@ -106,6 +106,33 @@ Public Class CalberaCut
     End Property
 
 
+    Public Sub New()
+        On Error GoTo ErrorHandle
+        InitializeComponent()
+        ' Coordinates always use a point as the decimal separator; RealDecSeparator is the culture's.
+        DecSeparator = "."c
+        RealDecSeparator = Mid(CSng(0.5).ToString, 2, 1)
+        myZ_Axis_Direction = 1
+        TorchConfig = New Vars.TorchListClass
+        BackupCNFileContours = New theContours(Color.Black, ContoursType.tmpContour, False)
+        OxyTools = New Generic.List(Of ToolsType)
+        PlasmaTools = New Generic.List(Of ToolsType)
+        MarkTools = New Generic.List(Of ToolsType)
+        TextTools = New Generic.List(Of ToolsType)
+        DrillTools = New Generic.List(Of ToolsType)
+        OtherTools = New Generic.List(Of ToolsType)
+        InitToolsArrays()
+        fonts = New Drawing.Text.InstalledFontCollection
+        LoadSetting()
+        InitFonts()
+        SetAxisDirection()
+        Translate_Childform(Me)
+        Exit Sub
+ErrorHandle:
+        ErrorReporting()
+        Resume Next
+    End Sub
+
     ''' <summary>
     ''' Settings are loaded from the registry first, so each value present in Values overrides them.
     ''' Indices 26 to 46 are applied only when the array is long enough, and getIVal falls back to
@@ -581,33 +608,33 @@ ErrorHandle:
         Dim actNb As Integer = NbTorches
         Dim tlist As Generic.List(Of Integer)
 
-        If ToolType = VarsCamView.ToolsType.Cut1 Then
+        If ToolType = ToolsType.Cut1 Then
             tlist = TorchConfig.FindOxyTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Cut2 Then
+        ElseIf ToolType = ToolsType.Cut2 Then
             tlist = TorchConfig.FindPlasmaTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Cut3 Then
+        ElseIf ToolType = ToolsType.Cut3 Then
             tlist = TorchConfig.FindPlasmaTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Cut4 Then
+        ElseIf ToolType = ToolsType.Cut4 Then
             tlist = TorchConfig.FindPlasmaTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Mark1 Then
+        ElseIf ToolType = ToolsType.Mark1 Then
             tlist = TorchConfig.FindArcMarkingTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Mark2 Then
+        ElseIf ToolType = ToolsType.Mark2 Then
             tlist = Nothing
-        ElseIf ToolType = VarsCamView.ToolsType.Text2 Then
+        ElseIf ToolType = ToolsType.Text2 Then
             tlist = TorchConfig.FindTextTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Text1 Then
+        ElseIf ToolType = ToolsType.Text1 Then
             tlist = TorchConfig.FindTextTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Text5 Then
+        ElseIf ToolType = ToolsType.Text5 Then
             tlist = TorchConfig.FindTextTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Drill1 Then
+        ElseIf ToolType = ToolsType.Drill1 Then
             tlist = TorchConfig.FindDrillTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Drill2 Then
+        ElseIf ToolType = ToolsType.Drill2 Then
             tlist = TorchConfig.FindDrillTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Drill3 Then
+        ElseIf ToolType = ToolsType.Drill3 Then
             tlist = TorchConfig.FindDrillTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Drill4 Then
+        ElseIf ToolType = ToolsType.Drill4 Then
             tlist = TorchConfig.FindDrillTools()
-        ElseIf ToolType = VarsCamView.ToolsType.Drill5 Then
+        ElseIf ToolType = ToolsType.Drill5 Then
             tlist = TorchConfig.FindDrillTools()
         Else
             tlist = Nothing
@@ -796,7 +823,7 @@ ErrorHandle:
 
             If Contours.Contours(actCont).ElementCount > 0 Then
                 TotElmtCount += Contours.Contours(actCont).ElementCount
-                If Contours.Contours(actCont).ToolType = VarsCamView.ToolsType.NoTool Then
+                If Contours.Contours(actCont).ToolType = ToolsType.NoTool Then
                 Else
                 End If
             End If
@@ -1012,8 +1039,6 @@ ErrorHandle:
 
                         Call WriteTheContours(theConts, Output, , , False)
 
-                    Case ElementType.NotDefined
-
                     Case ElementType.Line
                         'Rapid-Movement
                         If Contours.Contours(actCont).ToolType = ToolsType.NoTool Then
@@ -1070,7 +1095,7 @@ ErrorHandle:
 
                         actPos = Contours.Contours(actCont).Elements(ActStartElmnt).Endpoint
 
-                    Case ElementType.TextLine
+                    Case ElementType.Comment
                         Output.WriteLine(GetComment(Contours.Contours(actCont).Elements(ActStartElmnt).Text))
 
                     Case ElementType.Command
@@ -1265,34 +1290,34 @@ ErrorHandle:
                              ByRef Output As StreamWriter,
                              Optional ByVal Text As String = "",
                              Optional ByVal IgnoreActState As Boolean = False,
-                             Optional ByVal Tool As ToolsType = VarsCamView.ToolsType.NoTool)
+                             Optional ByVal Tool As ToolsType = ToolsType.NoTool)
 
         Try
             Select Case Command
 
-                Case CommandsType.Do_HCont_Off
+                Case CommandsType.Heightcontrol_Off
                     Call WriteHCont(False, Output, IgnoreActState)
                     LastProgrammedHCont = False
 
 
-                Case CommandsType.Do_HCont_On
+                Case CommandsType.Heightcontrol_On
                     Call WriteHCont(True, Output, IgnoreActState)
                     LastProgrammedHCont = True
 
 
-                Case CommandsType.ProgrammStop
+                Case CommandsType.Machine_Stop
                     Output.WriteLine("M00  ( Program stopped)")
 
 
-                Case CommandsType.Do_ToolConfig
+                Case CommandsType.Switch_Tool
 
-                Case CommandsType.Do_ToolOff
+                Case CommandsType.Stop_Cut
                     EndPart()
 
 
                 ' A speed requested before the contour starts is only stored. SwitchToolOn writes
                 ' it with the M14.
-                Case CommandsType.Do_SetSpeed
+                Case CommandsType.Switch_Speed
                     If ContourStarted Then
                         Call WriteSpeed(Output, Text)
 
@@ -1300,15 +1325,12 @@ ErrorHandle:
                         actSpeed = Text
                     End If
 
-                Case CommandsType.Do_ActivateSpeed
-                    'Not translateable
-
-                Case CommandsType.Do_WaitTime
+                Case CommandsType.Waittime
 
                     Call WriteWaittime(Output, Text)
 
 
-                Case CommandsType.Do_CycleCount
+                Case CommandsType.NewPartMarker
                     Call WriteNewPart(Output)
 
                 ' Piercing ends the current part, so a later cycle-count command opens a new one
@@ -1322,7 +1344,7 @@ ErrorHandle:
                     EndPart()
 
 
-                Case CommandsType.ForceProgHCont_On
+                Case CommandsType.UseHeightControlAsProgrammed
                     ' Once this command is seen, the flag stays set for the rest of this control's
                     ' use.
                     UseHeightControlAsProgrammed = True
@@ -1337,7 +1359,7 @@ ErrorHandle:
 
     Private Sub WriteKerf(ByVal Kerf As KerfType, ByRef Output As StreamWriter,
                           Optional ByVal IgnoreActState As Boolean = False,
-                          Optional ByVal ToolType As ToolsType = VarsCamView.ToolsType.NoTool)
+                          Optional ByVal ToolType As ToolsType = ToolsType.NoTool)
         Try
             ' actKerf is updated even when no line is written, so the next call compares against
             ' the requested kerf. Cut4 takes its kerf radius from P1508 and every other tool from
@@ -1406,8 +1428,8 @@ ErrorHandle:
             InitTechnoForToolconfig = True
             ' Same rule as in SwitchTechno, applied to actToolB: Cut2 and Cut4 count as one
             ' technology, so the Select below is skipped for that pair.
-            If (ToolType = VarsCamView.ToolsType.Cut2 And actToolB = ToolsType.Cut4) Or
-                                    (ToolType = VarsCamView.ToolsType.Cut4 And actToolB = ToolsType.Cut2) Then
+            If (ToolType = ToolsType.Cut2 And actToolB = ToolsType.Cut4) Or
+                                    (ToolType = ToolsType.Cut4 And actToolB = ToolsType.Cut2) Then
                 InitTechnoForToolconfig = False
                 actToolB = ToolType
             End If
@@ -1416,23 +1438,23 @@ ErrorHandle:
         If ToolType <> actToolB Then
             Select Case ToolType
 
-                Case VarsCamView.ToolsType.Cut1
+                Case ToolsType.Cut1
                     Output.WriteLine("(Cut)  (Technology-Selection)")
                     Output.WriteLine("P1200=2  (Technology switch)")
 
-                Case VarsCamView.ToolsType.Cut2
+                Case ToolsType.Cut2
                     Output.WriteLine("(Cut)  (Technology-Selection)")
                     Output.WriteLine("P1200=1  (Technology switch)")
 
-                Case VarsCamView.ToolsType.Cut3
+                Case ToolsType.Cut3
                     Output.WriteLine("(Cut)  (Technology-Selection)")
                     Output.WriteLine("P1200=21  (Technology switch)")
 
-                Case VarsCamView.ToolsType.Cut4
+                Case ToolsType.Cut4
                     Output.WriteLine("(Cut)  (Technology-Selection)")
                     Output.WriteLine("P1200=1  (Technology switch)")
 
-                Case VarsCamView.ToolsType.Mark1
+                Case ToolsType.Mark1
                     Output.WriteLine("(Mark)  (Technology-Selection)")
                     If chk_MarkTool8.Checked Then
                         Output.WriteLine("P1200=8  (Technology switch)")
@@ -1442,36 +1464,36 @@ ErrorHandle:
 
                     End If
 
-                Case VarsCamView.ToolsType.Mark2
+                Case ToolsType.Mark2
                     Output.WriteLine("(mark)  (Technology-Selection)")
                     Output.WriteLine("P1200=5  (Technology switch)")
 
-                Case VarsCamView.ToolsType.Text1
+                Case ToolsType.Text1
                     Output.WriteLine("(Text)  (Technology-Selection)")
                     Output.WriteLine("P1200=8  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Text-Technology)")
 
-                Case VarsCamView.ToolsType.Text2
+                Case ToolsType.Text2
                     Output.WriteLine("(Text)  (Technology-Selection)")
                     Output.WriteLine("P1200=8  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Text-Technology)")
 
-                Case VarsCamView.ToolsType.Text5
+                Case ToolsType.Text5
                     Output.WriteLine("(Text)  (Technology-Selection)")
                     Output.WriteLine("P1200=8  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Text-Technology)")
 
-                Case VarsCamView.ToolsType.Drill1
+                Case ToolsType.Drill1
                     Output.WriteLine("(Drill)  (Technology-Selection)")
                     Output.WriteLine("P1200=4  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Drill-Technology)")
 
-                Case VarsCamView.ToolsType.Drill2
+                Case ToolsType.Drill2
                     Output.WriteLine("(Tapering)  (Technology-Selection)")
                     Output.WriteLine("P1200=4  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Tapering-Technology)")
 
-                Case VarsCamView.ToolsType.Drill3
+                Case ToolsType.Drill3
                     Output.WriteLine("(Countersinking)  (Technology-Selection)")
                     Output.WriteLine("P1200=4  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Countersinking-Technology)")
@@ -1499,8 +1521,8 @@ ErrorHandle:
         ' reinitialisation.
         If ToolType <> actTool Then
             SwitchTechno = True
-            If (ToolType = VarsCamView.ToolsType.Cut2 And actTool = ToolsType.Cut4) Or
-                        (ToolType = VarsCamView.ToolsType.Cut4 And actTool = ToolsType.Cut2) Then
+            If (ToolType = ToolsType.Cut2 And actTool = ToolsType.Cut4) Or
+                        (ToolType = ToolsType.Cut4 And actTool = ToolsType.Cut2) Then
                 SwitchTechno = False
                 actTool = ToolType
             End If
@@ -1508,19 +1530,19 @@ ErrorHandle:
         If SwitchTechno Then
             Select Case ToolType
 
-                Case VarsCamView.ToolsType.Cut1
+                Case ToolsType.Cut1
                     Output.WriteLine("(Cut)  (Technology-Selection)")
                     Output.WriteLine("P1200=2  (Technology switch)")
                     Output.WriteLine("P1201=P1322  (Userselected Oxy-Technology)")
                     Output.WriteLine("P1208=0  (Contourdiameter for Contourcut)")
 
-                Case VarsCamView.ToolsType.Cut2
+                Case ToolsType.Cut2
                     Output.WriteLine("(Cut)  (Technology-Selection)")
                     Output.WriteLine("P1200=1  (Technology switch)")
                     Output.WriteLine("P1201=P1321  (Userselected Plasma-Technology)")
                     Output.WriteLine("P1208=0  (Contourdiameter for Contourcut)")
 
-                Case VarsCamView.ToolsType.Cut3
+                Case ToolsType.Cut3
                     Output.WriteLine("(Cut)  (Technology-Selection)")
                     Output.WriteLine("P1200=21  (Technology switch)")
                     Output.WriteLine("P1201=P1321  (Userselected ContourCut-Technology)")
@@ -1530,13 +1552,13 @@ ErrorHandle:
                     ' below.
                     Output.WriteLine("P1208=" & GetRadius(CalcRadiusFromSurface(GetContourSurface(Contour)) * 2) & "  (Contourdiameter for Contourcut)")
 
-                Case VarsCamView.ToolsType.Cut4
+                Case ToolsType.Cut4
                     Output.WriteLine("(Cut)  (Technology-Selection)")
                     Output.WriteLine("P1200=1  (Technology switch)")
                     Output.WriteLine("P1201=P1321  (Userselected Plasma-Technology)")
                     Output.WriteLine("P1208=0  (Contourdiameter for Contourcut)")
 
-                Case VarsCamView.ToolsType.Mark1
+                Case ToolsType.Mark1
                     Output.WriteLine("(Mark)  (Technology-Selection)")
                     If chk_MarkTool8.Checked Then
                         Output.WriteLine("P1200=8  (Technology switch)")
@@ -1548,35 +1570,35 @@ ErrorHandle:
                     Output.WriteLine("P1208=0  (Contourdiameter for Contourcut)")
 
 
-                Case VarsCamView.ToolsType.Mark2
+                Case ToolsType.Mark2
                     Output.WriteLine("(mark)  (Technology-Selection)")
                     Output.WriteLine("P1200=5  (Technology switch)")
                     Output.WriteLine("P1201=P1321  (Userselected Marking-Technology)")
                     Output.WriteLine("P1208=0  (Contourdiameter for Contourcut)")
 
 
-                Case VarsCamView.ToolsType.Text1
+                Case ToolsType.Text1
                     Output.WriteLine("(Text)  (Technology-Selection)")
                     Output.WriteLine("P1200=8  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Text-Technology)")
                     Output.WriteLine("P1208=0  (Contourdiameter for Contourcut)")
 
 
-                Case VarsCamView.ToolsType.Text2
+                Case ToolsType.Text2
                     Output.WriteLine("(Text)  (Technology-Selection)")
                     Output.WriteLine("P1200=8  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Text-Technology)")
                     Output.WriteLine("P1208=0  (Contourdiameter for Contourcut)")
 
 
-                Case VarsCamView.ToolsType.Text5
+                Case ToolsType.Text5
                     Output.WriteLine("(Text)  (Technology-Selection)")
                     Output.WriteLine("P1200=8  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Text-Technology)")
                     Output.WriteLine("P1208=0  (Contourdiameter for Contourcut)")
 
 
-                Case VarsCamView.ToolsType.Drill1
+                Case ToolsType.Drill1
                     Output.WriteLine("(Drill)  (Technology-Selection)")
                     Output.WriteLine("P1200=4  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Drill-Technology)")
@@ -1585,7 +1607,7 @@ ErrorHandle:
                     Output.WriteLine("P1206 = 10.0(Drill - Depth)")
                     Output.WriteLine("P3437=10.000  (Material Thickness)")
 
-                Case VarsCamView.ToolsType.Drill2
+                Case ToolsType.Drill2
                     Output.WriteLine("(Tapering)  (Technology-Selection)")
                     Output.WriteLine("P1200=4  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Drill-Technology)")
@@ -1595,7 +1617,7 @@ ErrorHandle:
                     Output.WriteLine("P3437=10.000  (Material Thickness)")
 
 
-                Case VarsCamView.ToolsType.Drill3
+                Case ToolsType.Drill3
                     Output.WriteLine("(Countersinking)  (Technology-Selection)")
                     Output.WriteLine("P1200=4  (Technology switch)")
                     Output.WriteLine("P1201=" & TextTechno & "   (Userselected Drill-Technology)")
@@ -1624,7 +1646,7 @@ ErrorHandle:
             ' again.
             If ReinitContourCut Then
 
-                If ToolType = VarsCamView.ToolsType.Cut3 Then
+                If ToolType = ToolsType.Cut3 Then
                     Output.WriteLine("P1208=" & GetRadius(CalcRadiusFromSurface(GetContourSurface(Contour)) * 2) & "  (Contourdiameter for Contourcut)")
 
                 End If
@@ -1640,7 +1662,7 @@ ErrorHandle:
         ReinitContourCut = False
         Return retVal
     End Function
-    Private Sub WriteSpeed(ByRef Output As StreamWriter, ByVal Speed As Single, Optional ByVal ignoreActState As Boolean = False, Optional ByVal ToolType As ToolsType = VarsCamView.ToolsType.NoTool)
+    Private Sub WriteSpeed(ByRef Output As StreamWriter, ByVal Speed As Single, Optional ByVal ignoreActState As Boolean = False, Optional ByVal ToolType As ToolsType = ToolsType.NoTool)
 
         Try
 
@@ -1829,46 +1851,46 @@ ErrorHandle:
 
             ' Cutting tools start at the stored speed, while marking and text tools always run at
             ' 100. Cut3 writes no speed, because the hole cycle runs the cut.
-            Case VarsCamView.ToolsType.Cut1
+            Case ToolsType.Cut1
                 Output.WriteLine("M14" & GetComment("Start Oxycutting"))
                 Call WriteSpeed(Output, actSpeed, True, ToolType)
 
-            Case VarsCamView.ToolsType.Cut2
+            Case ToolsType.Cut2
                 Output.WriteLine("M14" & GetComment("Start Cut"))
                 Call WriteSpeed(Output, actSpeed, True, ToolType)
 
-            Case VarsCamView.ToolsType.Cut3
+            Case ToolsType.Cut3
                 Output.WriteLine("M14" & GetComment("Start Cut_Hole"))
 
-            Case VarsCamView.ToolsType.Cut4
+            Case ToolsType.Cut4
                 Output.WriteLine("M14" & GetComment("Start Cut_Slow"))
                 actToolOn = True
                 Call WriteSpeed(Output, actSpeed, True, ToolType)
 
-            Case VarsCamView.ToolsType.Mark1
+            Case ToolsType.Mark1
                 Output.WriteLine("M14" & GetComment("Start Arcmarker"))
                 Call WriteSpeed(Output, 100, True, ToolType)
 
-            Case VarsCamView.ToolsType.Mark2
+            Case ToolsType.Mark2
                 Output.WriteLine("M14" & GetComment("Start Blasting"))
                 Call WriteSpeed(Output, 100, True, ToolType)
 
-            Case VarsCamView.ToolsType.Text1
+            Case ToolsType.Text1
                 Output.WriteLine("M14" & GetComment("Start Inkjet"))
                 Call WriteSpeed(Output, 100, True, ToolType)
 
-            Case VarsCamView.ToolsType.Text2
+            Case ToolsType.Text2
                 Output.WriteLine("M14" & GetComment("Start Needle"))
                 Call WriteSpeed(Output, 100, True, ToolType)
 
-            Case VarsCamView.ToolsType.Text5
+            Case ToolsType.Text5
 
-            Case VarsCamView.ToolsType.Drill1
+            Case ToolsType.Drill1
                 Output.WriteLine("M42" & GetComment("Execute Drilling"))
-            Case VarsCamView.ToolsType.Drill2
+            Case ToolsType.Drill2
                 Output.WriteLine("M42" & GetComment("Execute Tapering"))
 
-            Case VarsCamView.ToolsType.Drill3
+            Case ToolsType.Drill3
                 Output.WriteLine("M42" & GetComment("Execute Countersinking"))
 
 
@@ -1882,81 +1904,81 @@ ErrorHandle:
         If actToolOn Then
             Select Case ToolType
 
-                Case VarsCamView.ToolsType.Cut1
+                Case ToolsType.Cut1
                     Output.WriteLine("M15" & GetComment("Stop Oxycutting"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Cut2
+                Case ToolsType.Cut2
                     Output.WriteLine("M15" & GetComment("Stop Cut"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Cut3
+                Case ToolsType.Cut3
                     Output.WriteLine("M15" & GetComment("Stop Cut_Hole"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Cut4
+                Case ToolsType.Cut4
                     Output.WriteLine("M15" & GetComment("Stop Cut_Slow"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.C_Cut1
+                Case ToolsType.Cut5
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.C_Cut2
+                Case ToolsType.Cut6
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.C_Cut3
+                Case ToolsType.Cut7
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.C_Cut4
+                Case ToolsType.Cut8
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.C_Cut5
+                Case ToolsType.Cut9
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Drill1
+                Case ToolsType.Drill1
                     ReinitContourCut = True
-                Case VarsCamView.ToolsType.Drill2
+                Case ToolsType.Drill2
                     ReinitContourCut = True
-                Case VarsCamView.ToolsType.Drill3
+                Case ToolsType.Drill3
                     ReinitContourCut = True
-                Case VarsCamView.ToolsType.Drill4
+                Case ToolsType.Drill4
                     ReinitContourCut = True
-                Case VarsCamView.ToolsType.Drill5
+                Case ToolsType.Drill5
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Mark1
+                Case ToolsType.Mark1
                     Output.WriteLine("M15" & GetComment("Stop Arcmarker"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Mark2
+                Case ToolsType.Mark2
                     Output.WriteLine("M15" & GetComment("Stop Blasting"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Mark3
+                Case ToolsType.Mark3
                     Output.WriteLine("M15" & GetComment("Stop Blasting"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Mark4
+                Case ToolsType.Mark4
                     Output.WriteLine("M15" & GetComment("Stop Blasting"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Mark5
+                Case ToolsType.Mark5
                     Output.WriteLine("M15" & GetComment("Stop Blasting"))
                     ReinitContourCut = True
 
-                Case VarsCamView.ToolsType.Text1
+                Case ToolsType.Text1
                     Output.WriteLine("M15" & GetComment("Stop Text"))
 
-                Case VarsCamView.ToolsType.Text2
+                Case ToolsType.Text2
                     Output.WriteLine("M15" & GetComment("Stop Text"))
 
-                Case VarsCamView.ToolsType.Text3
+                Case ToolsType.Text3
                     Output.WriteLine("M15" & GetComment("Stop Text"))
 
-                Case VarsCamView.ToolsType.Text4
+                Case ToolsType.Text4
                     Output.WriteLine("M15" & GetComment("Stop Text"))
 
-                Case VarsCamView.ToolsType.Text5
+                Case ToolsType.Text5
 
             End Select
             ' After any tool-off, height control goes back on and compensation is cancelled, so

@@ -95,6 +95,9 @@ Err_Renamed:
         KeepConts = True
 
         If CutToSizeContour.ContoursCount > 0 Then
+            Dim Box As RectangleF = CutToSizeContour.getBox()
+            PBPicture = DirectCast(CutPictureToSize(CInt(Box.X), CInt(Box.Y), CInt(Box.Width), CInt(Box.Height)).Clone, Bitmap)
+            InitOripic()
         End If
         CutToSizeContour.Clear()
 
@@ -176,7 +179,7 @@ Err_Renamed:
     End Sub
 
 
-    Private Sub cmbForm_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub cmbForm_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbForm.SelectedIndexChanged
         On Error GoTo Err_Renamed
 
         TxtVal2.Enabled = True
@@ -210,7 +213,7 @@ Err_Renamed:
         Resume Next
     End Sub
 
-    Private Sub txtVal1_Validating1(sender As Object, e As ComponentModel.CancelEventArgs)
+    Private Sub txtVal1_Validating1(sender As Object, e As ComponentModel.CancelEventArgs) Handles txtVal1.Validating
         On Error GoTo Err_Renamed
 
         ' Same clamping against the picture width.

@@ -154,6 +154,56 @@ err_:
 
 
 	''' <summary>
+	''' Hands each element to its writer in the contour's colour. Commands, rapid moves, comments,
+	''' points and drills are not written.
+	''' </summary>
+	Private Sub ExportContours(ByVal Contours As theContours, ByVal aLayer As Layer)
+		On Error GoTo err_
+		Dim Corners() As PointF
+		Dim pts() As PointF
+		Dim aPath As Drawing2D.GraphicsPath
+		For c As Integer = 0 To Contours.ContoursCount - 1
+			Dim aColor As Color = Contours.Contours(c).ContourColor
+			For Each aElement As aElement In Contours.Contours(c).Elements
+				Select Case aElement.Type
+					Case ElementType.Line
+						WriteLine(aElement.Startpoint, aElement.Endpoint, aLayer, aColor)
+					Case ElementType.Arc
+						WriteArc(aElement.Centerpoint, aElement.Radius, aElement.Startang, aElement.Arcang, aLayer, aColor)
+					Case ElementType.Circle
+						WriteCircle(aElement.Centerpoint, aElement.Radius, aLayer, aColor)
+					Case ElementType.Rectangle
+						With aElement.Rectangle
+							Corners = {New PointF(.Left, .Top), New PointF(.Right, .Top), New PointF(.Right, .Bottom), New PointF(.Left, .Bottom), New PointF(.Left, .Top)}
+						End With
+						WritePolyLine2(Corners, New Double(4) {}, aLayer, aColor)
+					Case ElementType.Text
+						WriteText(aElement.Startpoint, aElement.Startang, aElement.Text, aElement.TextHeight, aLayer, aColor)
+					Case ElementType.Bezier
+						WriteCurve(aElement.Curvepoints, aLayer, aColor)
+					Case ElementType.Curve, ElementType.Bezierspline
+						' Written as Bezier segments of 4 points each, 3 shared between neighbours. A
+						' Curve gets them from GraphicsPath.AddCurve, as GraphCalc.ConvertCurveToArcs does.
+						pts = aElement.Curvepoints
+						If aElement.Type = ElementType.Curve Then
+							aPath = New Drawing2D.GraphicsPath
+							aPath.AddCurve(aElement.Curvepoints)
+							pts = aPath.PathPoints
+							aPath.Dispose()
+						End If
+						For i As Integer = 0 To pts.Length - 4 Step 3
+							WriteCurve(pts.Skip(i).Take(4).ToArray, aLayer, aColor)
+						Next
+				End Select
+			Next
+		Next
+		Exit Sub
+err_:
+		Reporting.ErrorReporting()
+		Resume Next
+	End Sub
+
+	''' <summary>
 	''' ArcAng needs at least as many entries as Points. A nonzero entry bends the segment that
 	''' starts at that point. This method has no error handler, so errors go to the caller.
 	''' </summary>
@@ -170,7 +220,7 @@ err_:
 			End If
 		Next
 		' Closed only when the first and last points match with zero tolerance.
-		pl.IsClosed = IsEqualPoint(Points.First, Points.Last, 0)
+		pl.IsClosed = (Points.First = Points.Last)
 
 		pl.Layer = aLayer
 		pl.Color = New AciColor(acolor)
@@ -319,10 +369,6 @@ err_:
 		Dim ClockWise As Boolean = True
 		If angle > 0 Then
 			ClockWise = False
-		End If
-		If Math.Abs(angle) > 180 Then
-			ClockWise = Not ClockWise
-			angle = Math.Abs(angle) - 180
 		End If
 		Dim bulge As Single
 		bulge = CSng(Math.Abs(Math.Tan(angle * Math.PI / 180.0 / 4.0)))

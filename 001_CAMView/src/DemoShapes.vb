@@ -1,3 +1,25 @@
+''' <summary>
+''' Shape codes of DemoShapes.DrawShape; ShapeDemo stores them as ShapeType.
+''' </summary>
+Public Enum ToolKindType
+    Shape_Rechteck = 1
+    Shape_Rechteck_gerundet = 2
+    Shape_Rechteck_mit_Fase = 3
+    Shape_Trapezoid = 4
+    Shape_Parallelogramm = 5
+    Shape_Rechteck_1_Rundung = 6
+    Shape_Rechteck_1_Fase = 7
+    Shape_Vollkreis = 20
+    Shape_Halbkreis = 21
+    Shape_Kreissegment = 22
+    Shape_Teilkreis = 23
+    Shape_Dreieck_Gleichseitig = 40
+    Shape_Dreieck_Gleichschenklig = 41
+    Shape_Dreieck_rechtwinklig = 42
+    Shape_Stern = 80
+    Shape_Polygon = 81
+End Enum
+
 Partial Public Class DemoShapes
     ''' <summary>
     ''' Scratch points shared by the drawing routines. Each routine assigns them as it builds its
@@ -1024,6 +1046,34 @@ ErrorOut:
 
         '- Move Start of Element to defined origin
         MoveProfile(actContour, Values)
+
+    End Sub
+
+    ''' <summary>
+    ''' Turn all elements about 0,0 by Values.RotAngle, the way GraphCalc.RotatePoints turns points
+    ''' </summary>
+    ''' <param name="actContour">Contour to manipulate</param>
+    ''' <param name="Values">Angle Value</param>
+    Private Sub RotateProfile(ByRef actContour As aContour, ByRef Values As ShapeInfoClass)
+        Dim i As Integer
+        Dim pts() As PointF
+
+        '- check if rotation is necessary
+        If Values.RotAngle = 0 Then Exit Sub
+
+        For i = 0 To (actContour.Elements.Count - 1)
+            If Not actContour.Elements(i) Is Nothing Then
+                pts = {actContour.Elements(i).Startpoint, actContour.Elements(i).Endpoint, actContour.Elements(i).Centerpoint}
+                GraphCalc.RotatePoints(pts, New PointF(0, 0), CSng(Values.RotAngle))
+                actContour.Elements(i).Startpoint = pts(0)
+                actContour.Elements(i).Endpoint = pts(1)
+                If actContour.Elements(i).Type = ElementType.Arc Then
+                    actContour.Elements(i).Centerpoint = pts(2)
+                    actContour.Elements(i).Startang = GraphCalc.GetAng360(actContour.Elements(i).Startang - Values.RotAngle)
+                    actContour.Elements(i).Rectangle.Location = New PointF(pts(2).X - Math.Abs(actContour.Elements(i).Radius), pts(2).Y - Math.Abs(actContour.Elements(i).Radius))
+                End If
+            End If
+        Next
 
     End Sub
 

@@ -22,7 +22,7 @@ Module DemoShapes_CSV
   Public Sub ReadCSVFile(Filename As String, Optional OutputDir As String = "")
     Dim aInfo As DemoShapes.MultiShapeInfoClass
     Try
-      If Licence.Licences(eLic.ConvCSV) = False Then
+      If Licence.Licences(LicenceType.CAMVIEW_Import_Demo_CSV) = False Then
         MsgBox("Diese Funktion ist Lizenzgeschützt. Bitte wenden Sie sich an den Hersteller!", vbOKOnly + vbInformation, "Lizenzschutzverletzung")
         Exit Sub
       End If

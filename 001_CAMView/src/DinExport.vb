@@ -18,6 +18,7 @@ Public Class DinExport
     Dim tmpconts As New theContours(Color.Black, ContoursType.tmpContour, False)
     Dim aScale As Single = 1.0
     Dim DepthFaktor As Single = 1.0
+    Dim RunBlind As Boolean
 
     Public Sub New()
 
@@ -57,9 +58,10 @@ ErrorHandle:
 
     ''' <summary>
     ''' Missing indices keep the current field values. Calls cmdOk_Click directly, so the licence
-    ''' check and save dialog still run.
+    ''' check still runs; BlindMode skips the save dialog as in CalberaCut.
     ''' </summary>
     Public Sub Batch(ByVal Values() As String, Optional ByVal BlindMode As Boolean = False)
+        RunBlind = BlindMode
         'for Commandline
         If UBound(Values) >= 13 Then txtStartRapid.Text = Values(13)
         If UBound(Values) >= 14 Then txtEndRapid.Text = Values(14)
@@ -69,6 +71,7 @@ ErrorHandle:
         If UBound(Values) >= 17 Then RadioZ_Yes.Checked = Values(17)
         If UBound(Values) >= 12 Then txtZRapidHeight.Text = Values(12)
         If UBound(Values) >= 18 Then TxtScale.Text = Values(18)
+        aScale = getSVal(TxtScale.Text, 1)
         If UBound(Values) >= 10 Then TxtToolAng.Text = Values(10)
         Me.cmdOk_Click(Nothing, Nothing)
     End Sub
@@ -92,7 +95,13 @@ ErrorHandle:
             SaveDin.FileName = Path.GetFileNameWithoutExtension(OriFilename)
         End If
 
-        Dim retval As System.Windows.Forms.DialogResult = SaveDin.ShowDialog()
+        Dim retval As System.Windows.Forms.DialogResult
+        If RunBlind And SaveDin.InitialDirectory <> "" And SaveDin.FileName <> "" Then
+            retval = System.Windows.Forms.DialogResult.OK
+            SaveDin.FileName = Path.Combine(SaveDin.InitialDirectory, SaveDin.FileName & ".din")
+        Else
+            retval = SaveDin.ShowDialog()
+        End If
 
         'Return File
         If retval = System.Windows.Forms.DialogResult.OK = True Or retval = System.Windows.Forms.DialogResult.Yes = True Then
@@ -237,7 +246,7 @@ ErrorHandle:
                     End If
                 End If
                 Select Case ContoursToDo.Contours(cCont).Elements(cElement).Type
-                    Case ElementType.ArcCCW
+                    Case ElementType.Arc
                         ' The G2/G3 choice follows the sign of Arcang, not the element type.
                         ' Negative gives G3, otherwise G2.
                         If ContoursToDo.Contours(cCont).Elements(cElement).Arcang < 0 Then
@@ -261,7 +270,7 @@ ErrorHandle:
                         WritePosition_Y(ContoursToDo.Contours(cCont).Elements(cElement).Centerpoint.Y, output)
                         output.WriteLine()
 
-                    Case ElementType.ArcCW
+                    Case ElementType.Circle
                         If ContoursToDo.Contours(cCont).Elements(cElement).Arcang < 0 Then
                             output.Write("G3 X")
                         Else
@@ -519,8 +528,7 @@ ErrorHandle:
 
     Private Sub TxtScale_Validating(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtScale.Validating
         txtNum_Validating(sender, "1")
-        ' aScale is used by every coordinate and is refreshed only here and in LoadSetting. Text
-        ' set elsewhere does not change it.
+        ' aScale is used by every coordinate and is refreshed here, in LoadSetting and in Batch.
         aScale = getSVal(TxtScale.Text, 1)
     End Sub
 

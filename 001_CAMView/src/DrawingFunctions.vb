@@ -75,7 +75,7 @@ ErrorTrap:
                 ' The new contour takes DrawDepth and the form's current contour color.
                 actContourNumber = AllContours.addContour(Nothing, Nothing)
                 AllContours.Contours(actContourNumber).addcurve(PreviewContour.Contours(0).Elements(0).Curvepoints, CAMView.Drawform.DrawDepth, 0)
-                AllContours.Contours(actContourNumber).ContourColor = Drawform.ContourColor
+                AllContours.Contours(actContourNumber).ContourColor = CAMView.Drawform.ContourColor
             End If
 
             DrawState = DrawStateEnum.NoAction
@@ -85,6 +85,90 @@ ErrorTrap:
             PreviewContour.Clear()
             Call RefreshDrawings()
         End If
+        Exit Sub
+ErrorTrap:
+        Call ErrorReporting()
+        Resume Next
+    End Sub
+
+    ''' <summary>
+    ''' Left click: starts a drawing or commits what MouseMove previews into AllContours
+    ''' </summary>
+    ''' <param name="XPos">X Position</param>
+    ''' <param name="YPos">Y Position</param>
+    Public Sub ClickPosition_Left(ByVal XPos As Single, ByVal YPos As Single)
+        Dim aPoint As New PointF(XPos, YPos)
+        Dim lCenter As PointF
+        Dim lRadius As Single
+        Dim lAlpha As Single
+        Dim lArcLen As Single
+        On Error GoTo ErrorTrap
+
+        If DrawState = DrawStateEnum.NoAction Then Exit Sub
+
+        If DrawingStarted = False Then
+            ' first click: remember the start point
+            StartDrawpos = aPoint
+            DrawingStarted = True
+            PreviewContour.Clear()
+            Select Case DrawState
+                Case DrawStateEnum.Multiline
+                    actContourNumber = AllContours.addContour(CAMView.Drawform.ContourColor, Nothing)
+                Case DrawStateEnum.Spline
+                    PreviewContour.addContour(Nothing, Nothing)
+                    PreviewContour.Contours(0).adCurvePoint(aPoint)
+                Case DrawStateEnum.Arc3Pt, DrawStateEnum.Circle3Pt
+                    PreviewContour.addContour(Nothing, Nothing)
+                    PreviewContour.Contours(0).addPoint(aPoint)
+                Case DrawStateEnum.Text
+                    DrawingStarted = False
+                    If CAMView.Drawform.GetText <> "" Then
+                        AddText(CAMView.Drawform.GetText, CAMView.Drawform.GetFontFamily, CAMView.Drawform.GetFontStyle, CAMView.Drawform.GetFontSize, aPoint, CAMView.Drawform.GetStringFormat, False, CAMView.Drawform.GetTextAngle, CAMView.Drawform.DrawDepth, 0)
+                    End If
+            End Select
+            Call RefreshDrawings()
+            Exit Sub
+        End If
+
+        Select Case DrawState
+            Case DrawStateEnum.Line
+                actContourNumber = AllContours.addContour(CAMView.Drawform.ContourColor, Nothing)
+                AllContours.Contours(actContourNumber).addLine(StartDrawpos, aPoint, False, CAMView.Drawform.DrawDepth, 0)
+                InitStartDrawpos()
+            Case DrawStateEnum.Multiline
+                ' every click adds the next line to the same contour, the right click ends it
+                AllContours.Contours(actContourNumber).addLine(StartDrawpos, aPoint, False, CAMView.Drawform.DrawDepth, 0)
+                StartDrawpos = aPoint
+            Case DrawStateEnum.Box
+                actContourNumber = AllContours.addContour(CAMView.Drawform.ContourColor, Nothing)
+                AllContours.Contours(actContourNumber).addRectangle(StartDrawpos, aPoint, False, CAMView.Drawform.DrawDepth, 0)
+                InitStartDrawpos()
+            Case DrawStateEnum.Circle2Pt
+                lRadius = Math.Sqrt((aPoint.X - StartDrawpos.X) ^ 2 + (aPoint.Y - StartDrawpos.Y) ^ 2)
+                actContourNumber = AllContours.addContour(CAMView.Drawform.ContourColor, Nothing)
+                AllContours.Contours(actContourNumber).addCircle(StartDrawpos, lRadius, False, CAMView.Drawform.DrawDepth, 0)
+                InitStartDrawpos()
+            Case DrawStateEnum.Spline
+                PreviewContour.Contours(0).adCurvePoint(aPoint)
+            Case DrawStateEnum.Arc3Pt, DrawStateEnum.Circle3Pt
+                If PreviewContour.Contours(0).ElementCount < 2 Then
+                    ' second point
+                    PreviewContour.Contours(0).addPoint(aPoint)
+                ElseIf DrawState = DrawStateEnum.Arc3Pt Then
+                    If CalcArc3Pt(PreviewContour.Contours(0).Elements(0).Startpoint, PreviewContour.Contours(0).Elements(1).Startpoint, aPoint, lCenter, lRadius, lAlpha, lArcLen) Then
+                        actContourNumber = AllContours.addContour(CAMView.Drawform.ContourColor, Nothing)
+                        AllContours.Contours(actContourNumber).addArc(lCenter, lRadius, lAlpha, lArcLen, False, CAMView.Drawform.DrawDepth, 0)
+                    End If
+                    InitStartDrawpos()
+                Else
+                    If CalcCirc3Pt(PreviewContour.Contours(0).Elements(0).Startpoint, PreviewContour.Contours(0).Elements(1).Startpoint, aPoint, lCenter, lRadius) Then
+                        actContourNumber = AllContours.addContour(CAMView.Drawform.ContourColor, Nothing)
+                        AllContours.Contours(actContourNumber).addCircle(lCenter, lRadius, False, CAMView.Drawform.DrawDepth, 0)
+                    End If
+                    InitStartDrawpos()
+                End If
+        End Select
+        Call RefreshDrawings()
         Exit Sub
 ErrorTrap:
         Call ErrorReporting()
@@ -113,7 +197,7 @@ ErrorTrap:
                 PreviewContour.Contours(0).delPoints()
                 actContourNumber = AllContours.addContour(Nothing, Nothing)
                 AllContours.Contours(actContourNumber).addcurve(PreviewContour.Contours(0).Elements(0).Curvepoints, CAMView.Drawform.DrawDepth, 0)
-                AllContours.Contours(actContourNumber).ContourColor = Drawform.ContourColor
+                AllContours.Contours(actContourNumber).ContourColor = CAMView.Drawform.ContourColor
             End If
 
             StartDrawpos = New Point(0, 0)
@@ -147,7 +231,7 @@ ErrorTrap:
         Dim tmpRadius As Single
 
         'Anzeige der linken und oberen Panels je nach Auflösung
-        Coordform.RefreshCtrl(XPos, YPos)
+        CAMView.Coordform.RefreshCtrl(XPos, YPos)
 
         'Wenn kein Bild vorhanden wird beendet
         If PGMState = PGMStateEnum.MovePic Then Exit Sub
@@ -158,10 +242,8 @@ ErrorTrap:
 
             Select Case DrawState
                 ' These states add nothing to the preview on mouse move.
-                Case DrawStateEnum.Select_Rectangle, _
-                    DrawStateEnum.Polyline
-                Case DrawStateEnum.Mirror
-                Case DrawStateEnum.derotate_F
+                Case DrawStateEnum.SelectContour, _
+                    DrawStateEnum.Multiline
                 Case DrawStateEnum.Spline
                     If DrawingStarted = True Then
                         tmppt = New PointF(XPos, YPos)
@@ -173,22 +255,14 @@ ErrorTrap:
                 Case DrawStateEnum.Line
                     If DrawingStarted = True Then
                         ' Each move rebuilds the preview from scratch as one contour at index 0,
-                        ' from StartDrawpos to the cursor. Arrow previews as the same plain line.
+                        ' from StartDrawpos to the cursor.
                         PreviewContour.Clear()
                         PreviewContour.addContour(Nothing, Nothing)
                         PreviewContour.Contours(0).addLine(StartDrawpos, New PointF(XPos, YPos), True, 0, 0, 0)
                         Call RefreshDrawings()
 
                     End If
-                Case DrawStateEnum.Arrow
-                    If DrawingStarted = True Then
-                        PreviewContour.Clear()
-                        PreviewContour.addContour(Nothing, Nothing)
-                        PreviewContour.Contours(0).addLine(StartDrawpos, New PointF(XPos, YPos), True, 0, 0, 0)
-                        Call RefreshDrawings()
-
-                    End If
-                Case DrawStateEnum.Rectangle
+                Case DrawStateEnum.Box
                     If DrawingStarted = True Then
                         PreviewContour.Clear()
                         PreviewContour.addContour(Nothing, Nothing)
@@ -197,7 +271,7 @@ ErrorTrap:
 
                     End If
 
-                Case DrawStateEnum.Circle
+                Case DrawStateEnum.Circle2Pt
                     If DrawingStarted = True Then
                         PreviewContour.Clear()
                         PreviewContour.addContour(Nothing, Nothing)
@@ -211,7 +285,7 @@ ErrorTrap:
 
                     End If
 
-                Case DrawStateEnum.Arc3P
+                Case DrawStateEnum.Arc3Pt
                     If DrawingStarted = True Then
 
                         ' Nothing is previewed until two points are placed. After that, elements
@@ -244,7 +318,7 @@ ErrorTrap:
 
 
                     End If
-                Case DrawStateEnum.Circ3P
+                Case DrawStateEnum.Circle3Pt
                     If DrawingStarted = True Then
 
                         If PreviewContour.Contours(0).ElementCount >= 2 Then
@@ -277,18 +351,18 @@ ErrorTrap:
                     ' empty text, the cleared preview is still repainted, so no old outline stays
                     ' visible.
                     PreviewContour.Clear()
-                    If Drawform.GetText <> "" Then
+                    If CAMView.Drawform.GetText <> "" Then
 
-                        AddText(Drawform.GetText, Drawform.GetFontFamily, Drawform.GetFontStyle, Drawform.GetFontSize, New PointF(XPos, YPos), Drawform.GetStringFormat, True, Drawform.GetTextAngle, Drawform.DrawDepth, 0)
+                        AddText(CAMView.Drawform.GetText, CAMView.Drawform.GetFontFamily, CAMView.Drawform.GetFontStyle, CAMView.Drawform.GetFontSize, New PointF(XPos, YPos), CAMView.Drawform.GetStringFormat, True, CAMView.Drawform.GetTextAngle, CAMView.Drawform.DrawDepth, 0)
                     End If
                     Call RefreshDrawings()
-                Case DrawStateEnum.Origin
+                Case DrawStateEnum.SpecOrigin
                     PreviewOrigin_MouseMove(XPos, YPos)
                     Call RefreshDrawings()
-                Case DrawStateEnum.Select_Cutout
+                Case DrawStateEnum.Cutout
                     Cutout_Properties_MouseMove(XPos, YPos)
                     Call RefreshDrawings()
-                Case DrawStateEnum.Select_CutSize
+                Case DrawStateEnum.CutToSize
                     CutToSize_Properties_MouseMove(XPos, YPos)
                     Call RefreshDrawings()
 
@@ -571,7 +645,7 @@ ErrorTrap1:
 
         'Check the Text 
         Text = CheckText(Text, aFontFamily, aStyle, Size, Position, aFormat, Preview, Angle)
-        Drawform.SetText(Text)
+        CAMView.Drawform.SetText(Text)
         Call LogOutput("   -> Replaced defect Characters: " & aFontFamily.Name & "  -> Text New:" & Text)
         If Not Text = "" Then
             AddText(Text, aFontFamily, aStyle, Size, Position, aFormat, Preview, Angle, Depth, linewidth)
@@ -674,8 +748,8 @@ ErrorTrap:
     Public Sub CutToSize_Properties_MouseMove(ByVal XPos As Single, ByVal YPos As Single)
         Try
             ' The coordinate display receives the cursor position before clamping.
-            Coordform.SetPosition(XPos, YPos)
-            Coordform.Refresh()
+            CAMView.Coordform.SetPosition(XPos, YPos)
+            CAMView.Coordform.Refresh()
 
             PreviewContour.Clear()
             PreviewContour.addContour()

@@ -150,7 +150,7 @@ Module EsabEssi1
             ' The first line is read before the loop. Each pass handles COMStr and reads the next
             ' line at the bottom.
             COMStr = Trim(mStreamReader.ReadLine)
-            While Not mStreamReader.EndOfStream
+            While COMStr <> "" OrElse Not mStreamReader.EndOfStream
 
                 ' Upper-casing lets command and sign tests match whatever case the file uses.
                 COMStr = Trim(UCase(COMStr))

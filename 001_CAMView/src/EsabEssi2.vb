@@ -142,7 +142,7 @@ Module EsabEssi2
             ' one at its end.
             Line = Trim(DXFReader.ReadLine)
 
-            Do Until DXFReader.EndOfStream
+            Do Until Line = "" AndAlso DXFReader.EndOfStream
 
                 ' The whole line is upper-cased, so texts and comments taken from the file are
                 ' stored in upper case.

@@ -122,7 +122,7 @@ Module EsabEssi3
             DecSeparator = Mid(CStr(0.5), 2, 1)
 
             Codeline = Trim(s.ReadLine)
-            While s.EndOfStream = False
+            While Codeline <> "" OrElse s.EndOfStream = False
                 ' Uppercasing applies to every line, including text and comment lines stored
                 ' later.
                 Codeline = Trim(UCase(Codeline))

@@ -104,7 +104,7 @@ Module EsabEssi5
             DecSeparator = Mid(0.5, 2, 1)
 
             ActText = Trim(SF.ReadLine)
-            Do Until SF.EndOfStream
+            Do Until ActText = "" AndAlso SF.EndOfStream
                 ' Commands and text are upper-cased, so text lines show in capitals.
                 ActText = Trim(UCase(ActText))
 

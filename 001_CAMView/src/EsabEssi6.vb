@@ -132,7 +132,7 @@ Module EsabEssi6
             DecSeparator = CChar(Mid(CStr(0.5), 2, 1))
 
             Line = Trim(FilereadCNC.ReadLine)
-            Do While FilereadCNC.EndOfStream = False
+            Do While Line <> "" OrElse FilereadCNC.EndOfStream = False
                 Line = Trim(UCase(Line))
                 If Line <> "" Then                                              'check if line is read
                     messarray = mySplit(Line)                                   'split input-line in array
@@ -237,9 +237,9 @@ Module EsabEssi6
 
                                 Else
                                     ' Runs for any form other than two values: optionally
-                                    ' applies ModDelFlag(1), then stops marking later rapid
+                                    ' applies ModDelFlag(1, 0), then stops marking later rapid
                                     ' contours.
-                                    If DeleteRapidsInHeadpositioning Then CNFileContours.ModDelFlag(1)
+                                    If DeleteRapidsInHeadpositioning Then CNFileContours.ModDelFlag(1, 0)
                                     NextDel = 0
                                 End If
 

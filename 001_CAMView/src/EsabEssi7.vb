@@ -111,7 +111,7 @@ Module EsabEssi7
             ' and reads the next one at the end.
             Line = Trim(DXFStream.ReadLine)
 
-            Do While Not DXFStream.EndOfStream
+            Do While Line <> "" OrElse Not DXFStream.EndOfStream
                 ' Codes and text are compared in upper case, so text lines from Case Else are
                 ' stored in upper case too.
                 Line = Trim(UCase(Line))

@@ -46,7 +46,7 @@ Module EsabEssi8
             Thickness = 0.0
 
             ' Without this licence the sub returns before ZoomBest.
-            If Not Licences(97) Then Exit Sub
+            If Not Licences(98) Then Exit Sub
 
             InitDecSep()
             LoadSetting(-1)

@@ -127,7 +127,7 @@ Module EsabEssi9
             DecSeparator = CChar(Mid(CStr(0.5), 2, 1))
 
             Dim line As String = Trim(objreader.ReadLine)
-            While objreader.EndOfStream = False
+            While line <> "" OrElse objreader.EndOfStream = False
 
                 line = Trim(UCase(line))
 

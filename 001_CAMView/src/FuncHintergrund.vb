@@ -12,7 +12,7 @@ Module FuncHintergrund
     ''' </summary>
     Private bm As New System.Drawing.Bitmap(1, 1)
 
-    Public Sub ZoomIn(ByVal Scale As Single)
+    Public Sub ZoomIn(Optional ByVal Scale As Single = 1)
 
         ' After an error, ErrorReporting runs and Resume Next continues with the following
         ' statement, so the later steps still run.
@@ -256,6 +256,24 @@ Errorhandler:
         ' On failure the unscaled original is returned.
         Return Oripic
     End Function
+
+    ''' <summary>
+    ''' Keeps Oripic as a copy of the loaded picture and shows the picture.
+    ''' </summary>
+    Public Sub InitOripic()
+
+        On Error GoTo Errorhandler
+
+        Oripic = DirectCast(PBPicture.Clone, Bitmap)
+        PBPictureVisible = True
+        ZoomBest()
+        Exit Sub
+
+Errorhandler:
+        ErrorReporting()
+        Resume Next
+
+    End Sub
 
     Public Sub ScaleBackground(ByVal Width As Integer, ByVal Height As Integer)
 
@@ -1298,6 +1316,127 @@ Errorhandler:
 
     End Sub
 
+    Public Sub ConvertToLaser(ByVal SizeAuto As Boolean, ByVal Raster As Single, ByVal Rastery As Single, ByVal Sizes() As Single, ByVal form As Integer, ByVal NullSize As Single, ByVal MaxDim As Single, ByVal Smoothborder As Boolean, ByRef BorderLeft As Integer, ByRef BorderRight As Integer, ByRef BorderTop As Integer, ByRef BorderBottom As Integer)
+        ' (O): the strokes of every raster line run in the same direction.
+        ConvertToLaserLines(SizeAuto, Raster, Rastery, Sizes, form, NullSize, MaxDim, BorderLeft, BorderRight, BorderTop, BorderBottom, False)
+    End Sub
+
+    Public Sub ConvertToLaserS(ByVal SizeAuto As Boolean, ByVal Raster As Single, ByVal Rastery As Single, ByVal Sizes() As Single, ByVal form As Integer, ByVal NullSize As Single, ByVal MaxDim As Single, ByVal Smoothborder As Boolean, ByRef BorderLeft As Integer, ByRef BorderRight As Integer, ByRef BorderTop As Integer, ByRef BorderBottom As Integer)
+        ' (S): the direction alternates from one raster line to the next.
+        ConvertToLaserLines(SizeAuto, Raster, Rastery, Sizes, form, NullSize, MaxDim, BorderLeft, BorderRight, BorderTop, BorderBottom, True)
+    End Sub
+
+    ''' <summary>
+    ''' Straight strokes on the centre line of each raster line (form 0 columns, form 1 rows) over
+    ''' the cells whose diameter exceeds |NullSize|; a run of such cells becomes one stroke. With
+    ''' Alternating every second line runs backwards.
+    ''' </summary>
+    Private Sub ConvertToLaserLines(ByVal SizeAuto As Boolean, ByVal Raster As Single, ByVal Rastery As Single, ByVal Sizes() As Single, ByVal form As Integer, ByVal NullSize As Single, ByVal MaxDim As Single, ByRef BorderLeft As Integer, ByRef BorderRight As Integer, ByRef BorderTop As Integer, ByRef BorderBottom As Integer, ByVal Alternating As Boolean)
+        Dim diameter As Single
+        Dim minbright As Integer
+        Dim maxbright As Integer
+        Dim contournb As Integer
+        Dim DiamStep As Single
+        Dim NewContour As Boolean
+        Dim NBsize As Integer
+        Dim myColor As Color
+        Dim Lines, Cells, c As Integer
+        Dim Backwards As Boolean
+        Dim aStart, aEnd, tmp As PointF
+
+        Try
+            CAMView.lblStatus.Text = "Konvertiere zu Lasergravur"
+            CAMView.lblStatus.Refresh()
+
+            NBsize = 0 ' count nb of values for punch circles
+            For i = 0 To UBound(Sizes)
+                If Sizes(i) > 0 Then NBsize += 1
+            Next
+            If Not SizeAuto And NBsize = 0 Then
+                CAMView.lblStatus.Text = ""
+                CAMView.ProgressBar.Value = 0
+                Exit Sub
+            End If
+
+            If form = 0 Then ' from Bottom to top
+                ConvertBitmap(BorderLeft, BorderRight, BorderTop, BorderBottom, Raster, Rastery, True, False)
+            Else ' from left to right
+                ConvertBitmap(BorderLeft, BorderRight, BorderTop, BorderBottom, Raster, Rastery, False, True)
+            End If
+            GetMaxBrightnesDiff(minbright, maxbright)
+
+            If SizeAuto Then
+                If MaxDim <= NullSize Then
+                    MsgBox("Falsche Parameter für MaxBreite und MinBreite!")
+
+                    CAMView.lblStatus.Text = ""
+                    CAMView.ProgressBar.Value = 0
+                    Exit Sub
+                End If
+
+                NBsize = maxbright
+                DiamStep = MaxDim / (NBsize)
+                ReDim Sizes(NBsize)
+                For i = 0 To NBsize - 1
+                    Sizes(i) = MaxDim - i * DiamStep
+                Next
+            End If
+
+            If NBsize > 0 Then DiamStep = (maxbright - minbright) / (NBsize + 1)
+            If bm Is Nothing Then Exit Sub
+
+            SetProgressbarMax(form)
+            If form = 0 Then Lines = bm.Width : Cells = bm.Height Else Lines = bm.Height : Cells = bm.Width
+
+            For j = 0 To Lines - 1
+                CAMView.ProgressBar.Value += 1
+                NewContour = True
+                Backwards = Alternating And j Mod 2 = 1
+                For k = 0 To Cells - 1
+                    c = k
+                    If Backwards Then c = Cells - 1 - k
+                    If form = 0 Then
+                        diameter = GetDiameterFromColor(bm.GetPixel(j, c), minbright, maxbright, Sizes, NBsize, DiamStep, NullSize)
+                        aStart = New PointF((j + 0.5) * Raster + BorderLeft, c * Rastery + BorderTop)
+                        aEnd = New PointF((j + 0.5) * Raster + BorderLeft, (c + 1) * Rastery + BorderTop)
+                    Else
+                        diameter = GetDiameterFromColor(bm.GetPixel(c, j), minbright, maxbright, Sizes, NBsize, DiamStep, NullSize)
+                        aStart = New PointF(c * Raster + BorderLeft, (j + 0.5) * Rastery + BorderTop)
+                        aEnd = New PointF((c + 1) * Raster + BorderLeft, (j + 0.5) * Rastery + BorderTop)
+                    End If
+                    If Backwards Then tmp = aStart : aStart = aEnd : aEnd = tmp
+
+                    'Ignore cell if inside cutout
+                    If diameter > Math.Abs(NullSize) Then If CheckPosInCutout((aStart.X + aEnd.X) / 2, (aStart.Y + aEnd.Y) / 2, -1) Then diameter = -1
+
+                    If diameter > Math.Abs(NullSize) Then
+                        If NewContour Then 'add new contour
+                            contournb = LaserContours.addContour(myColor, myColor)
+                            LaserContours.Contours(contournb).addLine(aStart, aEnd, True, 0, 0, 0)
+                            NewContour = False
+                        Else
+                            LaserContours.Contours(contournb).modLineEndpoint(aEnd)
+                        End If
+                    Else
+                        NewContour = True
+                    End If
+                Next
+            Next
+
+            If Not bm Is Nothing Then bm.Dispose()
+            LaserContours.UpdatePathes()
+            ZoomBest()
+
+        Catch ex As Exception
+            ErrorReporting()
+        End Try
+
+        CAMView.lblStatus.Text = ""
+        CAMView.ProgressBar.Value = 0
+        ShowElementsCount()
+
+    End Sub
+
     ''' <summary>
     ''' Borders are ByRef, so the adjusted values go back to the conversion methods. They add them
     ''' to every path coordinate, which keeps the paths aligned with the picture.
@@ -1347,7 +1486,7 @@ Errorhandler:
         ' One bitmap pixel stands for one raster cell, and the bicubic draw averages each cell of
         ' PBPicture into that pixel. On an axis without alignment the size is rounded to whole
         ' pixels.
-        bm = New Bitmap((PBPicture.Width - Borderleft - BorderRight) / Raster, (PBPicture.Height - BorderTop - BorderBottom) / Rastery)
+        bm = New Bitmap(CInt((PBPicture.Width - Borderleft - BorderRight) / Raster), CInt((PBPicture.Height - BorderTop - BorderBottom) / Rastery))
         g = Graphics.FromImage(bm)
         g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
         g.DrawImage(PBPicture, New Rectangle(0, 0, bm.Width, bm.Height), New Rectangle(Borderleft, BorderTop, PBPicture.Width - Borderleft - BorderRight, PBPicture.Height - BorderTop - BorderBottom), GraphicsUnit.Pixel)

@@ -809,10 +809,6 @@ L0:
             Dim pts() As PointF = aPath.PathPoints
             Dim BezierPointArray() As PointF
             For i As Integer = 0 To acurve.Curvepoints.Length - 2
-                ' Each segment is also added as its own Bezier contour in AllContours, separate
-                ' from ResContour.
-                AllContours.addContour(Color.Black, Nothing) 'starts a new contour
-                AllContours.Contours(AllContours.ContoursCount - 1).addBezier(pts(i * 3), pts(i * 3 + 3), pts(i * 3 + 1), pts(i * 3 + 2), False, 0, 0)
                 ReDim BezierPointArray(3)
                 For j As Integer = 0 To 3
                     BezierPointArray(j) = pts(i * 3 + j)
@@ -835,11 +831,9 @@ L0:
 
         If abezierspline.Type = ElementType.Bezierspline Then
             pts = abezierspline.Curvepoints
-            For i As Integer = 0 To abezierspline.Curvepoints.Length - 2
-                AllContours.addContour(Color.Black, Nothing) 'starts a new contour
+            For i As Integer = 0 To (abezierspline.Curvepoints.Length - 1) \ 3 - 1
                 ' Segment i takes Curvepoints 3i to 3i+3, which assumes a chained Bezier layout of
                 ' 1+3k points.
-                AllContours.Contours(AllContours.ContoursCount - 1).addBezier(pts(i * 3), pts(i * 3 + 3), pts(i * 3 + 1), pts(i * 3 + 2), False, 0, 0)
                 ReDim BezierPointArray(3)
                 For j As Integer = 0 To 3
                     BezierPointArray(j) = pts(i * 3 + j)

@@ -166,7 +166,7 @@ Partial Class ImportSettings_Messer
         Me.Controls.Add(Me.GBMultitorch)
         Me.Controls.Add(Me.cmdOk)
         Me.Controls.Add(Me.cmdCancel)
-        Me.Name = "ImportSettings_Essi"
+        Me.Name = "ImportSettings_Messer"
         Me.Size = New System.Drawing.Size(265, 350)
         Me.GBMultitorch.ResumeLayout(False)
         Me.GBMultitorch.PerformLayout()

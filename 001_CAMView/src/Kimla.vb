@@ -53,7 +53,7 @@ Module Kimla
             PunchContours.Clear()
             LaserContours.Clear()
             GravContours.Clear()
-            GravContours.Clear()
+            CNFileContours.Clear()
 
             PartCount = 0
             PartNum = 0
@@ -76,7 +76,7 @@ Module Kimla
             DecSeparator = Mid(0.5, 2, 1)
             mySLine = Trim(inp.ReadLine)
             Dim zei As Integer = 0
-            While Not inp.EndOfStream
+            While mySLine <> "" OrElse Not inp.EndOfStream
                 mySLine = UCase(mySLine)
                 ' Text after "*" or "(" is a comment and is removed before parsing.
                 If InStr(mySLine, mySLineS) > 0 Then mySLine = Left(mySLine, InStr(mySLine, mySLineS) - 1)

@@ -273,6 +273,7 @@ ErrorHandler:
 
         ' With no postprocessor added the upper bound is -1 and no file is written.
         For i = 0 To nbPostprocessorConfigurations
+            Exporter_Class = Nothing
 
             ' Like without wildcards compares the whole name, so a block must be named exactly as
             ' listed.

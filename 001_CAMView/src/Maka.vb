@@ -9,6 +9,7 @@ Public Class Maka
     ''' </summary>
     Private DecSeparator As Char
     Private myZ_Axis_Direction As Integer = 1
+    Private RunBlind As Boolean
 
     Property Z_Axis() As Object
         Get
@@ -19,14 +20,15 @@ Public Class Maka
         End Set
     End Property
 
-    Public Sub Batch(ByVal Values() As String)
+    Public Sub Batch(ByVal Values() As String, Optional ByVal BlindMode As Boolean = False)
+        RunBlind = BlindMode
         ' Batch layout: index 1 is the tool, 2 the spindle speed, 10 the cutter angle and 12 the
         ' rapid height. Shorter arrays keep the current values, and index 0 is ignored.
         If UBound(Values) >= 1 Then txtTool.Text = Values(1)
         If UBound(Values) >= 2 Then txtSpindle.Text = Values(2)
         If UBound(Values) >= 12 Then txtZRapidHeight.Text = Values(12)
         If UBound(Values) >= 10 Then TextToolAng.Text = Values(10)
-        ' Batch still goes through the license check and the save dialog.
+        ' Batch still goes through the license check; BlindMode skips the save dialog.
         cmdOk_Click(Nothing, Nothing)
     End Sub
 
@@ -56,7 +58,13 @@ Public Class Maka
             SaveMaka.InitialDirectory = IO.Path.GetDirectoryName(OriFilename)
             SaveMaka.FileName = IO.Path.GetFileNameWithoutExtension(OriFilename)
         End If
-        Dim result As System.Windows.Forms.DialogResult = SaveMaka.ShowDialog()
+        Dim result As System.Windows.Forms.DialogResult
+        If RunBlind And SaveMaka.InitialDirectory <> "" And SaveMaka.FileName <> "" Then
+            result = DialogResult.OK
+            SaveMaka.FileName = IO.Path.Combine(SaveMaka.InitialDirectory, SaveMaka.FileName & ".din")
+        Else
+            result = SaveMaka.ShowDialog()
+        End If
         If result = DialogResult.OK Or result = DialogResult.Yes Then
             CreateDin(SaveMaka.FileName)
             ' OriFilename is updated only after a confirmed save.
@@ -132,10 +140,11 @@ Public Class Maka
                 If ConElement = 0 Then
                     output.Write("G1 Z")
                     WritePosition(CSng(GetZPosition(ContoursToDo.Contours(c).Elements(ConElement).Startdepth)), output)
+                    output.WriteLine()
                 End If
                 Select Case ContoursToDo.Contours(c).Elements(ConElement).Type
-                    Case ElementType.ArcCC, ElementType.ArcCW
-                        ' The arc direction comes from the sign of Arcang, not from ArcCC/ArcCW. A
+                    Case ElementType.Arc
+                        ' The arc direction comes from the sign of Arcang. A
                         ' negative angle gives G3, and zero or positive gives G2.
                         If ContoursToDo.Contours(c).Elements(ConElement).Arcang < 0 Then
                             output.Write("G3 X")

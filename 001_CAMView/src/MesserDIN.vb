@@ -9,9 +9,31 @@ Module MesserDIN 'Import CNC Messer
 
     Dim Thickness As Single 
     Dim MinTorchDist As Integer
-    Dim MyImportType As String
+    Dim MyImportType As String = "1" ' ImportSettings_Messer writes key Messer_DIN1
     Dim MaxCCThickness As Single
     Dim SupressCoordinate As Boolean
+
+    Public Sub ReadMesserDinFile(ByVal Filename As String)
+        Try
+            If Licence.Licences(96) = False Then
+                MsgBox("Diese Funktion ist Lizenzgeschützt. Bitte wenden Sie sich an den Hersteller!", MsgBoxStyle.Information, "Lizenzschutzverletzung")
+                Exit Sub
+            End If
+            Call InitDecSep()
+            ' Absolute unless the saved setting or the file's own G91 says otherwise.
+            CoordsAbsolute = True
+            LoadSetting()
+            If IO.File.Exists(Filename) Then
+                GetContoursFromFile(Filename)
+                Call FindContourCutContorus()
+                Vars.OriFilename = Filename
+                Call RefreshDrawings(Nothing, True, True)
+            End If
+        Catch ex As Exception
+            Call ErrorReporting()
+        End Try
+        Call ZoomBest()
+    End Sub
 
     Private Sub GetContoursFromFile(ByVal Filename As String) 'CNC-Messer
         Try
@@ -88,7 +110,7 @@ Module MesserDIN 'Import CNC Messer
 
             ' The first line is read ahead; each pass reads the next one at the end of the loop.
             CurrentLine = Trim(FilesReader.ReadLine)
-            While Not FilesReader.EndOfStream
+            While CurrentLine <> "" OrElse Not FilesReader.EndOfStream
 
                 ' Tabs, mehrere Leerzeichen und Zeilenende enlfernen
                 ActLine = CurrentLine
@@ -492,18 +514,15 @@ Module MesserDIN 'Import CNC Messer
             Select Case actCmd
 
                 Case "X"
-                    actPos.X = getSVal(Mid(Vars(i), 2), 0)
+                    actPos.X = If(CoordsAbsolute, 0, LastPos.X) + getSVal(Mid(Vars(i), 2), 0)
                 Case "Y"
                     ' Y is stored negated. J and the torch offsets in GetHeadDistance follow the
-                    ' same sign.
-                    actPos.Y = -getSVal(Mid(Vars(i), 2), 0)
+                    ' same sign. Relative values (G91 or the registry setting) add to LastPos.
+                    actPos.Y = If(CoordsAbsolute, 0, LastPos.Y) - getSVal(Mid(Vars(i), 2), 0)
 
             End Select
 
         Next
-
-        ' Applies only after G91, or when the registry setting selects relative coordinates.
-        If Not CoordsAbsolute Then actPos.X = actPos.X + LastPos.X : actPos.Y = actPos.Y - LastPos.Y
 
         If Add Then
             CNFileContours.Contours(ActCtr).addLine(LastPos, actPos)
@@ -527,15 +546,13 @@ Module MesserDIN 'Import CNC Messer
             Select Case actCmd
 
                 Case "X"
-                    actPos.X = getSVal(Mid(Vars(i), 2), 0)
+                    actPos.X = If(CoordsAbsolute, 0, LastPos.X) + getSVal(Mid(Vars(i), 2), 0)
                 Case "Y"
-                    actPos.Y = -getSVal(Mid(Vars(i), 2), 0)
+                    actPos.Y = If(CoordsAbsolute, 0, LastPos.Y) - getSVal(Mid(Vars(i), 2), 0)
 
             End Select
 
         Next
-
-        If Not CoordsAbsolute Then actPos.X = actPos.X + LastPos.X : actPos.Y = actPos.Y - LastPos.Y
 
         Dim AradNeu As Single
         Dim iPos As Single = LastPos.X
@@ -570,10 +587,10 @@ Module MesserDIN 'Import CNC Messer
 
             If Add Then
                 Dim lastAct As PointF = New PointF(actPos.X, actPos.Y)
-                ' The X of the intermediate point is mirrored through the centre: centre X 10 and
-                ' end X 15 give 5.
+                ' The intermediate point is mirrored through the centre: centre X 10 and end X 15
+                ' give 5.
                 lastAct.X = actPos.X - 2 * (actPos.X - iPos)
-                lastAct.Y = actPos.Y + 2 * (actPos.Y - jPos)
+                lastAct.Y = actPos.Y - 2 * (actPos.Y - jPos)
                 CNFileContours.Contours(ActCtr).AddArc3PtNC(LastPos, lastAct, New PointF(iPos, jPos), AradNeu)
                 LastPos = lastAct
             End If

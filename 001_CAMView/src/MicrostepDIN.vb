@@ -11,6 +11,26 @@ Module MicrostepDIN
     Dim CoordsAbsolute As Boolean ' G90/G91 Absolute or Increment
     Dim KerfSwitched As Boolean
 
+    Public Sub ReadMicrostepDinFile(ByVal Filename As String)
+        Try
+            If Licence.Licences(82) = False Then
+                MsgBox("Diese Funktion ist Lizenzgeschützt. Bitte wenden Sie sich an den Hersteller!", MsgBoxStyle.Information, "Lizenzschutzverletzung")
+                Exit Sub
+            End If
+            Call InitDecSep()
+            ' Each file starts absolute until its own G91.
+            CoordsAbsolute = True
+            If IO.File.Exists(Filename) Then
+                GetContoursFromFile(Filename)
+                Vars.OriFilename = Filename
+                Call RefreshDrawings(Nothing, True, True)
+            End If
+        Catch ex As Exception
+            Call ErrorReporting()
+        End Try
+        Call ZoomBest()
+    End Sub
+
     Sub GetContoursFromFile(ByVal Filename As String)
         Dim Valid As Boolean
 
@@ -106,7 +126,7 @@ Module MicrostepDIN
 
             ContourStarted = False
             TmpStr = Trim(SFile.ReadLine)
-            While SFile.EndOfStream = False
+            While TmpStr <> "" OrElse SFile.EndOfStream = False
 
                 ' Kleinschreibung bereinigen
                 Subs = TmpStr
@@ -474,11 +494,11 @@ Module MicrostepDIN
         For z = 0 To UBound(Vars)
             code = Left(Vars(z), 1)
             If code = "X" Then
-                actPos.X = getSVal(Mid(Vars(z), 2), 0)
+                actPos.X = If(CoordsAbsolute, 0, LastPos.X) + getSVal(Mid(Vars(z), 2), 0)
             ElseIf code = "Y" Then
                 ' Y is stored negated. J in ArcElement gets the same sign so centres and points
-                ' stay in one frame.
-                actPos.Y = -getSVal(Mid(Vars(z), 2), 0)
+                ' stay in one frame. After G91 the values are added to the last point.
+                actPos.Y = If(CoordsAbsolute, 0, LastPos.Y) - getSVal(Mid(Vars(z), 2), 0)
             End If
         Next
         ' Moves without an open contour are not drawn but still move LastPos.
@@ -498,9 +518,9 @@ Module MicrostepDIN
         For z = 0 To UBound(Vars)
             code = Left(Vars(z), 1)
             If code = "X" Then
-                actPos.X = getSVal(Mid(Vars(z), 2), 0)
+                actPos.X = If(CoordsAbsolute, 0, LastPos.X) + getSVal(Mid(Vars(z), 2), 0)
             ElseIf code = "Y" Then
-                actPos.Y = -getSVal(Mid(Vars(z), 2), 0)
+                actPos.Y = If(CoordsAbsolute, 0, LastPos.Y) - getSVal(Mid(Vars(z), 2), 0)
             End If
         Next
         MittelPunktX = actPos.X
@@ -508,9 +528,9 @@ Module MicrostepDIN
         For z = 0 To UBound(Vars)
             code = Left(Vars(z), 1)
             If code = "I" Then
-                MittelPunktX = getSVal(Mid(Vars(z), 2), 0)
+                MittelPunktX = If(CoordsAbsolute, 0, LastPos.X) + getSVal(Mid(Vars(z), 2), 0)
             ElseIf code = "J" Then
-                MittelPunktY = -getSVal(Mid(Vars(z), 2), 0)
+                MittelPunktY = If(CoordsAbsolute, 0, LastPos.Y) - getSVal(Mid(Vars(z), 2), 0)
             End If
         Next
         ' The radius runs from end point to centre: end (10,0) and centre (0,0) give 10. For G03

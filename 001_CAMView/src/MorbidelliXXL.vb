@@ -46,7 +46,7 @@ Module MorbidelliXXL
             ' character is the decimal separator.
             DecSeparator = Mid(0.5, 2, 1)
             strline = Trim(objReader.ReadLine)
-            Do While Not objReader.EndOfStream
+            Do While strline <> "" OrElse Not objReader.EndOfStream
                 strline = UCase(strline)
                 ' Everything from the first ";" or "(" onward is a remark and is dropped.
                 If InStr(strline, SemikolonSel) > 0 Then strline = Left(strline, InStr(strline, SemikolonSel) - 1)

@@ -30,7 +30,7 @@ Module Multicam
             PunchContours.Clear()
             LaserContours.Clear()
             GravContours.Clear()
-            GravContours.Clear()
+            CNFileContours.Clear()
             ' Shrinks to a single slot only when the array already exists.
             If Not IniFileContours Is Nothing Then ReDim IniFileContours(0)
 
@@ -47,7 +47,7 @@ Module Multicam
             ' ********  Separator Detection ********
 
             Dim Textstr = Trim(sr.ReadLine)
-            While Not sr.EndOfStream
+            While Textstr <> "" OrElse Not sr.EndOfStream
                 ' Upper case lets the Case labels and the X/Y/Z/T/I/J/R letters match lower-case
                 ' input.
                 Textstr = UCase(Textstr)

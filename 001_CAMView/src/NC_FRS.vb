@@ -17,6 +17,7 @@ Public Class NC_FRS
     Private OutfilePartNr As Integer = 0 'Auto incremented at first split
     Private DepthFaktor As Single
     Private actContNr As Integer
+    Private RunBlind As Boolean
 
     Private myZ_Axis_Direction As Integer = 1
     Public Property Z_Axis()
@@ -32,9 +33,10 @@ Public Class NC_FRS
     ''' <summary>
     ''' Values are taken by fixed position (7, 8, 9, 10, 23, 24, 25). A field is set only when the
     ''' array reaches that index; otherwise the loaded setting stays. The export then starts at
-    ''' once, including the save dialog.
+    ''' once, with the save dialog unless BlindMode is set.
     ''' </summary>
-    Public Sub Batch(ByVal Values As String())
+    Public Sub Batch(ByVal Values As String(), Optional ByVal BlindMode As Boolean = False)
+        RunBlind = BlindMode
         If UBound(Values) >= 7 Then txtVorschubZp.Text = Values(7)
         If UBound(Values) >= 8 Then txtVorschubZ.Text = Values(8)
         If UBound(Values) >= 23 Then txtZustellungZ.Text = Values(23)
@@ -135,7 +137,12 @@ ErrorHandler:
             SaveNC_FRS.FileName = Path.GetFileNameWithoutExtension(OriFilename)
         End If
 
-        answer = SaveNC_FRS.ShowDialog()
+        If RunBlind And SaveNC_FRS.InitialDirectory <> "" And SaveNC_FRS.FileName <> "" Then
+            answer = DialogResult.OK
+            SaveNC_FRS.FileName = Path.Combine(SaveNC_FRS.InitialDirectory, SaveNC_FRS.FileName & ".frg")
+        Else
+            answer = SaveNC_FRS.ShowDialog()
+        End If
         ' Both OK and Yes count as confirming the file name.
         If answer = System.Windows.Forms.DialogResult.OK Or answer = Windows.Forms.DialogResult.Yes Then
             ' The first split limit is read here even when splitting is off. WriteTheContours only
@@ -231,7 +238,7 @@ ErrorHandler:
         '--------------------------------------------------
         If LaserContours.ContoursCount > 0 Then
             Dim str, insert As String
-            insert = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2")
+            insert = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2"))
             ' A comma is first turned into a dot and then every dot into the culture separator, so
             ' both "0,2" and "0.2" parse.
             str = Replace(insert, ",", DecSeparator)
@@ -260,7 +267,7 @@ ErrorHandler:
         If PunchContours.ContoursCount > 0 Then
 
             Dim str, insert As String
-            insert = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2")
+            insert = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2"))
             str = Replace(insert, ",", DecSeparator)
             str = Replace(str, ".", RealDecSeparator)
             If IsNumeric(str) Then
@@ -451,7 +458,7 @@ ErrorHandler:
                             Output.Write(" T 1 Fräser")
                             Output.WriteLine()
 
-                        Case ElementType.Curve
+                        Case ElementType.Bezier
                             ' A fresh one-contour helper set receives the arcs approximating the
                             ' Bezier, at a tolerance of 0.1. It is written by a nested call with
                             ' default arguments, so no start offset, no fixed depth and no
@@ -466,7 +473,7 @@ ErrorHandler:
                                         Contours.Contours(i).Elements(j).LineWidth, 0.1)
                             WriteTheContours(HelperContours, Output)
 
-                        Case ElementType.Spline
+                        Case ElementType.Curve
                             ' A spline is handled the same way as a Bezier, at a tolerance of 0.2.
                             HelperContours = New theContours(Color.Black, ContoursType.tmpContour, False)
                             HelperContours.Clear()

@@ -101,7 +101,7 @@ Public Class PPC_Base_Model
             Return myTypeX_Coord
         End Get
         Set(ByVal value As Object)
-            myTypeX_Coord = CType(value, CAMView.Vars.CoordinatesType)
+            myTypeX_Coord = CType(value, Vars.CoordinatesType)
         End Set
     End Property
     Public Property TypeY_Coord() As Object
@@ -109,7 +109,7 @@ Public Class PPC_Base_Model
             Return myTypeY_Coord
         End Get
         Set(ByVal value As Object)
-            myTypeY_Coord = CType(value, CAMView.Vars.CoordinatesType)
+            myTypeY_Coord = CType(value, Vars.CoordinatesType)
         End Set
     End Property
     Public Property TypeZ_Coord() As Object
@@ -117,7 +117,7 @@ Public Class PPC_Base_Model
             Return myTypeZ_Coord
         End Get
         Set(ByVal value As Object)
-            myTypeZ_Coord = CType(value, CAMView.Vars.CoordinatesType)
+            myTypeZ_Coord = CType(value, Vars.CoordinatesType)
         End Set
     End Property
     Public Property TypeXC_Coord() As Object
@@ -125,7 +125,7 @@ Public Class PPC_Base_Model
             Return myTypeXC_Coord
         End Get
         Set(ByVal value As Object)
-            myTypeXC_Coord = CType(value, CAMView.Vars.CoordinatesType)
+            myTypeXC_Coord = CType(value, Vars.CoordinatesType)
         End Set
     End Property
     Public Property TypeYC_Coord() As Object
@@ -133,7 +133,7 @@ Public Class PPC_Base_Model
             Return myTypeYC_Coord
         End Get
         Set(ByVal value As Object)
-            myTypeYC_Coord = CType(value, CAMView.Vars.CoordinatesType)
+            myTypeYC_Coord = CType(value, Vars.CoordinatesType)
         End Set
     End Property
     Public Property LastX_Coord() As Object
@@ -182,7 +182,7 @@ Public Class PPC_Base_Model
             Return myLicence
         End Get
         Set(ByVal value As Object)
-            myLicence = CType(value, CAMView.Licence.LicenceType)
+            myLicence = CType(value, Licence.LicenceType)
         End Set
     End Property
     Public Property aFiletype() As Object
@@ -199,7 +199,7 @@ Public Class PPC_Base_Model
         End Get
         Set(ByVal value As Object)
             ' Assigning a new contour set invalidates the cached punch result.
-            myContours = CType(value, CAMView.theContours)
+            myContours = CType(value, theContours)
             myContourNumber_checked_last = -1
             myElementNumber_checked_last = -1
         End Set

@@ -78,43 +78,43 @@ ErrorHandler:
         Get
             Dim Value
             Select Case item
-                Case DlgItems.Tool_Number
+                Case DlgItems.Toolnumber
                     Value = txtToolnumber.Text
-                Case DlgItems.Spindle_Speed
+                Case DlgItems.RotSpeed
                     Value = txtRotSpeed.Text
-                Case DlgItems.Board_Origin_X
+                Case DlgItems.Origin_X
                     Value = txtOrigin_X.Text
-                Case DlgItems.Board_Origin_Y
+                Case DlgItems.Origin_Y
                     Value = txtOrigin_Y.Text
-                Case DlgItems.Succerplate_Thickness
+                Case DlgItems.Thick_Succerplate
                     Value = txtThick_Succerplate.Text
-                Case DlgItems.Mountingplate_Thickness
+                Case DlgItems.Thick_Mountingplate
                     Value = txtThick_Mountingplate.Text
-                Case DlgItems.Cutting_Feedrate
+                Case DlgItems.Feed_XY
                     Value = txtFeed_XY.Text
-                Case DlgItems.Board_Width
+                Case DlgItems.Plate_X
                     Value = txtPlate_X.Text
-                Case DlgItems.Board_Height
+                Case DlgItems.Plate_Y
                     Value = txtPlate_Y.Text
-                Case DlgItems.Board_Thickness
+                Case DlgItems.Plate_Z
                     Value = txtPlate_Z.Text
-                Case DlgItems.Drill_Speed
+                Case DlgItems.Tool_Angle
                     Value = txtTool_Angle.Text
-                Case DlgItems.Retract_Distance
+                Case DlgItems.Retract
                     Value = txtRetract.Text
-                Case DlgItems.Rapidmovement_Height
+                Case DlgItems.Rapidmoveheight
                     Value = txtRapidmoveheight.Text
-                Case DlgItems.Cmd_Start_Rapid
+                Case DlgItems.Start_Rapid
                     Value = txtStart_Rapid.Text
-                Case DlgItems.Cmd_End_Rapid
+                Case DlgItems.End_Rapid
                     Value = txtEnd_Rapid.Text
-                Case DlgItems.Cmd_Start_Cut
+                Case DlgItems.Start_Cut
                     Value = txtStart_Cut.Text
-                Case DlgItems.Cmd_End_Cut
+                Case DlgItems.End_Cut
                     Value = txtEnd_Cut.Text
-                Case DlgItems.Radio_WriteZVal
+                Case DlgItems.Write_ZVal
                     Value = Radio_YesWrite_ZVal.Checked
-                Case DlgItems.Scaling_Factor
+                Case DlgItems.Scaling
                     Value = TxtScaling.Text
                 Case DlgItems.Leadinlength
                     Value = txtLeadinlength.Text
@@ -128,15 +128,15 @@ ErrorHandler:
                     Value = txtFeed_Z.Text
                 Case DlgItems.Millstepdepth
                     Value = txtMillstepdepth.Text
-                Case DlgItems.Z_Axis_Direction
+                Case DlgItems.Direction_Z
                     Value = myZ_Axis_Direction
                 Case DlgItems.File_Split
                     Value = chkFile_Split.Checked
                 Case DlgItems.CoolLine
                     Value = chkCoolLine.Checked
-                Case DlgItems.Program_Number
+                Case DlgItems.ProgramNumber
                     Value = txtProgramNumber.Text
-                Case DlgItems.Techno_Table
+                Case DlgItems.TechnoTable
                     Value = txtTechnoTable.Text
                 ' Items without a control on this panel return an empty string.
                 Case Else

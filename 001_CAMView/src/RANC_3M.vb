@@ -9,6 +9,7 @@ Public Class RANC_3M
     Private OutfilePartNr As Integer = 0
     Private DepthFaktor As Single
     Private myZ_Axis_Direction As Integer = 1
+    Private RunBlind As Boolean
     Public Property Z_Axis()
         Get
             Return myZ_Axis_Direction
@@ -20,9 +21,11 @@ Public Class RANC_3M
 
     ''' <summary>
     ''' Index 0 is not read, and indexes 8 and 11–23 are skipped. Fields for missing trailing
-    ''' entries keep their loaded values. The export then starts at once, including the save dialog.
+    ''' entries keep their loaded values. The export then starts at once, with the save dialog
+    ''' unless BlindMode is set.
     ''' </summary>
-    Public Sub Batch(ByVal Values As String())
+    Public Sub Batch(ByVal Values As String(), Optional ByVal BlindMode As Boolean = False)
+        RunBlind = BlindMode
         If UBound(Values) >= 1 Then txtTool.Text = Values(1)
         If UBound(Values) >= 2 Then txtSpindle.Text = Values(2)
 
@@ -113,7 +116,14 @@ EH01:
         End If
         ' Only OK or Yes exports. Cancelling the dialog still saves the settings and closes the
         ' panel.
-        Select Case SaveRANC3M.ShowDialog()
+        Dim result As DialogResult
+        If RunBlind And SaveRANC3M.InitialDirectory <> "" And SaveRANC3M.FileName <> "" Then
+            result = DialogResult.OK
+            SaveRANC3M.FileName = IO.Path.Combine(SaveRANC3M.InitialDirectory, SaveRANC3M.FileName & ".nc")
+        Else
+            result = SaveRANC3M.ShowDialog()
+        End If
+        Select Case result
             Case DialogResult.OK, DialogResult.Yes
                 ' The first split limit is the txtSplit value itself. Later limits are moved in
                 ' WriteTheContours.
@@ -199,7 +209,7 @@ EH01:
 
 
         If LaserContours.ContoursCount > 0 Then
-            LaserDepthStr = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2")
+            LaserDepthStr = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2"))
             ' Both separators are first unified to "." and then mapped to the culture separator,
             ' so "0,2" and "0.2" both parse. On a German system the result is "0,2".
             LaserDepthStr = Replace(Replace(LaserDepthStr, ",", CStr(DecSeparator)), ".", CStr(RealDecSeparator))
@@ -224,7 +234,7 @@ EH01:
         End If
 
         If PunchContours.ContoursCount > 0 Then
-            PunchDepthStr = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2")
+            PunchDepthStr = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2"))
             PunchDepthStr = Replace(Replace(PunchDepthStr, ",", CStr(DecSeparator)), ".", CStr(RealDecSeparator))
             If IsNumeric(PunchDepthStr) Then
                 ' The punch depth reuses the same field as the laser depth, so the laser value is
@@ -332,7 +342,7 @@ EH01:
 
             For dc As Integer = 0 To Contours.Contours(cc).ElementCount - 1
                 Select Case Contours.Contours(cc).Elements(dc).Type
-                    Case ElementType.Leadin
+                    Case ElementType.Circle
 
                         If Contours.Contours(cc).Elements(dc).Arcang < 0 Then
                             Output.Write("G3 X")
@@ -393,7 +403,7 @@ EH01:
                         End If
                         Output.WriteLine()
 
-                    Case ElementType.Curve
+                    Case ElementType.Bezier
                         Dim tmpcontours As New theContours(Color.Black, ContoursType.tmpContour, False)
 
                         tmpcontours.Clear()
@@ -405,15 +415,13 @@ EH01:
                         ' LaserDepth.
                         WriteTheContours(tmpcontours, Output, 0, -1, False)
 
-                    Case ElementType.CurvedText
+                    Case ElementType.Curve
                         Dim tmpcontours As New theContours(Color.Black, ContoursType.tmpContour, False)
 
                         tmpcontours.Clear()
                         tmpcontours.addContour(Nothing, Nothing)
                         ConvertCurveToArcs(Contours.Contours(cc).Elements(dc), tmpcontours.Contours(0), 0.2F)
                         WriteTheContours(tmpcontours, Output, 0, -1, False)
-
-                    Case ElementType.StartContour
 
                     Case ElementType.Point
 

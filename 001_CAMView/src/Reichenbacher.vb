@@ -18,6 +18,7 @@ Public Class Reichenbacher
     Private OutfilePartNr As Integer = 0
     Private DepthFaktor As Single
     Private myZ_Axis_Direction As Integer = 1
+    Private RunBlind As Boolean
 
     ' Defines the Z-Axis direction
     Property Z_Axis()
@@ -32,9 +33,10 @@ Public Class Reichenbacher
     ''' <summary>
     ''' Values(0), Values(8) and Values(11) to Values(23) are not read. Plate X and Y come from the
     ''' bounding box instead. After the fields are filled, the export runs as if OK had been
-    ''' pressed.
+    ''' pressed; BlindMode skips the save dialog and the depth questions.
     ''' </summary>
-    Sub Batch(ByVal Values As String())
+    Sub Batch(ByVal Values As String(), Optional ByVal BlindMode As Boolean = False)
+        RunBlind = BlindMode
         If UBound(Values) >= 1 Then txtTool.Text = Values(1)
         If UBound(Values) >= 2 Then txtSpindle.Text = Values(2)
         If UBound(Values) >= 3 Then txtOriginX.Text = Values(3)
@@ -117,7 +119,14 @@ ErrorHandler:
             SaveReichenbacher.InitialDirectory = Path.GetDirectoryName(OriFilename)
             SaveReichenbacher.FileName = Path.GetFileNameWithoutExtension(OriFilename)
         End If
-        Select Case SaveReichenbacher.ShowDialog
+        Dim result As DialogResult
+        If RunBlind And SaveReichenbacher.InitialDirectory <> "" And SaveReichenbacher.FileName <> "" Then
+            result = DialogResult.OK
+            SaveReichenbacher.FileName = Path.Combine(SaveReichenbacher.InitialDirectory, SaveReichenbacher.FileName & ".mpf")
+        Else
+            result = SaveReichenbacher.ShowDialog
+        End If
+        Select Case result
             Case DialogResult.OK, DialogResult.Yes
                 ' This is the element count at which the first file ends. It is only used when
                 ' chkSplit is checked.
@@ -206,7 +215,7 @@ ErrorHandler:
         End While
 
         If LaserContours.ContoursCount > 0 Then
-            LaserDepth = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2")
+            LaserDepth = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2"))
             ' The input is brought to the culture separator in two steps, "," to "." and then "."
             ' to the culture separator, so either separator parses. On a comma culture, "0.2"
             ' becomes "0,2".
@@ -229,7 +238,7 @@ ErrorHandler:
         End If
 
         If PunchContours.ContoursCount > 0 Then
-            RetPunchDepth = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2")
+            RetPunchDepth = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2"))
             RetPunchDepth = Replace(Replace(RetPunchDepth, ","c, DecSeparator), "."c, RealDecSeparator)
             If IsNumeric(RetPunchDepth) Then
                 ' The punch depth reuses the same field as the laser depth, and it is only set
@@ -407,7 +416,7 @@ ErrorHandler:
                         End If
                         Output.WriteLine()
 
-                    Case ElementType.Ellipse
+                    Case ElementType.Bezier
                         ' Ellipses are turned into arcs with tolerance 0.1 in a temporary contour
                         ' list and written without approach or retract. Curves below use tolerance
                         ' 0.2.
@@ -431,8 +440,6 @@ ErrorHandler:
                                            tmpContours.Contours(0), _
                                            0.2)
                         WriteTheContours(tmpContours, Output, 0, -1, False)
-
-                    Case ElementType.None
 
                     Case ElementType.Line
                         Output.Write("G1 X")

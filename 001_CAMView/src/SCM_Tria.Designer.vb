@@ -296,7 +296,7 @@ Partial Class SCM_Tria
         Me.Controls.Add(Me.cmdOk)
         Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.Label1)
-        Me.Name = "Morbidelli"
+        Me.Name = "SCM_Tria"
         Me.Size = New System.Drawing.Size(250, 350)
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -10,6 +10,11 @@ Public Class SCM_Tria
     Private OutfilePartNr As Integer = 0
     Private DepthFaktor As Single
     Private myZ_Axis_Direction As Integer = 1
+    Private RunBlind As Boolean
+    ''' <summary>
+    ''' SCM Tria and Morbidelli both run Xilog; each menu keeps its own licence (103 and 102).
+    ''' </summary>
+    Protected LicenceNr As Integer = 103
 
     ''' <summary>
     ''' This holds +1 or -1. GetZ multiplies every Z by it, so any other value would scale the
@@ -28,9 +33,10 @@ Public Class SCM_Tria
     ''' <summary>
     ''' Values are read by fixed position: 1 tool, 2 spindle, 9 thickness, 10 angle, 20/21 offsets,
     ''' 24 split flag, 25 split count. A shorter array leaves the remaining fields as they are. The
-    ''' save dialog is still shown.
+    ''' save dialog is shown unless BlindMode is set.
     ''' </summary>
-    Public Sub Batch(ByVal Values() As String)
+    Public Sub Batch(ByVal Values() As String, Optional ByVal BlindMode As Boolean = False)
+        RunBlind = BlindMode
         If UBound(Values) >= 1 Then txtTool.Text = Values(1)
         If UBound(Values) >= 2 Then txtSpindle.Text = Values(2)
         If UBound(Values) >= 9 Then txtPlatteZ.Text = Values(9)
@@ -99,7 +105,7 @@ ERR_Printing:
 
         ' Errors are reported and skipped, so SaveSettings and Dispose still run after a failure.
         On Error GoTo ERR_Printing
-        If Licence.Licences(103) = False Then
+        If Licence.Licences(LicenceNr) = False Then
             MsgBox("Keine Lizenz!")
 
             Me.Dispose()
@@ -119,7 +125,12 @@ ERR_Printing:
             SaveMorbidelli.InitialDirectory = System.IO.Path.GetDirectoryName(OriFilename)
             SaveMorbidelli.FileName = System.IO.Path.GetFileNameWithoutExtension(OriFilename)
         End If
-        retbutt = SaveMorbidelli.ShowDialog
+        If RunBlind And SaveMorbidelli.InitialDirectory <> "" And SaveMorbidelli.FileName <> "" Then
+            retbutt = Windows.Forms.DialogResult.OK
+            SaveMorbidelli.FileName = System.IO.Path.Combine(SaveMorbidelli.InitialDirectory, SaveMorbidelli.FileName & ".xxl")
+        Else
+            retbutt = SaveMorbidelli.ShowDialog
+        End If
 
 
         ' Either result is taken as confirmation.
@@ -216,7 +227,7 @@ ERR_Printing:
 
         If LaserContours.ContoursCount > 0 Then
             Dim myTiefe As String
-            myTiefe = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2")
+            myTiefe = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2"))
             ' Commas and dots are first unified to "." and then turned into the current culture's
             ' separator, so CSng reads "0,2" and "0.2" alike. A cancelled InputBox yields "",
             ' which fails IsNumeric and skips these contours.
@@ -240,7 +251,7 @@ ERR_Printing:
 
         If PunchContours.ContoursCount > 0 Then
             Dim myTiefe As String
-            myTiefe = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2")
+            myTiefe = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2"))
             myTiefe = Replace(Replace(myTiefe, ",", DecSeparator), ".", RealDecSeparator)
             If IsNumeric(myTiefe) Then
                 DepthLaserEngrave = Math.Abs(CSng(myTiefe))
@@ -475,7 +486,7 @@ ERR_Printing:
                         ConvertBezierToArcs(Contours.Contours(ContCount).Elements(ElmtCount).Curvepoints, TMPC.Contours.Item(0), Contours.Contours(ContCount).Elements(ElmtCount).Depth, Contours.Contours(ContCount).Elements(ElmtCount).LineWidth, 0.1F)
                         WriteTheContours(TMPC, Output, 0, -1, False)
 
-                    Case ElementType.B_Spline
+                    Case ElementType.Curve
                         Dim TMPC As New theContours(Color.Black, ContoursType.tmpContour, False)
                         TMPC.Clear()
                         TMPC.addContour(Nothing, Nothing)
@@ -773,5 +784,19 @@ ERR_Printing:
         Else
             cmdZDir.BackgroundImage = My.Resources.ArrowDown
         End If
+    End Sub
+End Class
+
+''' <summary>
+''' The Morbidelli menu entry and the "Morbidelli" machine configuration block use the SCM_Tria panel
+''' under their own name and licence.
+''' </summary>
+Public Class Morbidelli
+    Inherits SCM_Tria
+
+    Public Sub New()
+        MyBase.New()
+        Me.Name = "Morbidelli"
+        LicenceNr = 102
     End Sub
 End Class

@@ -12,4 +12,8 @@ Public Class SplineElementClass
     Public Sequence As Integer
     Public Startang As Single
     Public Arcang As Single
+
+    Public Function GetCopy() As SplineElementClass
+        Return CType(MemberwiseClone(), SplineElementClass)
+    End Function
 End Class

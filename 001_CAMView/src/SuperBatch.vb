@@ -33,7 +33,7 @@ Public Class SuperBatch
 
         ReDim BatchJobs(4)
         BatchJobs(0) = "Kein"
-        BatchJobs(1) = "BatchCalbera_1 (not ready)"
+        BatchJobs(1) = "BatchCalbera_1"
         BatchJobs(2) = "BatchCalbera_2"
         BatchJobs(3) = "BatchCalbera_3"
         BatchJobs(4) = "BatchCalbera_4"
@@ -161,7 +161,7 @@ L0:
 
                 ElseIf Filter1 = "messer-din" Then
 
-                    Suffixes = Split("*.txt;*.cnc;*.prg", ";")
+                    Suffixes = Split("*.txt;*.din;*.cnc;*.prg", ";")
 
                 End If
 
@@ -236,6 +236,10 @@ L0:
                     Suffixes = Split("*.ESI;*.MPG;*.LOS;*.DAT", ";")
 
                 ElseIf Filter2 = "esabessi_7" Then
+
+                    Suffixes = Split("*.ESI;*.MPG;*.LOS;*.DAT", ";")
+
+                ElseIf Filter2 = "esabessi_8" Or Filter2 = "esabessi_9" Then
 
                     Suffixes = Split("*.ESI;*.MPG;*.LOS;*.DAT", ";")
 
@@ -608,8 +612,8 @@ L0:
     End Sub
 
     Private Sub TextBox1_DoubleClick(sender As Object, e As EventArgs) Handles txtDir1.DoubleClick
-        Dim strFile = txtDir1.Text
-        txtFilter1.Text = Utils.FileOpen(False, False, strFile, Me.Text)
+        Dim strFile = ""
+        txtFilter1.Text = Utils.FileOpen(False, False, strFile, txtDir1.Text)
         If strFile <> "" Then
             txtDir1.Text = Path.GetDirectoryName(strFile)
             Refresh()
@@ -621,8 +625,8 @@ L0:
 
     End Sub
     Private Sub txtDir2_DoubleClick(sender As Object, e As EventArgs) Handles txtDir2.DoubleClick
-        Dim strFile = txtDir1.Text
-        txtFilter2.Text = Utils.FileOpen(False, False, strFile, Me.Text)
+        Dim strFile = ""
+        txtFilter2.Text = Utils.FileOpen(False, False, strFile, txtDir2.Text)
         If strFile <> "" Then
             txtDir2.Text = Path.GetDirectoryName(strFile)
             Refresh()

@@ -200,7 +200,7 @@ errhandler:
             Settings(Setting).MaterialCosts.WasteMaterial = getSVal(GetText(aDoc, "MaterialCosts", "WasteMaterial", ""), 0.0)
 
             '''''''''''''''Software'''''''''''''''''''''
-            Settings(Setting).SoftwareCosts.PreparationCost = getSVal(GetText(aDoc, "SoftwareCost", "PreparationCos", ""), 0.0)
+            Settings(Setting).SoftwareCosts.PreparationCost = getSVal(GetText(aDoc, "SoftwareCost", "PreparationCost", ""), 0.0)
             Settings(Setting).SoftwareCosts.PricePerContour = getSVal(GetText(aDoc, "SoftwareCost", "PricePerContour", ""), 0.0)
             Settings(Setting).SoftwareCosts.PricePerElement = getSVal(GetText(aDoc, "SoftwareCost", "PricePerElement", ""), 0.0)
             Settings(Setting).SoftwareCosts.Printout = IIf(getSVal(getSVal(GetText(aDoc, "SoftwareCost", "Printout", ""), 0.0), 0.0) = 0, False, True)
@@ -247,6 +247,48 @@ errhandler:
         Catch ex As Exception
             Call ErrorReporting()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs the calculation with profile Settings(Index) and hands the results to the report.
+    ''' Times are in minutes; a cost whose Printout is off is left empty but still counts in the
+    ''' total.
+    ''' </summary>
+    Private Sub SetActiveSetting(ByVal Index As Integer)
+        On Error GoTo errhandler
+
+        aTimeCalc.Z_Axis = Settings(Index).Z_Axis
+        aTimeCalc.XY_Axis = Settings(Index).XY_Axis
+        aTimeCalc.Rapid = Settings(Index).Rapid
+        aTimeCalc.MaterialCost = Settings(Index).MaterialCosts
+        aTimeCalc.SoftwareCost = Settings(Index).SoftwareCosts
+        aTimeCalc.MachineCost = Settings(Index).MachineCosts
+        aTimeCalc.Company = Settings(Index).Company
+        TimeCalculation()
+
+        Dim p As New List(Of ReportParameter)
+        With aTimeCalc.CalculationResults
+            p.Add(New ReportParameter("NewDim", Math.Round(.MaterialDimensions.Width, 0).ToString & "mm X " & Math.Round(.MaterialDimensions.Height) & "mm  : -> " & Math.Round(.MaterialUsage, 2).ToString & "m²"))
+            p.Add(New ReportParameter("Elemente", .ElementsCount))
+            p.Add(New ReportParameter("Contours", .ContoursCount))
+            p.Add(New ReportParameter("Company", aTimeCalc.Company.Name))
+            p.Add(New ReportParameter("Adress1", aTimeCalc.Company.Adress1))
+            p.Add(New ReportParameter("Adress2", aTimeCalc.Company.Adress2))
+            p.Add(New ReportParameter("Adress3", aTimeCalc.Company.Adress3))
+            p.Add(New ReportParameter("Homepage", aTimeCalc.Company.Homepage))
+            p.Add(New ReportParameter("ToolingLength", Format(.Total_ToolingLength, "0.0") & "mm"))
+            p.Add(New ReportParameter("MachineTime", Format(.Total_MachineTime, "0.00") & "min"))
+            p.Add(New ReportParameter("MachineCost", IIf(aTimeCalc.MachineCost.Printout, Format(.Total_MachineCost, "0.00"), "")))
+            p.Add(New ReportParameter("MaterialCost", IIf(aTimeCalc.MaterialCost.Printout, Format(.MaterialCost, "0.00"), "")))
+            p.Add(New ReportParameter("SoftwareCost", IIf(aTimeCalc.SoftwareCost.Printout, Format(.Total_SoftwareCosts, "0.00"), "")))
+            p.Add(New ReportParameter("TotalCost", Format(.Total_MachineCost + .MaterialCost + .Total_SoftwareCosts, "0.00")))
+        End With
+        ReportViewer1.LocalReport.SetParameters(p)
+        ReportViewer1.RefreshReport()
+        Exit Sub
+errhandler:
+        Call ErrorReporting()
+        Resume Next
     End Sub
 
     '#######################################################################

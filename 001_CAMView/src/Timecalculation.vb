@@ -14,7 +14,7 @@ Public Class Timecalculation
     'RESULT
     '-------------------------------------------
     'Results
-    Public CalculationResults As CalculationResult_Class
+    Public CalculationResults As New CalculationResult_Class
     'helper var:
     Public Lastpos As PointF
 
@@ -74,6 +74,7 @@ Public Class Timecalculation
         ' The contour routines only add to the counters, so a new object is needed each run to
         ' start them at zero.
         CalculationResults = New CalculationResult_Class
+        Lastpos = PointF.Empty
 
     End Sub
     'Calculate All Contours
@@ -111,14 +112,16 @@ Public Class Timecalculation
 
                                     .Total_Leadin_Leadout_Count += 1
                                     .Total_RapidLength += CalcDist(Lastpos.X, Lastpos.Y, ContoursToCalculate.Contours(count).Elements(count2).Startpoint.X, ContoursToCalculate.Contours(count).Elements(count2).Startpoint.Y)
+                                    Lastpos = ContoursToCalculate.Contours(count).Elements(count2).Startpoint
 
                                 End If
+                                length = 0
 
                                 Select Case ContoursToCalculate.Contours(count).Elements(count2).Type
                                     Case ElementType.Arc '[Bogen]
-                                        length = CalcArcLength(ContoursToCalculate.Contours(count).Elements(count2).Arcang, ContoursToCalculate.Contours(count).Elements(count2).Radius)
+                                        length = Math.Abs(CalcArcLength(ContoursToCalculate.Contours(count).Elements(count2).Arcang, ContoursToCalculate.Contours(count).Elements(count2).Radius))
 
-                                    Case ElementType.AreaArc  '[CONT_Flaeche_Bogen]
+                                    Case ElementType.Bezier  '[Bezier]
                                         length = 0
                                         For i = 0 To ContoursToCalculate.Contours(count).Elements(count2).Curvepoints.Count - 1
                                             length += CalcLineLength(Lastpos, ContoursToCalculate.Contours(count).Elements(count2).Curvepoints(i))
@@ -126,7 +129,7 @@ Public Class Timecalculation
 
                                         Next
 
-                                    Case ElementType.AreaPolygon   '[CONT_Flaeche_Strecken]
+                                    Case ElementType.Bezierspline   '[Bezierspline]
                                         length = 0
                                         For i = 0 To ContoursToCalculate.Contours(count).Elements(count2).Curvepoints.Count - 1
                                             length += CalcLineLength(Lastpos, ContoursToCalculate.Contours(count).Elements(count2).Curvepoints(i))
@@ -139,7 +142,7 @@ Public Class Timecalculation
                                         ' radius.
                                         length = CalcArcLength(360, ContoursToCalculate.Contours(count).Elements(count2).Radius)
 
-                                    Case ElementType.Spline  '[CONT_Spline]
+                                    Case ElementType.Curve  '[CONT_Spline]
                                         length = 0
                                         For i = 0 To ContoursToCalculate.Contours(count).Elements(count2).Curvepoints.Count - 1
                                             length += CalcLineLength(Lastpos, ContoursToCalculate.Contours(count).Elements(count2).Curvepoints(i))
@@ -150,7 +153,7 @@ Public Class Timecalculation
                                     Case ElementType.Line '[Strecke]
                                         length = CalcLineLength(ContoursToCalculate.Contours(count).Elements(count2).Startpoint, ContoursToCalculate.Contours(count).Elements(count2).Endpoint)
 
-                                    Case ElementType.Circlepartition '[Kreisteilung]
+                                    Case ElementType.Rectangle '[Rechteck]
                                         ' The element is priced as a rectangle's perimeter. The
                                         ' first distance runs along X at the start Y, the second
                                         ' along Y at the end X, and the sum is doubled. For start

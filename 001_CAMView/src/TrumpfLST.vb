@@ -30,7 +30,8 @@ Module TrumpfLST
             GravContours.Clear()
             CNFileContours.Clear()
             Dim NrEdited As Integer = 0
-            ' Slot 0 is an empty container. The outlines go into slots 1 and 2.
+            ' Slot 0 holds the whole sheet. Each detail, a subprogram between "; Start Subpgm" and
+            ' "; End Subpgm" as the LST export writes it, gets a slot of its own from 1 on.
             ReDim IniFileContours(0)
             IniFileContours(0) = New theContours(Color.Black, ContoursType.tmpContour, False)
             IniFileContours(0).Clear()
@@ -47,29 +48,102 @@ Module TrumpfLST
             Dim col As System.Drawing.Color
 
             Dim lastG As Integer = 0
-            ' NrEdited counts the filled slots, and ReDim Preserve grows the array by one while
-            ' keeping earlier entries.
-            NrEdited += 1
-            ReDim Preserve IniFileContours(NrEdited)
-            IniFileContours(NrEdited) = New theContours(Color.Black, ContoursType.tmpContour, False)
-            IniFileContours(NrEdited).Clear()
-            IniFileContours(NrEdited).addContour(Color.Black, col)
-            ' Each placeholder is a 100 by 100 rectangle with its corner at the origin.
-            IniFileContours(NrEdited).Contours.First.addRectangle(New PointF(0, 0), New PointF(100, 100), False, 0, 0)
-            NrEdited += 1
-            ReDim Preserve IniFileContours(NrEdited)
-            IniFileContours(NrEdited) = New theContours(Color.Black, ContoursType.tmpContour, False)
-            IniFileContours(NrEdited).Clear()
-            IniFileContours(NrEdited).addContour(Color.Black, col)
-            IniFileContours(NrEdited).Contours.First.addRectangle(New PointF(0, 0), New PointF(100, 100), False, 0, 0)
+            Dim inProgramm As Boolean = True
+            Dim Absolute As Boolean = True
+            Dim Moved As Boolean
+            Dim LastPos As New PointF(0, 0)
+            Dim ActPos, Center As PointF
+            Dim Radius As Single
+            Dim Slot, i As Integer
 
             Dim Textstr = Trim(sr.ReadLine)
-            While Not sr.EndOfStream
+            While Textstr <> "" OrElse Not sr.EndOfStream
+                Textstr = UCase(Textstr)
+                ' Only BEGIN_PROGRAMM holds NC moves; the other sections are tables.
+                If Textstr.StartsWith("BEGIN_") Then inProgramm = (Textstr = "BEGIN_PROGRAMM")
+                If Textstr.StartsWith("ENDE_") Then inProgramm = False
+                If Textstr.StartsWith("; START SUBPGM") Then
+                    ' NrEdited counts the filled slots, and ReDim Preserve grows the array by one while
+                    ' keeping earlier entries.
+                    NrEdited += 1
+                    ReDim Preserve IniFileContours(NrEdited)
+                    IniFileContours(NrEdited) = New theContours(Color.Black, ContoursType.tmpContour, False)
+                    IniFileContours(NrEdited).Clear()
+                    inDetail = True
+                    inAktCNT = False
+                ElseIf Textstr.StartsWith("; END SUBPGM") Then
+                    inDetail = False
+                    inAktCNT = False
+                End If
+                If InStr(Textstr, ";") > 0 Then Textstr = Left(Textstr, InStr(Textstr, ";") - 1)
+
+                ' Table lines (ZA, MM, DA and their "*" continuations) hold commas, section and
+                ' cycle names an underscore: both are skipped.
+                If inProgramm And InStr(Textstr, ",") = 0 And InStr(Textstr, "_") = 0 Then
+                    ' Every letter starts a code: "G01X10" and "G01 X 10" give G01, X10.
+                    Textstr = Replace(Textstr, " ", "")
+                    For Each Buchstabe As Char In "ABCDEFGHIJKLMNOPQRSTUVWXYZ".ToCharArray
+                        Textstr = Replace(Textstr, Buchstabe, " " & Buchstabe)
+                    Next
+                    ActPara = Split(Trim(Textstr), " ")
+                    ActPos = LastPos
+                    Center = LastPos
+                    Moved = False
+                    For i = 0 To UBound(ActPara)
+                        Select Case Left(ActPara(i), 1)
+                            Case "G"
+                                Select Case getIVal(Mid(ActPara(i), 2), -1)
+                                    Case 0, 1, 2, 3 : lastG = getIVal(Mid(ActPara(i), 2))
+                                    Case 90 : Absolute = True
+                                    Case 91 : Absolute = False
+                                    Case 4 : Exit For ' G04 X is a dwell time, not a move
+                                End Select
+                            Case "X"
+                                ActPos.X = If(Absolute, 0, LastPos.X) + getSVal(Mid(ActPara(i), 2))
+                                Moved = True
+                            Case "Y"
+                                ' Y is stored negated as in the DIN readers.
+                                ActPos.Y = If(Absolute, 0, LastPos.Y) - getSVal(Mid(ActPara(i), 2))
+                                Moved = True
+                            Case "I"
+                                Center.X = LastPos.X + getSVal(Mid(ActPara(i), 2))
+                                Moved = True
+                            Case "J"
+                                Center.Y = LastPos.Y - getSVal(Mid(ActPara(i), 2))
+                                Moved = True
+                        End Select
+                    Next
+
+                    ' A rapid (G00) ends the contour; cuts (G01-G03) are drawn.
+                    If Moved And lastG = 0 Then inAktCNT = False
+                    If Moved And lastG > 0 Then
+                        Slot = If(inDetail, NrEdited, 0)
+                        If Not inAktCNT Then
+                            IniFileContours(Slot).addContour(Color.Black, col)
+                            inAktCNT = True
+                        End If
+                        If lastG = 1 Then
+                            IniFileContours(Slot).LastContour.addLine(LastPos, ActPos)
+                        Else
+                            ' G02 gives a positive radius, G03 a negative one; start = end is a full circle.
+                            Radius = Math.Sqrt((ActPos.X - Center.X) ^ 2 + (ActPos.Y - Center.Y) ^ 2)
+                            IniFileContours(Slot).LastContour.AddArc3PtNC(LastPos, ActPos, Center, If(lastG = 2, Radius, -Radius))
+                        End If
+                    End If
+                    If Moved Then LastPos = ActPos
+                End If
                 Textstr = Trim(sr.ReadLine)
             End While
 
             sr.Close()
             sr.Dispose()
+
+            ' The sheet in slot 0 shows the details too.
+            For i = 1 To NrEdited
+                For Each Detail As aContour In IniFileContours(i).Contours
+                    IniFileContours(0).Insertcontour(Detail)
+                Next
+            Next
 
         Catch ex As Exception
             Call ErrorReporting()

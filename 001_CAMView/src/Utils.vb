@@ -948,7 +948,7 @@ errhandler: : Call ErrorReporting()
 
         Try
 
-            If Licences(EnumLicences.Pic2Plate) = False Then
+            If Licences(LicenceType.CAMVIEW_Import_P2P) = False Then
                 MsgBox("Diese Funktion ist Lizenzgeschützt. Bitte wenden Sie sich an den Hersteller!", MsgBoxStyle.Information, "Lizenzschutzverletzung")
                 Exit Sub
             End If
@@ -1076,18 +1076,17 @@ errhandler: : Call ErrorReporting()
                                         zaehler = 0
 
                                         ' Field 7 is the point count and the pairs start at field
-                                        ' 8. Points pass through CInt and Point, so coordinates
-                                        ' become whole units, e.g. 2.6 becomes 3.
+                                        ' 8.
                                         For i = 1 To CInt(getSVal(values(7)))
                                             ReDim Preserve Punkte(i - 1)
-                                            Punkte(i - 1) = New Point(CInt(getSVal(values(8 + zaehler))), CInt(getSVal(values(9 + zaehler))))
+                                            Punkte(i - 1) = New PointF(getSVal(values(8 + zaehler)), getSVal(values(9 + zaehler)))
                                             zaehler = zaehler + 2
                                         Next
 
                                         If Punkte.Length >= 4 Then
                                             If zaehler > 0 Then
 
-                                                contourToRead.Contours(Cntnr).addBezier(Punkte(0), Punkte(4), Punkte(1), Punkte(2), False, getSVal(values(1)), getSVal(values(2)))
+                                                contourToRead.Contours(Cntnr).addBezier(Punkte(0), Punkte(3), Punkte(1), Punkte(2), False, getSVal(values(1)), getSVal(values(2)))
 
                                             End If
                                         End If
@@ -1109,7 +1108,7 @@ errhandler: : Call ErrorReporting()
 
                                     Case 4
                                         'Circle
-                                        contourToRead.Contours(Cntnr).addCircle(New PointF(getSVal(values(7)), getSVal(values(8))), CSng(getSVal(values(9))), CBool(getSVal(values(1))), getSVal(values(2)), 0)
+                                        contourToRead.Contours(Cntnr).addCircle(New PointF(getSVal(values(7)), getSVal(values(8))), CSng(getSVal(values(9))), New PointF(getSVal(values(3)), getSVal(values(4))), False, getSVal(values(1)), getSVal(values(2)))
 
                                     Case 6
                                         'Curve
@@ -2177,100 +2176,100 @@ errhandler: : Call ErrorReporting()
 
         Filetype = ""
 
-        If Licences(EnumLicences.Pic2Plate) Then
+        If Licences(LicenceType.CAMVIEW_Import_P2P) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "Pic2Plate|*.p2p"
         End If
 
-        If Licences(EnumLicences.Actron_INI) Then
+        If Licences(LicenceType.CAMVIEW_Import_INI) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "Act-Ini|*.ini"
         End If
 
-        If Licences(EnumLicences.MicrostepDIN) Then
+        If Licences(LicenceType.CAMVIEW_Import_MicrostepDIN) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "Microstep-Din|*.CNC"
         End If
 
-        If Licences(EnumLicences.EsabDIN) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabDIN) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "ESAB-Din|*.MPG"
         End If
 
-        If Licences(EnumLicences.Trumpf) Then
+        If Licences(LicenceType.CAMVIEW_Import_TrumpfLST) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "Trumpf|*.LST"
         End If
 
-        If Licences(EnumLicences.Morbidelli) Then
+        If Licences(LicenceType.CAMVIEW_Import_Morbidelli) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "Morbidelli|*.XXL"
         End If
 
-        If Licences(EnumLicences.Kimla) Then
+        If Licences(LicenceType.CAMVIEW_Import_Kimla) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "Kimla|*.NC"
         End If
 
-        If Licences(EnumLicences.Multicam) Then
+        If Licences(LicenceType.CAMVIEW_Import_Multicam) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "Multicam|*.CNC"
         End If
 
-        If Licences(EnumLicences.Esab_Essi) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_1) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_1|*.MPG;*.LOS"
         End If
 
-        If Licences(EnumLicences.Esab_Essi_2) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_2) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_2|*.MPG;*.LOS"
         End If
-        If Licences(EnumLicences.Esab_Essi_3) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_3) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_3|*.ESI;*.LOS"
         End If
 
-        If Licences(EnumLicences.Esab_Essi_4) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_4) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_4|*.ESI;*.MPG;*.LOS"
         End If
 
-        If Licences(EnumLicences.Esab_Essi_5) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_5) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_5|*.ESI;*.MPG;*.LOS;*.DAT"
         End If
 
-        If Licences(EnumLicences.Esab_Essi_6) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_6) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_6|*.ESI;*.MPG;*.LOS;*.DAT"
         End If
 
-        If Licences(EnumLicences.Esab_Essi_7) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_7) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_7|*.ESI;*.MPG;*.LOS;*.DAT"
         End If
 
-        If Licences(EnumLicences.Esab_Essi_8) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_8) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_8|*.ESI;*.MPG;*.LOS;*.DAT"
         End If
-        If Licences(EnumLicences.Esab_Essi_9) Then
+        If Licences(LicenceType.CAMVIEW_Import_EsabEssi_9) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "EsabEssi_9|*.ESI;*.MPG;*.LOS;*.DAT"
         End If
 
-        If Licences(EnumLicences.Messer_DIN) Then
+        If Licences(LicenceType.CAMVIEW_Import_MesserDin) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "Messer-Din|*.txt;*.din;*.cnc;*.prg"
         End If
 
-        If Licences(EnumLicences.DorveTia_CSV) Then
+        If Licences(LicenceType.CAMVIEW_Import_DorveTia_CSV) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "DorveTia-CSV|*.csv"
         End If
 
-        If Licences(EnumLicences.DemoShapes_CSV) Then
+        If Licences(LicenceType.CAMVIEW_Import_Demo_CSV) Then
             If Filetype <> "" Then Filetype = Filetype & "|"
             Filetype = Filetype & "DemoShapes-CSV|*.csv"
         End If

@@ -7,15 +7,15 @@ Partial Module Vars
     Public Oripic As Bitmap
     Public PBPreviewImage As Bitmap
     Public PBScale As Double
-    Public PBScaleKlick As Single
-    Public PBScaleWheel As Single
+    Public PBScaleKlick As Single = 1.5
+    Public PBScaleWheel As Single = 1.2
     Public PBSize As System.Drawing.Size
     Public PBScalePosition As PointF
     Public PBPictureVisible As Boolean
 
     ' System
-    Public RegFolder As String
-    Public CoordList As List(Of CoordValueClass)
+    Public RegFolder As String = "Software\CamView"
+    Public CoordList As New List(Of CoordValueClass)
     Public PGMState As PGMStateEnum
     Public DrawState As DrawStateEnum
     Public PBSelectPoints As Boolean
@@ -48,10 +48,10 @@ Partial Module Vars
         Public BorderRight As String = ""
     End Class
 
-    Public ActSetting As Calculation_Settings
+    Public ActSetting As New Calculation_Settings
 
     'Application Scale
-    Public AppScale As Single
+    Public AppScale As Single = 1
 
     ''' <summary>
     ''' These properties have no declared type, so they are Object. Assigned values are converted to
@@ -82,15 +82,15 @@ Partial Module Vars
 
     'Contours
     Public PBForeground As Bitmap
-    Public AllContours As theContours
-    Public GravContours As theContours
-    Public LaserContours As theContours
-    Public PunchContours As theContours
-    Public PreviewContour As theContours
-    Public CutoutContour As theContours
+    Public AllContours As New theContours(Color.Black, ContoursType.AllContours)
+    Public GravContours As New theContours(Color.Blue, ContoursType.GravContours)
+    Public LaserContours As New theContours(Color.Red, ContoursType.LaserContours)
+    Public PunchContours As New theContours(Color.Green, ContoursType.PunchContours)
+    Public PreviewContour As New theContours(Color.Gray, ContoursType.PreviewContour)
+    Public CutoutContour As New theContours(Color.Magenta, ContoursType.CutoutContour)
     Public IniFileContours() As theContours
-    Public CNFileContours As theContours
-    Public CutToSizeContour As theContours
+    Public CNFileContours As New theContours(Color.Plum, ContoursType.NcFileContour)
+    Public CutToSizeContour As New theContours(Color.Magenta, ContoursType.tmpContour)
 
     Public PBOrigin As PointF
     Public ShowPBOrigin As Boolean
@@ -231,10 +231,28 @@ errhand:
     Public SplineConvert As New SplineConvertClass
 
     'Defined Colors
-    Public DefinedColors As ColorDefinitionList
+    Public DefinedColors As New ColorDefinitionList
 
-    Public IsDemoMode As Boolean
+    Public IsDemoMode As Boolean = True
     Public Ini_FontFamily As System.Drawing.FontFamily
     Public Ini_FontColor As Color
     Public Ini_FontScale As Integer
+
+    Public Enum SpgTypeType
+        Without_Punching_NoApSpindle = 0
+    End Enum
+
+    Public Enum PunchtypeType
+        [Nothing] = 0
+        Circles
+        Rectangles_Even
+        Rectangles_Odd
+    End Enum
+
+    ''' <summary>
+    ''' The value is the number of pieces ConvertCircleToArcs splits a full circle into; values up to 1 do not split.
+    ''' </summary>
+    Public Enum SplitFullCirclesType
+        No_Split_at_Startpoint_and_Quadrants = 0
+    End Enum
 End Module

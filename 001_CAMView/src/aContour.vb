@@ -173,7 +173,7 @@ err_:
 
     Public Sub DelElement(ByVal ElementNumber As Integer)
         Try
-            If ElementNumber = Me.ElementCount Then
+            If ElementNumber = Me.ElementCount - 1 Then
                 Me.delLastElement()
             Else
                 Elements.RemoveAt(ElementNumber)
@@ -240,7 +240,7 @@ err_:
         Resume Next
     End Sub
 
-    Public Sub addLine(ByVal aStart As PointF, ByVal aEnd As PointF, ByVal Preview As Boolean, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing, Optional ByVal Startdepth As Single = Nothing)
+    Public Sub addLine(ByVal aStart As PointF, ByVal aEnd As PointF, Optional ByVal Preview As Boolean = False, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing, Optional ByVal Startdepth As Single = Nothing)
         On Error GoTo err_
 
         Elements.Add(New aElement)
@@ -335,16 +335,16 @@ err_:
         Elements(Elements.Count - 1).Radius = Radius
         ' The bounding square is centred on aCenter; center (5,5) with Radius 2 gives X 3, Y 3,
         ' width 4, height 4.
-        Elements(Elements.Count - 1).Rectangle.X = aCenter.X - Radius
-        Elements(Elements.Count - 1).Rectangle.Y = aCenter.Y - Radius
-        Elements(Elements.Count - 1).Rectangle.Width = Radius * 2
-        Elements(Elements.Count - 1).Rectangle.Height = Radius * 2
+        Elements(Elements.Count - 1).Rectangle.X = aCenter.X - Math.Abs(Radius)
+        Elements(Elements.Count - 1).Rectangle.Y = aCenter.Y - Math.Abs(Radius)
+        Elements(Elements.Count - 1).Rectangle.Width = Math.Abs(Radius) * 2
+        Elements(Elements.Count - 1).Rectangle.Height = Math.Abs(Radius) * 2
         Elements(Elements.Count - 1).Depth = Depth
-        Elements(Elements.Count - 1).Startpoint.X = aCenter.X + Math.Cos(GetPiAngle(aStartAngle)) * Radius
-        Elements(Elements.Count - 1).Startpoint.Y = aCenter.Y + Math.Sin(GetPiAngle(aStartAngle)) * Radius
+        Elements(Elements.Count - 1).Startpoint.X = aCenter.X + Math.Cos(GetPiAngle(aStartAngle)) * Math.Abs(Radius)
+        Elements(Elements.Count - 1).Startpoint.Y = aCenter.Y + Math.Sin(GetPiAngle(aStartAngle)) * Math.Abs(Radius)
         ' The endpoint lies at Startang plus Arcang, on the same radius as the start point.
-        Elements(Elements.Count - 1).Endpoint.X = aCenter.X + Math.Cos(GetPiAngle(aStartAngle + Arcang)) * Radius
-        Elements(Elements.Count - 1).Endpoint.Y = aCenter.Y + Math.Sin(GetPiAngle(aStartAngle + Arcang)) * Radius
+        Elements(Elements.Count - 1).Endpoint.X = aCenter.X + Math.Cos(GetPiAngle(aStartAngle + Arcang)) * Math.Abs(Radius)
+        Elements(Elements.Count - 1).Endpoint.Y = aCenter.Y + Math.Sin(GetPiAngle(aStartAngle + Arcang)) * Math.Abs(Radius)
         Elements(Elements.Count - 1).LineWidth = Linewidth
         If Startdepth = Nothing Then
             Elements(Elements.Count - 1).Startdepth = Depth
@@ -364,7 +364,7 @@ err_:
         Resume Next
     End Sub
 
-    Public Sub addRectangle(ByVal aStart As PointF, ByVal aEnd As PointF, ByVal Preview As Boolean, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing)
+    Public Sub addRectangle(ByVal aStart As PointF, ByVal aEnd As PointF, Optional ByVal Preview As Boolean = False, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing)
         On Error GoTo err_
 
         Elements.Add(New aElement)
@@ -451,7 +451,7 @@ err_:
         Resume Next
     End Sub
 
-    Public Sub addCircle(ByVal aCenter As PointF, ByVal Radius As Double, ByVal Preview As Boolean, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing)
+    Public Sub addCircle(ByVal aCenter As PointF, ByVal Radius As Double, Optional ByVal Preview As Boolean = False, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing)
         On Error GoTo err_
 
         Elements.Add(New aElement)
@@ -562,7 +562,7 @@ err_:
         Elements.Add(New aElement)
         Elements(Elements.Count - 1).Type = ElementType.Curve
         Elements(Elements.Count - 1).Startpoint = points(0)
-        Elements(Elements.Count - 1).Endpoint = points(UBound(points) - 1)
+        Elements(Elements.Count - 1).Endpoint = points(UBound(points))
         ' Arrays are reference types, so the element keeps the caller's array; later changes to
         ' that array change this curve.
         Elements(Elements.Count - 1).Curvepoints = points
@@ -582,7 +582,7 @@ err_:
         Resume Next
     End Sub
 
-    Public Sub addText(ByVal aStart As PointF, ByVal aEnd As PointF, ByVal aText As String, ByVal aSize As Single, ByVal aAngle As Single, ByVal Preview As Boolean, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing, Optional ByVal Startdepth As Single = Nothing)
+    Public Sub addText(ByVal aStart As PointF, ByVal aEnd As PointF, ByVal aText As String, ByVal aSize As Single, ByVal aAngle As Single, Optional ByVal Preview As Boolean = False, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing, Optional ByVal Startdepth As Single = Nothing)
         On Error GoTo err_
 
         Elements.Add(New aElement)

@@ -68,7 +68,7 @@ Public Class aElement
     Public ReadOnly Property isHorizontal() As Boolean
 
         Get
-            If Type = CAMView.ElementType.Line And equalLength(Startpoint.Y, Endpoint.Y, 0.01) Then
+            If Type = ElementType.Line And equalLength(Startpoint.Y, Endpoint.Y, 0.01) Then
                 Return True
             Else
                 Return False
@@ -81,7 +81,7 @@ Public Class aElement
     Public ReadOnly Property isVertical() As Boolean
 
         Get
-            If Type = CAMView.ElementType.Line And equalLength(Startpoint.X, Endpoint.X, 0.01) Then
+            If Type = ElementType.Line And equalLength(Startpoint.X, Endpoint.X, 0.01) Then
                 Return True
             Else
                 Return False

@@ -28,6 +28,17 @@ Partial Public Class theContours
     Private Identifier, aThickness, aMaterial, aPosition As String
     Public ShowOrigin As Boolean
 
+    Public Sub New(ByVal aDefaultColor As Color, ByVal aType As ContoursType, Optional ByVal SavePath As Boolean = False)
+        Contours = New List(Of aContour)
+        ContoursPaths = New List(Of TheContoursPath)
+        ContourPen = New Pen(aDefaultColor)
+        ContourBrush = New SolidBrush(aDefaultColor)
+        FillBrush = New SolidBrush(aDefaultColor)
+        DefaultColor = aDefaultColor
+        Type = aType
+        mySavePath = SavePath
+    End Sub
+
 #Region "Properties"
     ReadOnly Property ContoursCount As Integer
         Get
@@ -103,7 +114,7 @@ Partial Public Class theContours
     End Property
 #End Region
 
-    Sub ConvertAllToLines(ByVal Precision As Single)
+    Sub ConvertAllToLines(Optional ByVal Precision As Single = 1)
         If ContoursCount > 0 Then
             For n As Integer = 0 To Me.ContoursCount - 1
                 Contours(n).ConvertToLines(Precision)
@@ -157,7 +168,7 @@ ErrorHandler:
                             GetMinMax(Contours(cnr - 1).Elements(n - 1).Rectangle.X, Contours(cnr - 1).Elements(n - 1).Rectangle.Y, first)
                             first = False
                             GetMinMax(Contours(cnr - 1).Elements(n - 1).Rectangle.X + Contours(cnr - 1).Elements(n - 1).Rectangle.Width, Contours(cnr - 1).Elements(n - 1).Rectangle.Y + Contours(cnr - 1).Elements(n - 1).Rectangle.Height, first)
-                        Case ElementType.Ellipse
+                        Case ElementType.Arc
                             GetMinMax(Contours(cnr - 1).Elements(n - 1).Rectangle.X, Contours(cnr - 1).Elements(n - 1).Rectangle.Y, first)
                             first = False
                             GetMinMax(Contours(cnr - 1).Elements(n - 1).Rectangle.X + Contours(cnr - 1).Elements(n - 1).Rectangle.Width, Contours(cnr - 1).Elements(n - 1).Rectangle.Y + Contours(cnr - 1).Elements(n - 1).Rectangle.Height, first)
@@ -407,13 +418,13 @@ AddToContoursPath:
                             ' never joined to each other.
                             ContoursPaths.Item(ThePathIndex).ContourPath.StartFigure()
                             ContoursPaths.Item(ThePathIndex).ContourPath.AddEllipse(Contours(n).Elements(p).Rectangle)
-                        Case ElementType.Ellipse
+                        Case ElementType.Arc
                             ContoursPaths.Item(ThePathIndex).ContourPath.StartFigure()
                             ContoursPaths.Item(ThePathIndex).ContourPath.AddArc(Contours(n).Elements(p).Rectangle, Contours(n).Elements(p).Startang, Contours(n).Elements(p).Arcang)
                         Case ElementType.Curve
                             ContoursPaths.Item(ThePathIndex).ContourPath.StartFigure()
                             ContoursPaths.Item(ThePathIndex).ContourPath.AddCurve(Contours(n).Elements(p).Curvepoints)
-                        Case ElementType.ArcCurve  ' these Elementtypes will never get a path
+                        Case ElementType.Bezierspline  ' these Elementtypes will never get a path
                         Case ElementType.Line
                             ContoursPaths.Item(ThePathIndex).ContourPath.StartFigure()
                             ContoursPaths.Item(ThePathIndex).ContourPath.AddLine(Contours(n).Elements(p).Startpoint, Contours(n).Elements(p).Endpoint)
@@ -422,7 +433,7 @@ AddToContoursPath:
                             ContoursPaths.Item(ThePathIndex).ContourPath.AddRectangle(Contours(n).Elements(p).Rectangle)
                         ' Points and arc curves are left out of the groups.
                         Case ElementType.Point ''' We will not appand points to the pathes
-                        Case ElementType.BaizierCurve
+                        Case ElementType.Bezier
                             ContoursPaths.Item(ThePathIndex).ContourPath.StartFigure()
                             ContoursPaths.Item(ThePathIndex).ContourPath.AddBezier(Contours(n).Elements(p).Curvepoints(0), Contours(n).Elements(p).Curvepoints(1), Contours(n).Elements(p).Curvepoints(2), Contours(n).Elements(p).Curvepoints(3))
                         Case ElementType.Text
@@ -469,7 +480,7 @@ ErrorHandler:
                         Contours(n).ContourPath.StartFigure()
                         Contours(n).ContourPath.AddEllipse(Contours(n).Elements(p).Rectangle)
                         Closed = False
-                    Case ElementType.Ellipse
+                    Case ElementType.Arc
                         ' Open elements in a row are chained into one figure. A circle or text
                         ' ends the chain, so the next open element starts a new figure.
                         If Not Closed Then Contours(n).ContourPath.StartFigure()
@@ -479,7 +490,7 @@ ErrorHandler:
                         If Not Closed Then Contours(n).ContourPath.StartFigure()
                         Closed = True
                         Contours(n).ContourPath.AddCurve(Contours(n).Elements(p).Curvepoints)
-                    Case ElementType.ArcCurve  ' these Elementtypes will never get a path
+                    Case ElementType.Bezierspline  ' these Elementtypes will never get a path
                     Case ElementType.Line
                         If Not Closed Then Contours(n).ContourPath.StartFigure()
                         Closed = True
@@ -489,7 +500,7 @@ ErrorHandler:
                         Closed = True
                         Contours(n).ContourPath.AddRectangle(Contours(n).Elements(p).Rectangle)
                     Case ElementType.Point ''' We will not appand points to the pathes
-                    Case ElementType.BaizierCurve
+                    Case ElementType.Bezier
                         If Not Closed Then Contours(n).ContourPath.StartFigure()
                         Closed = True
                         Contours(n).ContourPath.AddBezier(Contours(n).Elements(p).Curvepoints(0), Contours(n).Elements(p).Curvepoints(1), Contours(n).Elements(p).Curvepoints(2), Contours(n).Elements(p).Curvepoints(3))
@@ -818,11 +829,11 @@ ErrorHandler:
                                 Select Case Contours(ItemCounter).Elements(p).Type
                                     Case ElementType.Circle
                                         Contours(ItemCounter).ContourPath.AddEllipse(Contours(ItemCounter).Elements(p).Rectangle)
-                                    Case ElementType.Ellipse
+                                    Case ElementType.Arc
                                         Contours(ItemCounter).ContourPath.AddArc(Contours(ItemCounter).Elements(p).Rectangle, Contours(ItemCounter).Elements(p).Startang, Contours(ItemCounter).Elements(p).Arcang)
                                     Case ElementType.Curve
                                         Contours(ItemCounter).ContourPath.AddCurve(Contours(ItemCounter).Elements(p).Curvepoints)
-                                    Case ElementType.ArcCurve  ' these Elementtypes will never get a path
+                                    Case ElementType.Bezierspline  ' these Elementtypes will never get a path
                                     Case ElementType.Line
                                         Contours(ItemCounter).ContourPath.AddLine(Contours(ItemCounter).Elements(p).Startpoint, Contours(ItemCounter).Elements(p).Endpoint)
                                     Case ElementType.Rectangle
@@ -838,7 +849,7 @@ ErrorHandler:
                                             theCircle.Height = 6
                                             Contours(ItemCounter).ContourPath.AddEllipse(theCircle)
                                         End If
-                                    Case ElementType.PositionPoint
+                                    Case ElementType.Drill
                                         If Contours(ItemCounter).Elements(p).Radius < 3 Then
                                             theCircle.X = Contours(ItemCounter).Elements(p).Centerpoint.X + ThePoint.X - 3
                                             theCircle.Y = Contours(ItemCounter).Elements(p).Centerpoint.Y + ThePoint.Y - 3
@@ -852,7 +863,7 @@ ErrorHandler:
                                         End If
                                         Contours(ItemCounter).ContourPath.AddEllipse(theCircle)
                                         Contours(ItemCounter).ContourPath.AddRectangle(theCircle)
-                                    Case ElementType.BaizierCurve
+                                    Case ElementType.Bezier
                                         Contours(ItemCounter).ContourPath.AddBezier(Contours(ItemCounter).Elements(p).Curvepoints(0), Contours(ItemCounter).Elements(p).Curvepoints(1), Contours(ItemCounter).Elements(p).Curvepoints(2), Contours(ItemCounter).Elements(p).Curvepoints(3))
                                     Case ElementType.Text
                                         theGraphicsPath = New GraphicsPath
@@ -861,7 +872,7 @@ ErrorHandler:
                                         theMatrix.RotateAt(-Contours(ItemCounter).Elements(p).Startang, Contours(ItemCounter).Elements(p).Startpoint)
                                         theGraphicsPath.Transform(theMatrix)
                                         Contours(ItemCounter).ContourPath.AddPath(theGraphicsPath, False)
-                                    Case ElementType.CommandElement
+                                    Case ElementType.Command
                                         If Contours(ItemCounter).Elements(p).CommandType = CommandsType.Do_Piercing Then
                                             ' AddString places the glyph by its layout corner, so
                                             ' the star is moved until the centre of its bounds
@@ -942,7 +953,7 @@ ErrorHandler:
                                     Else
                                         g.FillEllipse(FillBrush, Rc)
                                     End If
-                                Case ElementType.Ellipse
+                                Case ElementType.Arc
                                     Rc = Contours(ItemCounter).Elements(p).Rectangle
                                     Rc.X = Rc.X * PBScale
                                     Rc.Y = Rc.Y * PBScale
@@ -966,7 +977,7 @@ ErrorHandler:
                                         End If
                                     Next
                                     g.DrawCurve(ContourPen, points)
-                                Case ElementType.ArcCurve  ' these Elementtypes will never get a path, so we only draw a marker
+                                Case ElementType.Bezierspline  ' these Elementtypes will never get a path, so we only draw a marker
                                     ReDim points(Contours(ItemCounter).Elements(p).Curvepoints.Length - 1)
                                     For n As Integer = 0 To Contours(ItemCounter).Elements(p).Curvepoints.Length - 1
                                         points(n) = Contours(ItemCounter).Elements(p).Curvepoints(n)
@@ -983,7 +994,7 @@ ErrorHandler:
                                     Next
                                     g.DrawBeziers(ContourPen, points)
 
-                                Case ElementType.BaizierCurve
+                                Case ElementType.Bezier
                                     ReDim points(Contours(ItemCounter).Elements(p).Curvepoints.Length - 1)
                                     For n As Integer = 0 To Contours(ItemCounter).Elements(p).Curvepoints.Length - 1
                                         points(n) = Contours(ItemCounter).Elements(p).Curvepoints(n)
@@ -1019,7 +1030,7 @@ ErrorHandler:
                                         Rc.Height = 6
                                         g.FillEllipse(Brushes.YellowGreen, Rc)
                                     End If
-                                Case ElementType.PositionPoint
+                                Case ElementType.Drill
                                     If Contours(ItemCounter).Elements(p).Radius < 3 Then
                                         Rc.X = Contours(ItemCounter).Elements(p).Centerpoint.X * PBScale + ThePoint.X - 3
                                         Rc.Y = Contours(ItemCounter).Elements(p).Centerpoint.Y * PBScale + ThePoint.Y - 3
@@ -1044,7 +1055,7 @@ ErrorHandler:
 
                                 ' Command elements draw nothing in this mode; piercing marks
                                 ' appear only when paths are used.
-                                Case ElementType.CommandElement
+                                Case ElementType.Command
                             End Select
                         Next
                     End If
@@ -1071,9 +1082,9 @@ ErrorHandler:
                 ' drawing origin.
                 If MachineOrigin.X <> 0 Or MachineOrigin.Y <> 0 Then
                     theGraphicsPath = New GraphicsPath
-                    theGraphicsPath.AddLine(ThePoint.X + MachineOrigin.X * PBScale - 20, ThePoint.Y - MachineOrigin.Y * PBScale, ThePoint.X + MachineOrigin.X * PBScale + 20, ThePoint.Y - MachineOrigin.Y * PBScale)
+                    theGraphicsPath.AddLine(CSng(ThePoint.X + MachineOrigin.X * PBScale - 20), CSng(ThePoint.Y - MachineOrigin.Y * PBScale), CSng(ThePoint.X + MachineOrigin.X * PBScale + 20), CSng(ThePoint.Y - MachineOrigin.Y * PBScale))
                     theGraphicsPath.StartFigure()
-                    theGraphicsPath.AddLine(ThePoint.X + MachineOrigin.X * PBScale, ThePoint.Y - MachineOrigin.Y * PBScale - 20, ThePoint.X + MachineOrigin.X * PBScale, ThePoint.Y - MachineOrigin.Y * PBScale + 20)
+                    theGraphicsPath.AddLine(CSng(ThePoint.X + MachineOrigin.X * PBScale), CSng(ThePoint.Y - MachineOrigin.Y * PBScale - 20), CSng(ThePoint.X + MachineOrigin.X * PBScale), CSng(ThePoint.Y - MachineOrigin.Y * PBScale + 20))
                     theGraphicsPath.StartFigure()
                     theGraphicsPath.AddString("X-Mach", FontFamily.GenericSansSerif, 1, 10, New Point(ThePoint.X + MachineOrigin.X * PBScale + 40, ThePoint.Y - MachineOrigin.Y * PBScale - 5), StringFormat.GenericDefault)
                     theGraphicsPath.StartFigure()
@@ -1120,7 +1131,7 @@ ErrorHandler:
     ''' the snapped point back and returns True. Otherwise it sets the plain cross cursor and
     ''' returns False.
     ''' </summary>
-    Public Function ShowHighlights(ByRef PosX As Single, ByRef PosY As Single, ByVal Preview As Boolean) As Boolean
+    Public Function ShowHighlights(ByRef PosX As Single, ByRef PosY As Single, Optional ByVal Preview As Boolean = False) As Boolean
         Dim HLC As Byte = 1 ' highlightcount
         Dim ActContour As Integer
         Dim ActHighlightElement As Integer

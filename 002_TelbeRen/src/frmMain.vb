@@ -147,6 +147,7 @@ Public Class frmMain
     Try
       content = aWebClient.DownloadString(onedrivelink)
     Catch ex As Exception
+      AddStateInfo("Error while connecting to server: " & ex.Message)
       getok = False
     End Try
 

@@ -1,8 +1,8 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Batch_Erl1
+Partial Class Batch_Calbera2
     Inherits System.Windows.Forms.Form
 
-    'Form overrides dispose to clean up the component list.
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
@@ -14,15 +14,15 @@ Partial Class Batch_Erl1
         End Try
     End Sub
 
-    'Required by the Windows Form Designer
+    'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.IContainer
 
-    'NOTE: The following procedure is required by the Windows Form Designer
-    'It can be modified using the Windows Form Designer.  
-    'Do not modify it using the code editor.
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Batch_Erl1))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Batch_Calbera2))
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.SettingsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -64,6 +64,7 @@ Partial Class Batch_Erl1
         Me.lblInfo = New System.Windows.Forms.Label()
         Me.ProgState = New System.Windows.Forms.ProgressBar()
         Me.FileOpen = New System.Windows.Forms.OpenFileDialog()
+        Me.pbPicture = New System.Windows.Forms.PictureBox()
         Me.MenuStrip1.SuspendLayout()
         Me.group0.SuspendLayout()
         Me.group1.SuspendLayout()
@@ -72,6 +73,7 @@ Partial Class Batch_Erl1
         Me.group4.SuspendLayout()
         Me.group5.SuspendLayout()
         Me.group6.SuspendLayout()
+        CType(Me.pbPicture, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'MenuStrip1
@@ -128,7 +130,7 @@ Partial Class Batch_Erl1
         '
         Me.cmdFileOpen.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdFileOpen.BackColor = System.Drawing.SystemColors.Control
-        Me.cmdFileOpen.BackgroundImage = Global.CAMView.My.Resources.Resources.FileOpen
+        Me.cmdFileOpen.BackgroundImage = My.Resources.Resources.FileOpen
         Me.cmdFileOpen.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
         Me.cmdFileOpen.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdFileOpen.Location = New System.Drawing.Point(583, 27)
@@ -142,7 +144,7 @@ Partial Class Batch_Erl1
         'cmdCancel
         '
         Me.cmdCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cmdCancel.BackgroundImage = Global.CAMView.My.Resources.Resources.ok_icon
+        Me.cmdCancel.BackgroundImage = My.Resources.Resources.ok_icon
         Me.cmdCancel.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
         Me.cmdCancel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdCancel.Location = New System.Drawing.Point(583, 277)
@@ -156,7 +158,7 @@ Partial Class Batch_Erl1
         'cmdOk
         '
         Me.cmdOk.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cmdOk.BackgroundImage = Global.CAMView.My.Resources.Resources.Convert
+        Me.cmdOk.BackgroundImage = My.Resources.Resources.Convert
         Me.cmdOk.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
         Me.cmdOk.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdOk.Location = New System.Drawing.Point(583, 160)
@@ -463,6 +465,7 @@ Partial Class Batch_Erl1
         '
         'lblInfo
         '
+        Me.lblInfo.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lblInfo.AutoSize = True
         Me.lblInfo.Location = New System.Drawing.Point(7, 387)
         Me.lblInfo.Name = "lblInfo"
@@ -472,6 +475,7 @@ Partial Class Batch_Erl1
         '
         'ProgState
         '
+        Me.ProgState.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.ProgState.BackColor = System.Drawing.Color.LightGray
         Me.ProgState.Enabled = False
         Me.ProgState.ForeColor = System.Drawing.Color.Lime
@@ -487,12 +491,26 @@ Partial Class Batch_Erl1
         Me.FileOpen.FileName = "FileOpen"
         Me.FileOpen.Title = "Dateiauswahl"
         '
-        'Batch_Erl1
+        'pbPicture
+        '
+        Me.pbPicture.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.pbPicture.Image = My.Resources.Resources.BatchImg
+        Me.pbPicture.Location = New System.Drawing.Point(0, 21)
+        Me.pbPicture.Name = "pbPicture"
+        Me.pbPicture.Size = New System.Drawing.Size(577, 344)
+        Me.pbPicture.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.pbPicture.TabIndex = 100
+        Me.pbPicture.TabStop = False
+        '
+        'Batch_Calbera2
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.ControlLight
         Me.ClientSize = New System.Drawing.Size(714, 409)
+        Me.Controls.Add(Me.pbPicture)
         Me.Controls.Add(Me.ProgState)
         Me.Controls.Add(Me.lblInfo)
         Me.Controls.Add(Me.group6)
@@ -512,8 +530,8 @@ Partial Class Batch_Erl1
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.MinimumSize = New System.Drawing.Size(722, 436)
-        Me.Name = "Batch_Erl1"
-        Me.Text = "LX-CNC-Converter    BatchWindow     Erl 1"
+        Me.Name = "Batch_Calbera2"
+        Me.Text = "LX-CNC-Converter    BatchWindow     Erl 2"
         Me.MenuStrip1.ResumeLayout(False)
         Me.MenuStrip1.PerformLayout()
         Me.group0.ResumeLayout(False)
@@ -530,6 +548,7 @@ Partial Class Batch_Erl1
         Me.group5.PerformLayout()
         Me.group6.ResumeLayout(False)
         Me.group6.PerformLayout()
+        CType(Me.pbPicture, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -575,4 +594,5 @@ Partial Class Batch_Erl1
     Friend WithEvents chk5 As System.Windows.Forms.CheckBox
     Friend WithEvents chk6 As System.Windows.Forms.CheckBox
     Friend WithEvents FontScaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pbPicture As System.Windows.Forms.PictureBox
 End Class

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Batch_Erl3
+Partial Class Batch_Calbera3
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -22,7 +22,7 @@ Partial Class Batch_Erl3
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Batch_Erl3))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Batch_Calbera3))
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.SettingsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -504,7 +504,7 @@ Partial Class Batch_Erl3
         Me.pbPicture.TabIndex = 100
         Me.pbPicture.TabStop = false
         '
-        'Batch_Erl3
+        'Batch_Calbera3
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6!, 13!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -530,7 +530,7 @@ Partial Class Batch_Erl3
         Me.MaximizeBox = false
         Me.MinimizeBox = false
         Me.MinimumSize = New System.Drawing.Size(722, 436)
-        Me.Name = "Batch_Erl3"
+        Me.Name = "Batch_Calbera3"
         Me.Text = "LX-CNC-Converter    BatchWindow     Erl 3"
         Me.MenuStrip1.ResumeLayout(false)
         Me.MenuStrip1.PerformLayout

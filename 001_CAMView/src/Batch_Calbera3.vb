@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Xml
-Public Class Batch_Erl3
+Public Class Batch_Calbera3
 
     Private OriFile As String = ""
     Private FileType As String = ""

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-Public Class Batch_Erl2
+Public Class Batch_Calbera2
    Private OriFile As String = ""
    Private FileType As String = ""
    Private TmpFile As String = ""

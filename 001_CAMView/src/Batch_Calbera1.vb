@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml
 
 
-Public Class Batch_Erl1
+Public Class Batch_Calbera1
     Dim OriFile As String = ""
     Dim FileType As String = ""
     Dim TmpFile As String = ""
@@ -223,7 +223,8 @@ errhand2:
 
     Public Sub CallBatchExt(ByVal Filename As String)
         On Error GoTo errhand
-
+        OriFilename = Filename
+        CreateOutput(True)
         Exit Sub
 errhand:
         ErrorReporting()
@@ -231,7 +232,6 @@ errhand:
     End Sub
 
     Private Sub ConvertFile()
-        Dim i As Integer
         On Error GoTo errhand
 
         ProgState.Value = 30
@@ -243,9 +243,18 @@ errhand:
                 lblInfo.Text = "Open File ..."
                 ProgState.Value = 40
 
-                ReadEsabEssi(TmpFile)
+                EsabEssi1.ReadEsabEssi(TmpFile)
         End Select
+        CreateOutput()
+        Exit Sub
+errhand:
+        ErrorReporting()
+        Resume Next
+    End Sub
 
+    Private Sub CreateOutput(Optional ByVal Blindmode As Boolean = False)
+        Dim i As Integer
+        On Error GoTo errhand
         lblInfo.Text = "Creating Output"
         lblInfo.Refresh()
 
@@ -261,7 +270,7 @@ errhand:
             If MachineConfiguration.PPC_Configuration(i).ConfigName IsNot Nothing Then
                 If MachineConfiguration.PPC_Configuration(i).ConfigName.ToLower = MyPPC_Config.ToLower Then
                     ProgState.Value = 65
-                    MachineConfiguration.PPC_Configuration(i).LaunchMachine(False)
+                    MachineConfiguration.PPC_Configuration(i).LaunchMachine(Blindmode)
                     Exit For
                 End If
             End If

@@ -5,7 +5,7 @@ Imports System.IO
 ''' chosen mode, then hands the contours to the machine configuration whose name matches
 ''' MyPPC_Config.
 ''' </summary>
-Public Class Batch_Erl4
+Public Class Batch_Calbera4
     Dim OriFile As String = ""
     Dim FileType As String = ""
     Dim TmpFile As String = ""

@@ -1,0 +1,285 @@
+Imports System.IO
+
+''' <summary>
+''' Writes the drawing as a Homag WoodWop program (.mpr): the header and the workpiece, per contour
+''' a section ]n with its start point KP, lines KL and arcs KA (DS 0 clockwise, 1 counter-clockwise,
+''' absolute centre I/J), and per contour a milling macro with the panel tool, spindle, feed and depth.
+''' </summary>
+Public Class WoodWoop
+    Private DecSeparator As Char = "."c
+    Private myZ_Axis_Direction As Integer = 1
+    Private RunBlind As Boolean
+
+    ' Defines the Z-Axis direction
+    Property Z_Axis()
+        Get
+            Return myZ_Axis_Direction
+        End Get
+        Set(ByVal value)
+            myZ_Axis_Direction = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Values(1) tool, 2 spindle, 7 feed, 9 plate Z and 23 depth. Missing indices keep the loaded
+    ''' settings. The export then runs as if OK had been pressed; BlindMode skips the save dialog.
+    ''' </summary>
+    Public Sub Batch(ByVal Values() As String, Optional ByVal BlindMode As Boolean = False)
+        RunBlind = BlindMode
+        If UBound(Values) >= 1 Then txtTool.Text = Values(1)
+        If UBound(Values) >= 2 Then txtSpindle.Text = Values(2)
+        If UBound(Values) >= 7 Then txtFeed.Text = Values(7)
+        If UBound(Values) >= 9 Then txtPlatteZ.Text = Values(9)
+        If UBound(Values) >= 23 Then txtDepth.Text = Values(23)
+        cmdOk_Click(Nothing, Nothing)
+    End Sub
+
+    Public Sub New()
+        Dim Boxsize As RectangleF
+
+        On Error GoTo ErrorHandler
+        InitializeComponent()
+
+        ' Plate X and Y come from the drawing's bounding box, as in the sibling exporters.
+        Dim myFlag As Boolean = PBPictureVisible
+        PBPictureVisible = True
+        Boxsize = getTotalBox()
+        PBPictureVisible = myFlag
+        txtPlatteX.Text = CInt(Boxsize.Width).ToString
+        txtPlatteY.Text = CInt(Boxsize.Height).ToString
+
+        LoadSetting()
+
+        CAMView.lblStatus.Text = "Export WoodWop"
+        Translate_Childform(Me)
+        Exit Sub
+ErrorHandler:
+        ErrorReporting()
+        Resume Next
+    End Sub
+
+    Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        Me.Dispose()
+    End Sub
+
+    Private Sub cmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOk.Click
+        Dim result As DialogResult
+        On Error GoTo ErrorHandler
+
+        If Not Licences(105) Then
+            MsgBox("Keine Lizenz!")
+            Me.Dispose()
+            Exit Sub
+        End If
+
+        SaveWoodWoop.Filter = "WoodWop-Datei|*.mpr"
+        SaveWoodWoop.FileName = ""
+        If OriFilename <> "" Then
+            SaveWoodWoop.InitialDirectory = Path.GetDirectoryName(OriFilename)
+            SaveWoodWoop.FileName = Path.GetFileNameWithoutExtension(OriFilename)
+        End If
+        ' Blind mode skips the dialog when the original file gives both a directory and a name.
+        If RunBlind And SaveWoodWoop.InitialDirectory <> "" And SaveWoodWoop.FileName <> "" Then
+            result = DialogResult.OK
+            SaveWoodWoop.FileName = Path.Combine(SaveWoodWoop.InitialDirectory, SaveWoodWoop.FileName & ".mpr")
+        Else
+            result = SaveWoodWoop.ShowDialog()
+        End If
+        If result = DialogResult.OK Or result = DialogResult.Yes Then
+            CreateMpr(SaveWoodWoop.FileName)
+            OriFilename = SaveWoodWoop.FileName
+        End If
+        SaveSettings()
+        Me.Dispose()
+        Exit Sub
+ErrorHandler:
+        ErrorReporting()
+        Resume Next
+    End Sub
+
+    Private Sub CreateMpr(ByVal Filename As String)
+        Dim Output As StreamWriter
+        Dim ContourNr As Integer = 0
+        Dim ElementNr As Integer
+        Dim LastElements As New List(Of Integer)
+        On Error GoTo ErrorHandler
+        If Trim(Filename) = "" Then Exit Sub
+
+        Output = New StreamWriter(Filename, False)
+        Output.WriteLine("[H")
+        Output.WriteLine("VERSION=""4.0 Alpha""")
+        Output.WriteLine("MAT=""HOMAG""")
+        Output.WriteLine("INCH=""0""")
+        Output.WriteLine("VIEW=""NOMIRROR""")
+        Output.WriteLine("_BSX=" & GetValue(getSVal(txtPlatteX.Text, 0)))
+        Output.WriteLine("_BSY=" & GetValue(getSVal(txtPlatteY.Text, 0)))
+        Output.WriteLine("_BSZ=" & GetValue(getSVal(txtPlatteZ.Text, 0)))
+        Output.WriteLine("KM=""WoodWop-Programm by RendaVan CamView""")
+        Output.WriteLine("")
+        Output.WriteLine("[001")
+        Output.WriteLine("L=""" & GetValue(getSVal(txtPlatteX.Text, 0)) & """")
+        Output.WriteLine("B=""" & GetValue(getSVal(txtPlatteY.Text, 0)) & """")
+        Output.WriteLine("D=""" & GetValue(getSVal(txtPlatteZ.Text, 0)) & """")
+        Output.WriteLine("")
+
+        ' Each contour becomes section ]n; its last element number is kept for the macro below.
+        For Each Contours As theContours In {AllContours, GravContours, LaserContours, PunchContours}
+            For ci As Integer = 0 To Contours.ContoursCount - 1
+                If Contours.Contours(ci).ElementCount > 0 Then
+                    ContourNr += 1
+                    Output.WriteLine("]" & ContourNr.ToString)
+                    Output.WriteLine("$E0")
+                    Output.WriteLine("KP ")
+                    Output.WriteLine("X=" & GetX(Contours.Contours(ci).Elements(0).Startpoint.X))
+                    Output.WriteLine("Y=" & GetY(Contours.Contours(ci).Elements(0).Startpoint.Y))
+                    Output.WriteLine("Z=0")
+                    Output.WriteLine("KO=00")
+                    ElementNr = 0
+                    WriteTheElements(Contours.Contours(ci), Output, ElementNr)
+                    Output.WriteLine("")
+                    LastElements.Add(ElementNr)
+                End If
+            Next
+        Next
+
+        Output.WriteLine("<100 \WerkStck\")
+        Output.WriteLine("LA=""L""")
+        Output.WriteLine("BR=""B""")
+        Output.WriteLine("DI=""D""")
+        Output.WriteLine("FNX=""0""")
+        Output.WriteLine("FNY=""0""")
+        Output.WriteLine("")
+        For n As Integer = 1 To ContourNr
+            Output.WriteLine("<105 \Konturfraesen\")
+            Output.WriteLine("EA=""" & n.ToString & ":0""")
+            Output.WriteLine("EE=""" & n.ToString & ":" & LastElements(n - 1).ToString & """")
+            Output.WriteLine("RK=""NOWRK""")
+            Output.WriteLine("TNO=""" & txtTool.Text & """")
+            Output.WriteLine("S_=""" & txtSpindle.Text & """")
+            Output.WriteLine("F_=""" & txtFeed.Text & """")
+            Output.WriteLine("TI=""" & GetZ() & """")
+            Output.WriteLine("")
+        Next
+        Output.WriteLine("!")
+        Output.Close()
+        Exit Sub
+ErrorHandler:
+        ErrorReporting()
+        Resume Next
+    End Sub
+
+    ''' <summary>
+    ''' Writes the elements as $E1, $E2 and so on; ElementNr returns the last number written.
+    ''' Beziers and curves are written as the arcs they convert to.
+    ''' </summary>
+    Private Sub WriteTheElements(ByVal aContour As aContour, ByVal Output As StreamWriter, ByRef ElementNr As Integer)
+        Dim tmpContours As theContours
+        On Error GoTo ErrorHandler
+
+        For Each Elmt As aElement In aContour.Elements
+            Select Case Elmt.Type
+                Case ElementType.Line
+                    WriteLine(Elmt.Endpoint, Output, ElementNr)
+                Case ElementType.Arc, ElementType.Circle
+                    ElementNr += 1
+                    Output.WriteLine("$E" & ElementNr.ToString)
+                    Output.WriteLine("KA ")
+                    Output.WriteLine("X=" & GetX(Elmt.Endpoint.X))
+                    Output.WriteLine("Y=" & GetY(Elmt.Endpoint.Y))
+                    Output.WriteLine("Z=0")
+                    ' A negative Arcang is counter-clockwise (G3 in the sibling exporters).
+                    Output.WriteLine("DS=" & If(Elmt.Arcang < 0, "1", "0"))
+                    Output.WriteLine("R=" & GetValue(Math.Abs(Elmt.Radius)))
+                    Output.WriteLine("I=" & GetX(Elmt.Centerpoint.X))
+                    Output.WriteLine("J=" & GetY(Elmt.Centerpoint.Y))
+                Case ElementType.Rectangle
+                    WriteLine(New PointF(Elmt.Endpoint.X, Elmt.Startpoint.Y), Output, ElementNr)
+                    WriteLine(Elmt.Endpoint, Output, ElementNr)
+                    WriteLine(New PointF(Elmt.Startpoint.X, Elmt.Endpoint.Y), Output, ElementNr)
+                    WriteLine(Elmt.Startpoint, Output, ElementNr)
+                Case ElementType.Bezier
+                    tmpContours = New theContours(Color.Black, ContoursType.tmpContour, False)
+                    tmpContours.Clear()
+                    tmpContours.addContour(Nothing, Nothing)
+                    ConvertBezierToArcs(Elmt.Curvepoints, tmpContours.Contours(0), Elmt.Depth, Elmt.LineWidth, 0.1F)
+                    WriteTheElements(tmpContours.Contours(0), Output, ElementNr)
+                Case ElementType.Curve
+                    tmpContours = New theContours(Color.Black, ContoursType.tmpContour, False)
+                    tmpContours.Clear()
+                    tmpContours.addContour(Nothing, Nothing)
+                    ConvertCurveToArcs(Elmt, tmpContours.Contours(0), 0.2F)
+                    WriteTheElements(tmpContours.Contours(0), Output, ElementNr)
+            End Select
+        Next
+        Exit Sub
+ErrorHandler:
+        ErrorReporting()
+        Resume Next
+    End Sub
+
+    Private Sub WriteLine(ByVal aPoint As PointF, ByVal Output As StreamWriter, ByRef ElementNr As Integer)
+        ElementNr += 1
+        Output.WriteLine("$E" & ElementNr.ToString)
+        Output.WriteLine("KL ")
+        Output.WriteLine("X=" & GetX(aPoint.X))
+        Output.WriteLine("Y=" & GetY(aPoint.Y))
+        Output.WriteLine("Z=0")
+    End Sub
+
+    Private Function GetValue(ByVal Value As Single) As String
+        Return GetPositionString(CSng(Math.Round(Value, 3)), DecSeparator, "")
+    End Function
+    Private Function GetX(ByVal Pos As Single) As String
+        Return GetPositionString(GetMachinePosition_X(Pos, 3), DecSeparator, "")
+    End Function
+    Private Function GetY(ByVal Pos As Single) As String
+        Return GetPositionString(GetMachinePosition_Y(Pos, 3), DecSeparator, "")
+    End Function
+    Private Function GetZ() As String
+        ' The milling depth TI is the panel depth; direction -1 writes it negative.
+        Return GetValue(getSVal(txtDepth.Text, 0) * myZ_Axis_Direction)
+    End Function
+
+    Private Sub SaveSettings()
+        Try
+            Dim myKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(RegFolder & "\WoodWoop")
+            myKey.SetValue("txtTool", txtTool.Text)
+            myKey.SetValue("txtSpindle", txtSpindle.Text)
+            myKey.SetValue("txtFeed", txtFeed.Text)
+            myKey.SetValue("txtDepth", txtDepth.Text)
+            myKey.SetValue("txtPlatteZ", txtPlatteZ.Text)
+            myKey.SetValue("ZDirection", myZ_Axis_Direction)
+            myKey.Flush()
+            myKey.Close()
+            myKey.Dispose()
+        Catch ex As Exception
+            ErrorReporting()
+        End Try
+    End Sub
+
+    Private Sub LoadSetting()
+        Try
+            Dim myKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\WoodWoop")
+            If myKey Is Nothing Then Exit Sub
+            txtTool.Text = myKey.GetValue("txtTool", "105")
+            txtSpindle.Text = myKey.GetValue("txtSpindle", "18000")
+            txtFeed.Text = myKey.GetValue("txtFeed", "5")
+            txtDepth.Text = myKey.GetValue("txtDepth", "1")
+            txtPlatteZ.Text = myKey.GetValue("txtPlatteZ", "19")
+            myZ_Axis_Direction = myKey.GetValue("ZDirection", 1)
+            myKey.Close()
+            myKey.Dispose()
+        Catch ex As Exception
+            ErrorReporting()
+        End Try
+    End Sub
+
+    Private Sub WoodWoop_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        Try
+            ' Hiding the panel disposes it through the cancel path.
+            If Not Me.Visible Then cmdCancel_Click(Nothing, Nothing)
+        Catch ex As Exception
+            ErrorReporting()
+        End Try
+    End Sub
+End Class

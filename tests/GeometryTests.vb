@@ -1,0 +1,258 @@
+''' <summary>
+''' Contours built, split, reversed, saved and exported through the program's own adders.
+''' Angles are model angles: positive sweeps turn from +X towards +Y.
+''' </summary>
+Public Class GeometryTests
+
+    Private Shared Sub Near(ByVal Expected As Double, ByVal Actual As Double)
+        Assert.InRange(Actual, Expected - 0.01, Expected + 0.01)
+    End Sub
+
+    Private Shared Sub NearPoint(ByVal X As Double, ByVal Y As Double, ByVal Actual As PointF)
+        Near(X, Actual.X)
+        Near(Y, Actual.Y)
+    End Sub
+
+    <Fact>
+    Public Sub AddArc2Pt_TakesTheShortWayAndSignsTheRadius()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.addArc2Pt(New PointF(10, 0), New PointF(0, 10), New PointF(0, 0), 10)
+        c.addArc2Pt(New PointF(0, 10), New PointF(10, 0), New PointF(0, 0), 10)
+        Near(0, c.Elements(0).Startang)
+        Near(90, c.Elements(0).Arcang)
+        Near(10, c.Elements(0).Radius)
+        NearPoint(0, 10, c.Elements(0).Endpoint)
+        Near(90, c.Elements(1).Startang)
+        Near(-90, c.Elements(1).Arcang)
+        Near(-10, c.Elements(1).Radius)
+        NearPoint(0, 0, c.Elements(1).Centerpoint)
+        Assert.Equal(ElementType.Arc, c.Elements(1).Type)
+    End Sub
+
+    <Fact>
+    Public Sub AddArc3PtNC_RadiusSignIsTheDirection_SweepsPast180_FullCircle()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.AddArc3PtNC(New PointF(10, 0), New PointF(0, -10), New PointF(0, 0), 10)
+        c.AddArc3PtNC(New PointF(10, 0), New PointF(0, -10), New PointF(0, 0), -10)
+        c.AddArc3PtNC(New PointF(10, 0), New PointF(10, 0), New PointF(0, 0), -10, False, 0, 0, 0, True)
+        Near(270, c.Elements(0).Arcang)
+        Near(10, c.Elements(0).Radius)
+        Near(-90, c.Elements(1).Arcang)
+        Near(-10, c.Elements(1).Radius)
+        Near(-360, c.Elements(2).Arcang)
+        Near(-10, c.Elements(2).Radius)
+        NearPoint(0, 0, c.Elements(2).Centerpoint)
+        NearPoint(10, 0, c.Elements(2).Endpoint)
+        Near(2 * Math.PI * 10, c.Elements(2).Length)
+        ' The centre is put on the chord's bisector.
+        c.AddArc3PtNC(New PointF(10, 0), New PointF(-10, 0), New PointF(0.05, 0.04), 10)
+        NearPoint(0, 0.04, c.Elements(3).Centerpoint)
+        Near(180.46, c.Elements(3).Arcang)
+    End Sub
+
+    <Fact>
+    Public Sub SplitLine_FromStartOrEnd_KeepsTheGeometry()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.addLine(New PointF(0, 0), New PointF(10, 0), False, 4, 0, 2)
+        Assert.True(c.SplitLine(0, 3, True))
+        NearPoint(3, 0, c.Elements(0).Endpoint)
+        NearPoint(3, 0, c.Elements(1).Startpoint)
+        NearPoint(10, 0, c.Elements(1).Endpoint)
+        Near(2.6, c.Elements(0).Depth)
+        Near(2.6, c.Elements(1).Startdepth)
+        Assert.True(c.SplitLine(1, 2))
+        NearPoint(8, 0, c.Elements(1).Endpoint)
+        Assert.Equal(3, c.ElementCount)
+        Assert.False(c.SplitLine(2, 2))
+        Assert.False(c.SplitArc(0, 1, True))
+    End Sub
+
+    <Fact>
+    Public Sub SplitArc_AndSplitCircle_GiveTwoArcsOnTheSameCircle()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.AddArc3PtNC(New PointF(10, 0), New PointF(-10, 0), New PointF(0, 0), 10)
+        Assert.True(c.SplitArc(0, CSng(Math.PI * 10 / 2), True))
+        NearPoint(0, 10, c.Elements(0).Endpoint)
+        Near(90, c.Elements(0).Arcang)
+        Near(90, c.Elements(1).Startang)
+        Near(90, c.Elements(1).Arcang)
+        NearPoint(-10, 0, c.Elements(1).Endpoint)
+
+        Dim d As New aContour(Color.Black, Nothing)
+        d.addCircle(New PointF(0, 0), 10, New PointF(-10, 0), False)
+        Assert.True(d.SplitCircle(0, CSng(Math.PI * 10 / 2)))
+        Assert.Equal(2, d.ElementCount)
+        Assert.Equal(ElementType.Arc, d.Elements(0).Type)
+        Near(270, d.Elements(0).Arcang)
+        NearPoint(0, 10, d.Elements(0).Endpoint)
+        Near(90, d.Elements(1).Arcang)
+        NearPoint(-10, 0, d.Elements(1).Endpoint)
+        Assert.False(d.SplitCircle(0, 1))
+    End Sub
+
+    <Fact>
+    Public Sub AddReversedElement_RunsTheOtherWay()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.addArc2Pt(New PointF(10, 0), New PointF(0, 10), New PointF(0, 0), 10, 3, 0, 1)
+        c.addBezier(New PointF(0, 0), New PointF(3, 0), New PointF(1, 1), New PointF(2, 1), False)
+        Dim r As New aContour(Color.Black, Nothing)
+        r.AddReversedElement(c.Elements(1))
+        r.AddReversedElement(c.Elements(0))
+        NearPoint(3, 0, r.Elements(0).Startpoint)
+        NearPoint(2, 1, r.Elements(0).Curvepoints(1))
+        NearPoint(0, 0, r.Elements(0).Curvepoints(3))
+        NearPoint(0, 10, r.Elements(1).Startpoint)
+        NearPoint(10, 0, r.Elements(1).Endpoint)
+        Near(90, r.Elements(1).Startang)
+        Near(-90, r.Elements(1).Arcang)
+        Near(-10, r.Elements(1).Radius)
+        Near(3, r.Elements(1).Startdepth)
+        Near(1, r.Elements(1).Depth)
+        ' ReverseContour through theContours gives the same.
+        Dim t As New theContours(Color.Black, ContoursType.tmpContour)
+        t.Insertcontour(c)
+        t.ReverseContour(0)
+        NearPoint(3, 0, t.Contours(0).Elements(0).Startpoint)
+        NearPoint(0, 10, t.Contours(0).Elements(1).Startpoint)
+        Near(-90, t.Contours(0).Elements(1).Arcang)
+        NearPoint(10, 0, t.Contours(0).Elements(1).Endpoint)
+    End Sub
+
+    <Fact>
+    Public Sub AddCurve_EndsOnTheLastPoint_AndAdCurvePointExtendsIt()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.adCurvePoint(New PointF(0, 0))
+        c.adCurvePoint(New PointF(5, 5))
+        c.adCurvePoint(New PointF(10, 0))
+        Assert.Equal(1, c.ElementCount)
+        Assert.Equal(3, c.Elements(0).Curvepoints.Length)
+        NearPoint(10, 0, c.Elements(0).Endpoint)
+        Dim d As New aContour(Color.Black, Nothing)
+        d.addcurve(c.Elements(0).Curvepoints)
+        NearPoint(10, 0, d.Elements(0).Endpoint)
+        d.addLine(New PointF(10, 0), New PointF(20, 0))
+        d.DelElement(1)
+        Assert.Equal(1, d.ElementCount)
+    End Sub
+
+    <Fact>
+    Public Sub RotateAllProfiles_TurnsLinesAndArcsTogether()
+        TestSupport.Init()
+        Dim c As aContour = AllContours.Contours(AllContours.addContour())
+        c.addLine(New PointF(10, 0), New PointF(20, 0))
+        c.AddArc3PtNC(New PointF(20, 0), New PointF(30, 0), New PointF(25, 0), 5)
+        Dim Shapes As New DemoShapes
+        Shapes.RotateAllProfiles(90)
+        NearPoint(0, -10, c.Elements(0).Startpoint)
+        NearPoint(0, -20, c.Elements(0).Endpoint)
+        Dim a As aElement = c.Elements(1)
+        NearPoint(0, -25, a.Centerpoint)
+        NearPoint(0, -30, a.Endpoint)
+        Near(a.Centerpoint.X + 5 * Math.Cos(a.Startang * Math.PI / 180), a.Startpoint.X)
+        Near(a.Centerpoint.Y + 5 * Math.Sin(a.Startang * Math.PI / 180), a.Startpoint.Y)
+        Near(-5, a.Rectangle.X)
+        Near(-30, a.Rectangle.Y)
+    End Sub
+
+    <Fact>
+    Public Sub GetMaxRadiusCenterpointInContour_FindsTheLargestArc()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.addLine(New PointF(0, 0), New PointF(10, 0))
+        Assert.Equal(0.0F, GetMaxRadiusCenterpointInContour(c).Radius)
+        c.AddArc3PtNC(New PointF(10, 0), New PointF(10, 0), New PointF(5, 0), -5)
+        c.addArc2Pt(New PointF(2, 0), New PointF(0, 2), New PointF(0, 0), 2)
+        Dim e As aElement = GetMaxRadiusCenterpointInContour(c)
+        Near(5, e.Radius)
+        NearPoint(5, 0, e.Centerpoint)
+    End Sub
+
+    <Fact>
+    Public Sub P2P_SavedAndReadBack_KeepsLinesArcsCirclesAndBeziers()
+        TestSupport.Init()
+        Licences(LicenceType.CAMVIEW_Import_P2P) = True
+        OriFilename = ""
+        Dim c As aContour = AllContours.Contours(AllContours.addContour(Color.Red, Nothing))
+        c.addLine(New PointF(1.5, 2.25), New PointF(10, 2.25), False, 2, 0.5)
+        c.AddArc3PtNC(New PointF(10, 2.25), New PointF(10, 12.25), New PointF(10, 7.25), -5, False, 2)
+        c.addBezier(New PointF(10, 12.25), New PointF(0.5, 12.75), New PointF(7.5, 14.5), New PointF(2.5, 13.5), False, 1)
+        Dim d As aContour = AllContours.Contours(AllContours.addContour(Color.Red, Nothing))
+        d.addCircle(New PointF(30, 30), 4.5, New PointF(34.5, 30), False, 3)
+        Dim Name As String = Path.Combine(TestSupport.NewFolder(), "roundtrip.p2p")
+
+        SaveAsP2P(Name)
+        AllContours.Clear()
+        ReadP2PFile(Name)
+
+        Assert.Equal(2, AllContours.ContoursCount)
+        Dim r As aContour = AllContours.Contours(0)
+        Assert.Equal(3, r.ElementCount)
+        Assert.Equal(ElementType.Line, r.Elements(0).Type)
+        NearPoint(1.5, 2.25, r.Elements(0).Startpoint)
+        Near(2, r.Elements(0).Depth)
+        Near(0.5, r.Elements(0).LineWidth)
+        Assert.Equal(ElementType.Arc, r.Elements(1).Type)
+        NearPoint(10, 2.25, r.Elements(1).Startpoint)
+        NearPoint(10, 12.25, r.Elements(1).Endpoint)
+        Near(-180, r.Elements(1).Arcang)
+        Near(-5, r.Elements(1).Radius)
+        Assert.Equal(ElementType.Bezier, r.Elements(2).Type)
+        NearPoint(0.5, 12.75, r.Elements(2).Endpoint)
+        NearPoint(7.5, 14.5, r.Elements(2).Curvepoints(1))
+        NearPoint(2.5, 13.5, r.Elements(2).Curvepoints(2))
+        Dim e As aElement = AllContours.Contours(1).Elements(0)
+        Assert.Equal(ElementType.Circle, e.Type)
+        NearPoint(30, 30, e.Centerpoint)
+        Near(4.5, e.Radius)
+        Near(3, e.Depth)
+        NearPoint(34.5, 30, e.Startpoint)
+    End Sub
+
+    <Fact>
+    Public Sub DinExport_OfCurvesAndBeziers_LeavesAllContoursAsItWas()
+        TestSupport.Init()
+        Licences(LicenceType.CAMVIEW_Export_Din) = True
+        X_Axis_Direction = 1
+        Y_Axis_Direction = 1
+        MachineOrigin = New PointF(0, 0)
+        Dim c As aContour = AllContours.Contours(AllContours.addContour())
+        c.addcurve(New PointF() {New PointF(0, 0), New PointF(20, 10), New PointF(40, 0)}, 1)
+        c.addBezier(New PointF(40, 0), New PointF(60, 0), New PointF(45, 10), New PointF(55, 10), False, 1)
+        Dim Folder As String = TestSupport.NewFolder()
+        OriFilename = Path.Combine(Folder, "curve.dxf")
+        Dim v(50) As String
+        For i As Integer = 0 To 50
+            v(i) = ""
+        Next
+        v(1) = "105" : v(2) = "12000" : v(3) = "0" : v(4) = "0" : v(5) = "0" : v(6) = "0"
+        v(7) = "5" : v(8) = "5" : v(9) = "19" : v(10) = "90" : v(12) = "20" : v(17) = "True"
+        v(18) = "1" : v(20) = "0" : v(21) = "0" : v(23) = "1" : v(24) = "False" : v(25) = "50000"
+
+        Dim Exp As New DinExport
+        Exp.Z_Axis = 1
+        Exp.Batch(v, True)
+
+        Assert.Equal(1, AllContours.ContoursCount)
+        Assert.Equal(2, AllContours.Contours(0).ElementCount)
+        Dim Lines() As String = File.ReadAllLines(Path.Combine(Folder, "curve.din"))
+        Assert.Contains(Lines, Function(l) l.StartsWith("G2 ") Or l.StartsWith("G3 "))
+        Assert.Contains(Lines, Function(l) l.StartsWith("G2 X60 Y0") Or l.StartsWith("G3 X60 Y0") Or l.StartsWith("G1 X60 Y0"))
+    End Sub
+
+    <Fact>
+    Public Sub ConvertBezierSplineToArcs_FollowsEverySegment_AndLeavesAllContours()
+        TestSupport.Init()
+        Dim s As New aElement
+        s.Type = ElementType.Bezierspline
+        s.Curvepoints = New PointF() {New PointF(40, 0), New PointF(45, 10), New PointF(55, 10), New PointF(60, 0), New PointF(65, -10), New PointF(75, -10), New PointF(80, 0)}
+        Dim r As New aContour(Color.Black, Nothing)
+        ConvertBezierSplineToArcs(s, r)
+        Assert.Equal(0, AllContours.ContoursCount)
+        Assert.True(r.ElementCount > 1)
+        NearPoint(40, 0, r.FirstElement.Startpoint)
+        NearPoint(80, 0, r.LastElement.Endpoint)
+        For i As Integer = 1 To r.ElementCount - 1
+            NearPoint(r.Elements(i - 1).Endpoint.X, r.Elements(i - 1).Endpoint.Y, r.Elements(i).Startpoint)
+        Next
+    End Sub
+
+End Class
