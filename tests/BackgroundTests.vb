@@ -11,8 +11,8 @@ Public Class BackgroundTests
 
 #Region "Helpers"
     ''' <summary>Calls a private handler (sender, e) of Target.</summary>
-    Private Shared Sub Handler(ByVal Target As Object, ByVal Name As String, Optional ByVal e As EventArgs = Nothing)
-        Target.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Nothing, If(e, EventArgs.Empty)})
+    Private Shared Sub Handler(ByVal Target As Object, ByVal Name As String, Optional ByVal Sender As Object = Nothing, Optional ByVal e As EventArgs = Nothing)
+        Target.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Sender, If(e, EventArgs.Empty)})
     End Sub
 
     ''' <summary>Loads Pic as the background picture and opens a panel through its menu handler.</summary>
@@ -134,12 +134,14 @@ Public Class BackgroundTests
                 Pic.SetPixel(x, y, Color.FromArgb(x * 6, y * 8, 100))
             Next
         Next
+        Cutout_Type = 0
         Dim Panel As Global.CAMView.CutToSize_Properties = OpenPanel(Pic, "HintergrundZuschneidenToolStripMenuItem_Click", "CutToSize_Properties")
+        Assert.Equal(1, Cutout_Type) ' Rechteck, set when the panel's list is bound
         Assert.Equal(DrawStateEnum.CutToSize, DrawState)
         Panel.txtVal1.Text = "10"
-        Handler(Panel, "txtVal1_Validating1", New ComponentModel.CancelEventArgs())
+        Handler(Panel, "txtVal1_Validating1", Panel.txtVal1, New ComponentModel.CancelEventArgs())
         Panel.TxtVal2.Text = "6"
-        Handler(Panel, "TxtVal2_Validating1", New ComponentModel.CancelEventArgs())
+        Handler(Panel, "TxtVal2_Validating1", Panel.TxtVal2, New ComponentModel.CancelEventArgs())
 
         CutToSize_Properties_ClickPosition_Left(20, 15)
         Handler(Panel, "cmdOk_Click")
@@ -157,9 +159,9 @@ Public Class BackgroundTests
         Dim Panel As Global.CAMView.Cutout_Properties = OpenPanel(Picture(30, 20), "CutoutsToolStripMenuItem_Click", "Cutout_Properties")
         Panel.cmbForm.SelectedIndex = 0 ' Rechteck
         Panel.txtVal1.Text = "10"
-        Handler(Panel, "txtVal1_Validating", New ComponentModel.CancelEventArgs())
+        Handler(Panel, "txtVal1_Validating", Panel.txtVal1, New ComponentModel.CancelEventArgs())
         Panel.TxtVal2.Text = "10"
-        Handler(Panel, "TxtVal2_Validating", New ComponentModel.CancelEventArgs())
+        Handler(Panel, "TxtVal2_Validating", Panel.TxtVal2, New ComponentModel.CancelEventArgs())
 
         Cutout_Properties_ClickPosition_Left(15, 5)
         Handler(Panel, "cmdOk_Click")

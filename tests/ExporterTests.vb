@@ -222,15 +222,15 @@ Public Class ExporterTests
 
     <Fact>
     Public Sub LaunchMachine_RunsEveryUsedExporterBlind()
-        Dim Name As String = Setup(101, 102, 104, 105, 107, 108, 109)
+        Dim Name As String = Setup(100, 101, 102, 104, 105, 107, 108, 109)
         Dim Config As New MachConfigClass
-        For Each Block As String In {"DIN", "Morbidelli", "NotAnExporter", "NC_FRS", "NC_Hops", "RANC_3M", "Reichenbacher", "WoodWoop"}
+        For Each Block As String In {"DIN", "Morbidelli", "NotAnExporter", "NC_FRS", "NC_Hops", "RANC_3M", "Reichenbacher", "WoodWoop", "DXF"}
             Dim n As Integer = Config.Add_PPC_Configuration()
             Config.PostprocessorConfigurations(n).PPCName = Block
             Config.PostprocessorConfigurations(n).Value = Values()
         Next
         Assert.True(Config.LaunchMachine(True))
-        For Each Ext As String In {".din", ".xxl", ".frg", ".hop", ".nc", ".mpf", ".mpr"}
+        For Each Ext As String In {".din", ".xxl", ".frg", ".hop", ".nc", ".mpf", ".mpr", ".dxf"}
             Assert.True(File.Exists(Name & Ext), Ext)
         Next
         Assert.Contains("G1 X50 Y20 Z-1", File.ReadAllLines(Name & ".din"))

@@ -172,14 +172,16 @@ Public Class ImportTests
     <InlineData(9, 125, 10)>
     Public Sub EsabEssiReadsCutsAndArcs(ByVal Nr As Integer, ByVal Lic As Integer, ByVal Divider As Single)
         TestSupport.Init()
-        Read("esabessi_" & Nr, Lic, "part.esi", "81", "7", "+1000+0", "+2000+0+500+0-", "8")
+        Read("esabessi_" & Nr, Lic, "part.esi", "81", "7", "+1000+0", "+2000+0+500+0-")
         Dim Lines = Elements(CNFileContours, Global.CAMView.ElementType.Line)
         AssertLine(Lines.Last, 0, 0, 1000 / Divider, 0)
-        Dim Dump As String = String.Join(" | ", CNFileContours.Contours.Select(Function(c) c.ToolType.ToString & ": " & String.Join(", ", c.Elements.Select(Function(e) e.Type.ToString & "(" & e.Startpoint.ToString & e.Endpoint.ToString & e.Centerpoint.ToString & e.Radius & "/" & e.Arcang & ")"))))
-        Assert.True(False, Dump)
-        Dim Arc = Elements(CNFileContours, Global.CAMView.ElementType.Arc).Single
-        AssertPt(1500 / Divider, 0, Arc.Centerpoint)
-        AssertPt(2000 / Divider, 0, Arc.Endpoint)
+        ' Essi 6-9 may split the arc where they insert height-control commands
+        Dim Arcs = Elements(CNFileContours, Global.CAMView.ElementType.Arc)
+        AssertPt(1000 / Divider, 0, Arcs.First.Startpoint)
+        AssertPt(2000 / Divider, 0, Arcs.Last.Endpoint)
+        For Each Arc In Arcs
+            AssertPt(1500 / Divider, 0, Arc.Centerpoint)
+        Next
     End Sub
 
     ' ---- the rules ----

@@ -35,7 +35,7 @@ Partial Public Class AlphaToolShapes
     Dim DoSpecial As Boolean
 
 
-    Dim ToolColors() As Color
+    Dim ToolColors() As Color = {Color.Goldenrod, Color.Silver, Color.DimGray}
 
     ''' <summary>
     ''' Loaded from ToolInfoClass as Single. DrawToolshape overwrites several of them per tool type

@@ -75,6 +75,15 @@ Public Class DXFExport
 		cmdOk_Click(Nothing, Nothing)
 	End Sub
 
+	Dim RunBlind As Boolean
+	' Machine configurations set Z_Axis on every exporter; a DXF drawing has no use for it.
+	Public Property Z_Axis As Object
+
+	Public Sub Batch(ByVal Values() As String, Optional ByVal BlindMode As Boolean = False)
+		RunBlind = BlindMode
+		cmdOk_Click(Nothing, Nothing)
+	End Sub
+
 	''' <summary>
 	''' Every outcome, including a missing licence, ends with the panel disposing itself.
 	''' </summary>
@@ -95,7 +104,12 @@ Public Class DXFExport
 			SaveDxf.FileName = Path.GetFileNameWithoutExtension(OriFilename)
 		End If
 		Dim res As DialogResult
-		res = SaveDxf.ShowDialog()
+		If RunBlind And OriFilename <> "" Then
+			res = DialogResult.OK
+			SaveDxf.FileName = Path.Combine(SaveDxf.InitialDirectory, SaveDxf.FileName & ".dxf")
+		Else
+			res = SaveDxf.ShowDialog()
+		End If
 		If res = System.Windows.Forms.DialogResult.OK Or res = System.Windows.Forms.DialogResult.Yes Then
 			CreateDxf(SaveDxf.FileName, "")
 			' Remembered so the next dialog opens in the same folder with the same name.
