@@ -108,9 +108,10 @@ Errorhandler:
 
         Dim defaultScale As Double
 
-        ' The origin sits 10% in from the left and halfway down the drawpad.
+        ' The origin sits 10% in from the left and from the top of the drawpad, and the box's
+        ' top-left corner is moved onto it (PBScalePosition is in drawing units).
         PBOrigin.X = CAMView.PBDraw.Width * 0.1
-        PBOrigin.Y = CAMView.PBDraw.Height * 0.5
+        PBOrigin.Y = CAMView.PBDraw.Height * 0.1
         PBScalePosition.X = 0
         PBScalePosition.Y = 0
 
@@ -126,10 +127,10 @@ Errorhandler:
                 defaultScale = CAMView.PBDraw.Height / Box.Height * 0.8
             End If
             If Box.X <> 0 Then
-                PBScalePosition.X = Box.X * defaultScale
+                PBScalePosition.X = Box.X
             End If
             If Box.Y <> 0 Then
-                PBScalePosition.Y = Box.Y * defaultScale
+                PBScalePosition.Y = Box.Y
             End If
         End If
         ' A visible picture must fit too: its scale replaces the box scale when smaller, and
