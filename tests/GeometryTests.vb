@@ -255,4 +255,32 @@ Public Class GeometryTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub LeftClicks_CommitWhatTheDrawStatePreviews()
+        TestSupport.Init()
+        DrawState = DrawStateEnum.Line
+        DrawingFunctions.ClickPosition_Left(0, 0)
+        DrawingFunctions.MouseMove(10, 5)
+        Assert.Equal(1, PreviewContour.ContoursCount)
+        DrawingFunctions.ClickPosition_Left(10, 5)
+        DrawState = DrawStateEnum.Arc3Pt
+        For Each p As PointF In {New PointF(10, 0), New PointF(0, 10), New PointF(-10, 0)}
+            DrawingFunctions.ClickPosition_Left(p.X, p.Y)
+        Next
+        DrawState = DrawStateEnum.Spline
+        DrawingFunctions.ClickPosition_Left(0, 0)
+        DrawingFunctions.MouseMove(5, 5)
+        DrawingFunctions.MouseMove(10, 0)
+        DrawingFunctions.ClickPosition_Right(10, 0)
+        DrawState = DrawStateEnum.NoAction
+        Assert.Equal(3, AllContours.ContoursCount)
+        NearPoint(10, 5, AllContours.Contours(0).Elements(0).Endpoint)
+        Dim Arc As aElement = AllContours.Contours(1).Elements(0)
+        Assert.Equal(ElementType.Arc, Arc.Type)
+        NearPoint(0, 0, Arc.Centerpoint)
+        Near(10, Math.Abs(Arc.Radius))
+        Assert.Equal(ElementType.Curve, AllContours.Contours(2).Elements(0).Type)
+        Assert.Equal(0, PreviewContour.ContoursCount)
+    End Sub
+
 End Class

@@ -21,6 +21,24 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ZoomFitShowsTheWholeDrawingAndZoomSteps()
+        TestSupport.Init()
+        Dim c As Integer = Global.CAMView.Vars.AllContours.addContour()
+        Global.CAMView.Vars.AllContours.Contours(c).addLine(New PointF(200, -300), New PointF(500, -100))
+        Global.CAMView.FuncHintergrund.ZoomBest()
+        Dim Pad As Size = TestSupport.MainForm.PBDraw.Size
+        For Each p As PointF In {New PointF(200, -300), New PointF(500, -100)}
+            Dim x As Double = Global.CAMView.Vars.PBOrigin.X + (p.X - Global.CAMView.Vars.PBScalePosition.X) * Global.CAMView.Vars.PBScale
+            Dim y As Double = Global.CAMView.Vars.PBOrigin.Y + (p.Y - Global.CAMView.Vars.PBScalePosition.Y) * Global.CAMView.Vars.PBScale
+            Assert.InRange(x, 0, Pad.Width)
+            Assert.InRange(y, 0, Pad.Height)
+        Next
+        Dim Fit As Double = Global.CAMView.Vars.PBScale
+        TestSupport.MainForm.ZoomToolStripMenuItem.PerformClick()
+        Assert.True(Global.CAMView.Vars.PBScale > Fit)
+    End Sub
+
+    <Fact>
     Public Sub ClosingSavesTheSettings()
         TestSupport.Init()
         Dim Closing As MethodInfo = GetType(Global.CAMView.CAMView).GetMethod("CAMView_HandleDestroyed", BindingFlags.NonPublic Or BindingFlags.Instance)
