@@ -304,6 +304,7 @@ ErrorHandler:
             GBEigenschaften.Controls.Add(MultiFilesForm)
             MultiFilesForm.Dock = DockStyle.Fill
             MultiFilesForm.Init()
+            MultiFilesForm.Visible = True
         End If
         lblInfo.Text = ""
         Exit Sub

@@ -45,7 +45,7 @@ Module DemoShapes_CSV
           PunchContours.Clear()
           LaserContours.Clear()
           GravContours.Clear()
-          GravContours.Clear()
+          CNFileContours.Clear()
           If myDemoShapes.DrawShapeToFile(aInfo) Then
             ' An empty path falls back to OutputDir, which defaults to an empty string.
             If aInfo.Filepath = "" Then
@@ -77,7 +77,7 @@ Module DemoShapes_CSV
       PunchContours.Clear()
       LaserContours.Clear()
       GravContours.Clear()
-      GravContours.Clear()
+      CNFileContours.Clear()
       ShapeInfos.Clear()
       myStream = New StreamReader(Filename)
 

@@ -346,8 +346,12 @@ Module Kimla
                 End If
 
             End If
+            If Not ContourStarted Then
+                ActCtr = IniFileContours(PartNum).addContour(Nothing, Nothing)
+                ContourStarted = True
+            End If
 
-            IniFileContours(PartNum).Contours(ActCtr).addArc2Pt(LastPos, New PointF(xVal, yVal), New PointF(Xcenter, Ycenter), Restag, zval, actWidth, actWidth)
+            IniFileContours(PartNum).Contours(ActCtr).AddArc3PtNC(LastPos, New PointF(xVal, yVal), New PointF(Xcenter, Ycenter), If(Cw, -Restag, Restag), False, zval, actWidth, actWidth)
         End If
         LastPos.X = xVal
         LastPos.Y = yVal

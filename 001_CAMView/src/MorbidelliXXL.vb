@@ -158,7 +158,7 @@ Module MorbidelliXXL
         Next
         If FixedWidth > 0 Then Width = FixedWidth Else Width = Pz * WidthFactor
         Radius = CSng(Math.Sqrt((Px - Kx) ^ 2 + (Py - Ky) ^ 2))
-        If Add Then GravContours.Contours(ActCtr).addArc2Pt(LastPos, New PointF(Px, Py), New PointF(Kx, Ky), Radius, Pz, Width, Width)
+        If Add Then GravContours.Contours(ActCtr).AddArc3PtNC(LastPos, New PointF(Px, Py), New PointF(Kx, Ky), If(Cw, -Radius, Radius), False, Pz, Width, Width)
         LastPos.X = Px : LastPos.Y = Py
     End Sub
 End Module

@@ -294,7 +294,7 @@ Module Multicam
             ' (0,0) give 10.
             NewR = Math.Sqrt(((NewX - NewI) ^ 2) + ((NewY - NewJ) ^ 2))
         End If
-        If Add Then GravContours.Contours(ActCtr).addArc2Pt(LastPos, New PointF(NewX, NewY), New PointF(NewI, NewJ), NewR, NewZ, NewWidth, NewWidth)
+        If Add Then GravContours.Contours(ActCtr).AddArc3PtNC(LastPos, New PointF(NewX, NewY), New PointF(NewI, NewJ), If(Cw, -NewR, NewR), False, NewZ, NewWidth, NewWidth)
 
         LastPos.X = NewX
         LastPos.Y = NewY

@@ -953,6 +953,7 @@ errhandler: : Call ErrorReporting()
                 Exit Sub
             End If
             InitDecSep()
+            CNFileContours.Clear()
             Zip.ExtractZipFile(Filename, Environ("TEMP"))
 
             If System.IO.File.Exists(Environ("TEMP") & "\" & Path.GetFileNameWithoutExtension(Filename) & ".jpeg") Then

@@ -37,7 +37,7 @@ Module Zip
 
     Public Sub ExtractZipFile(ByVal zipFilename As String, ByVal Destinationfolder As String)
 
-        Using zipPackage As System.IO.Packaging.Package = Package.Open(zipFilename, FileMode.Open)
+        Using zipPackage As System.IO.Packaging.Package = Package.Open(zipFilename, FileMode.Open, FileAccess.Read)
             For Each part As PackagePart In zipPackage.GetParts()
                 ' Each part is named after the zip plus the part's own extension. So "job.zip"
                 ' holding "a.cnc" writes "\job.cnc", and parts that share an extension overwrite
