@@ -68,8 +68,11 @@ Namespace Microsoft.Reporting.WinForms
             MyBase.OnPaint(e)
             Dim y As Single = 4
             Dim h As Single = Font.GetHeight(e.Graphics) + 2
+            ' An own format: under Mono, DrawString without one uses the shared GenericDefault,
+            ' whose line alignment the drawing code changes.
+            Dim Layout As New StringFormat
             For Each k As String In mLocalReport.Parameters.Keys
-                e.Graphics.DrawString(k & ": " & mLocalReport.Parameters(k), Font, Brushes.Black, 4, y)
+                e.Graphics.DrawString(k & ": " & mLocalReport.Parameters(k), Font, Brushes.Black, 4, y, Layout)
                 y += h
             Next
             Dim picPath As String = mLocalReport.Parameters("rpPicturePath")
