@@ -237,6 +237,18 @@ Public Class ExporterTests
     End Sub
 
     <Fact>
+    Public Sub ShippedMachineConfiguration_IsInTheMenuAndRuns()
+        Dim Name As String = Setup(101)
+        ' read the shipped configurations again, as the program's start does
+        GetConfigurations()
+        Dim Item As ToolStripItem = TestSupport.MainForm.MachineConfigurationsToolStripMenuItem.DropDownItems("MachConfig1ToolStripMenuItem1")
+        Assert.Equal("DIN", Item.Text)
+        Assert.True(PPC_Configuration(1).LaunchMachine(True))
+        ' the shipped tool angle 60 gives depth 1 / tan(30)
+        Assert.Contains("G1 X50 Y20 Z-1.732", File.ReadAllLines(Name & ".din"))
+    End Sub
+
+    <Fact>
     Public Sub Rule_AxisDirectionsAndOrigin()
         Setup(101)
         X_Axis_Direction = -1

@@ -15,6 +15,8 @@ Public Module TestSupport
             Started = True
             MainForm.Show()
             Application.DoEvents()
+            Dim Watch As New Thread(AddressOf CloseForgottenDialogs) With {.IsBackground = True}
+            Watch.Start()
         End If
         For i As Integer = 0 To UBound(Global.CAMView.Licence.Licences)
             Global.CAMView.Licence.Licences(i) = False
@@ -22,6 +24,25 @@ Public Module TestSupport
         For Each c As Global.CAMView.theContours In {Global.CAMView.Vars.AllContours, Global.CAMView.Vars.GravContours, Global.CAMView.Vars.LaserContours, Global.CAMView.Vars.PunchContours, Global.CAMView.Vars.PreviewContour, Global.CAMView.Vars.CutoutContour, Global.CAMView.Vars.CNFileContours, Global.CAMView.Vars.CutToSizeContour}
             c.Clear()
         Next
+    End Sub
+
+    ''' <summary>
+    ''' A modal window that no test closes (an unexpected message box) is closed after a few
+    ''' seconds, so that the test fails instead of the run hanging.
+    ''' </summary>
+    Private Sub CloseForgottenDialogs()
+        Dim Seen As New List(Of Form)
+        Do
+            Thread.Sleep(3000)
+            Try
+                Dim Open As List(Of Form) = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                For Each f As Form In Open.Where(Function(x) Seen.Contains(x))
+                    f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                Next
+                Seen = Open
+            Catch
+            End Try
+        Loop
     End Sub
 
     Public ReadOnly Property MainForm As Global.CAMView.CAMView
