@@ -56,6 +56,20 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub PictureOpensAsBackground()
+        TestSupport.Init()
+        Dim FileName As String = Path.Combine(TestSupport.NewFolder(), "plate.png")
+        Using Pic As New Bitmap(30, 20)
+            Pic.SetPixel(5, 5, Color.Red)
+            Pic.Save(FileName, Imaging.ImageFormat.Png)
+        End Using
+        Global.CAMView.Utils.ReadGeoFile(FileName, "bilddateien")
+        Assert.Equal(New Size(30, 20), PBPicture.Size)
+        Assert.Equal(Color.Red.ToArgb, Oripic.GetPixel(5, 5).ToArgb)
+        Assert.True(PBPictureVisible)
+    End Sub
+
+    <Fact>
     Public Sub ActIniReadsPartsIntoTheFileList()
         TestSupport.Init()
         Read("act-ini", LicenceType.CAMVIEW_Import_INI, "part.ini", "*id", "TEIL1", "*ge", "0 0 0 0 10 0", "1 0 10 0 20 0 15 0 1", "/end")
