@@ -9,6 +9,16 @@ Public Class NC_Hops
     Private DecSeparator As Char = "."c
     Private myZ_Axis_Direction As Integer = 1
     Private RunBlind As Boolean
+    ' WoodWoop writes through this panel with its own licence and file type.
+    Protected LicenceNr As Integer = 104
+    Protected FileFilter As String = "NC-Hops-Datei|*.hop"
+
+    ' The registry key of the panel's settings; read while the panel is built.
+    Protected Overridable ReadOnly Property SettingsKey As String
+        Get
+            Return "NC_Hops"
+        End Get
+    End Property
 
     ' Defines the Z-Axis direction
     Property Z_Axis()
@@ -66,13 +76,13 @@ ErrorHandler:
         Dim result As DialogResult
         On Error GoTo ErrorHandler
 
-        If Not Licences(104) Then
+        If Not Licences(LicenceNr) Then
             MsgBox("Keine Lizenz!")
             Me.Dispose()
             Exit Sub
         End If
 
-        SaveNC_Hops.Filter = "NC-Hops-Datei|*.hop"
+        SaveNC_Hops.Filter = FileFilter
         SaveNC_Hops.FileName = ""
         If OriFilename <> "" Then
             SaveNC_Hops.InitialDirectory = Path.GetDirectoryName(OriFilename)
@@ -81,12 +91,12 @@ ErrorHandler:
         ' Blind mode skips the dialog when the original file gives both a directory and a name.
         If RunBlind And SaveNC_Hops.InitialDirectory <> "" And SaveNC_Hops.FileName <> "" Then
             result = DialogResult.OK
-            SaveNC_Hops.FileName = Path.Combine(SaveNC_Hops.InitialDirectory, SaveNC_Hops.FileName & ".hop")
+            SaveNC_Hops.FileName = Path.Combine(SaveNC_Hops.InitialDirectory, SaveNC_Hops.FileName & "." & SaveNC_Hops.DefaultExt)
         Else
             result = SaveNC_Hops.ShowDialog()
         End If
         If result = DialogResult.OK Or result = DialogResult.Yes Then
-            CreateHops(SaveNC_Hops.FileName)
+            CreateProgram(SaveNC_Hops.FileName)
             OriFilename = SaveNC_Hops.FileName
         End If
         SaveSettings()
@@ -97,7 +107,7 @@ ErrorHandler:
         Resume Next
     End Sub
 
-    Private Sub CreateHops(ByVal Filename As String)
+    Protected Overridable Sub CreateProgram(ByVal Filename As String)
         Dim Output As StreamWriter
         On Error GoTo ErrorHandler
         If Trim(Filename) = "" Then Exit Sub
@@ -181,13 +191,13 @@ ErrorHandler:
         Output.WriteLine("G01 (" & GetX(aPoint.X) & "," & GetY(aPoint.Y) & "," & GetZ() & "," & txtFeed.Text & ",0,0)")
     End Sub
 
-    Private Function GetValue(ByVal Value As Single) As String
+    Protected Function GetValue(ByVal Value As Single) As String
         Return GetPositionString(CSng(Math.Round(Value, 3)), DecSeparator, "")
     End Function
-    Private Function GetX(ByVal Pos As Single) As String
+    Protected Function GetX(ByVal Pos As Single) As String
         Return GetPositionString(GetMachinePosition_X(Pos, 3), DecSeparator, "")
     End Function
-    Private Function GetY(ByVal Pos As Single) As String
+    Protected Function GetY(ByVal Pos As Single) As String
         Return GetPositionString(GetMachinePosition_Y(Pos, 3), DecSeparator, "")
     End Function
     Private Function GetZ() As String
@@ -197,7 +207,7 @@ ErrorHandler:
 
     Private Sub SaveSettings()
         Try
-            Dim myKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(RegFolder & "\NC_Hops")
+            Dim myKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(RegFolder & "\" & SettingsKey)
             myKey.SetValue("txtTool", txtTool.Text)
             myKey.SetValue("txtSpindle", txtSpindle.Text)
             myKey.SetValue("txtFeed", txtFeed.Text)
@@ -214,7 +224,7 @@ ErrorHandler:
 
     Private Sub LoadSetting()
         Try
-            Dim myKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\NC_Hops")
+            Dim myKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\" & SettingsKey)
             If myKey Is Nothing Then Exit Sub
             txtTool.Text = myKey.GetValue("txtTool", "105")
             txtSpindle.Text = myKey.GetValue("txtSpindle", "18000")

@@ -4,100 +4,28 @@ Imports System.IO
 ''' Writes the drawing as a Homag WoodWop program (.mpr): the header and the workpiece, per contour
 ''' a section ]n with its start point KP, lines KL and arcs KA (DS 0 clockwise, 1 counter-clockwise,
 ''' absolute centre I/J), and per contour a milling macro with the panel tool, spindle, feed and depth.
+''' It is the NC_Hops panel with its own licence, file type, settings key and writer.
 ''' </summary>
 Public Class WoodWoop
-    Private DecSeparator As Char = "."c
-    Private myZ_Axis_Direction As Integer = 1
-    Private RunBlind As Boolean
-
-    ' Defines the Z-Axis direction
-    Property Z_Axis()
-        Get
-            Return myZ_Axis_Direction
-        End Get
-        Set(ByVal value)
-            myZ_Axis_Direction = value
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Values(1) tool, 2 spindle, 7 feed, 9 plate Z and 23 depth. Missing indices keep the loaded
-    ''' settings. The export then runs as if OK had been pressed; BlindMode skips the save dialog.
-    ''' </summary>
-    Public Sub Batch(ByVal Values() As String, Optional ByVal BlindMode As Boolean = False)
-        RunBlind = BlindMode
-        If UBound(Values) >= 1 Then txtTool.Text = Values(1)
-        If UBound(Values) >= 2 Then txtSpindle.Text = Values(2)
-        If UBound(Values) >= 7 Then txtFeed.Text = Values(7)
-        If UBound(Values) >= 9 Then txtPlatteZ.Text = Values(9)
-        If UBound(Values) >= 23 Then txtDepth.Text = Values(23)
-        cmdOk_Click(Nothing, Nothing)
-    End Sub
+    Inherits NC_Hops
 
     Public Sub New()
-        Dim Boxsize As RectangleF
-
-        On Error GoTo ErrorHandler
-        InitializeComponent()
-
-        ' Plate X and Y come from the drawing's bounding box, as in the sibling exporters.
-        Dim myFlag As Boolean = PBPictureVisible
-        PBPictureVisible = True
-        Boxsize = getTotalBox()
-        PBPictureVisible = myFlag
-        txtPlatteX.Text = CInt(Boxsize.Width).ToString
-        txtPlatteY.Text = CInt(Boxsize.Height).ToString
-
-        LoadSetting()
-
+        MyBase.New()
+        Me.Name = "WoodWoop"
+        LicenceNr = 105
+        FileFilter = "WoodWop-Datei|*.mpr"
+        SaveNC_Hops.DefaultExt = "mpr"
+        SaveNC_Hops.Title = "Ausgabe WoodWop-Datei"
         CAMView.lblStatus.Text = "Export WoodWop"
-        Translate_Childform(Me)
-        Exit Sub
-ErrorHandler:
-        ErrorReporting()
-        Resume Next
     End Sub
 
-    Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Dispose()
-    End Sub
+    Protected Overrides ReadOnly Property SettingsKey As String
+        Get
+            Return "WoodWoop"
+        End Get
+    End Property
 
-    Private Sub cmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-        Dim result As DialogResult
-        On Error GoTo ErrorHandler
-
-        If Not Licences(105) Then
-            MsgBox("Keine Lizenz!")
-            Me.Dispose()
-            Exit Sub
-        End If
-
-        SaveWoodWoop.Filter = "WoodWop-Datei|*.mpr"
-        SaveWoodWoop.FileName = ""
-        If OriFilename <> "" Then
-            SaveWoodWoop.InitialDirectory = Path.GetDirectoryName(OriFilename)
-            SaveWoodWoop.FileName = Path.GetFileNameWithoutExtension(OriFilename)
-        End If
-        ' Blind mode skips the dialog when the original file gives both a directory and a name.
-        If RunBlind And SaveWoodWoop.InitialDirectory <> "" And SaveWoodWoop.FileName <> "" Then
-            result = DialogResult.OK
-            SaveWoodWoop.FileName = Path.Combine(SaveWoodWoop.InitialDirectory, SaveWoodWoop.FileName & ".mpr")
-        Else
-            result = SaveWoodWoop.ShowDialog()
-        End If
-        If result = DialogResult.OK Or result = DialogResult.Yes Then
-            CreateMpr(SaveWoodWoop.FileName)
-            OriFilename = SaveWoodWoop.FileName
-        End If
-        SaveSettings()
-        Me.Dispose()
-        Exit Sub
-ErrorHandler:
-        ErrorReporting()
-        Resume Next
-    End Sub
-
-    Private Sub CreateMpr(ByVal Filename As String)
+    Protected Overrides Sub CreateProgram(ByVal Filename As String)
         Dim Output As StreamWriter
         Dim ContourNr As Integer = 0
         Dim ElementNr As Integer
@@ -226,60 +154,8 @@ ErrorHandler:
         Output.WriteLine("Z=0")
     End Sub
 
-    Private Function GetValue(ByVal Value As Single) As String
-        Return GetPositionString(CSng(Math.Round(Value, 3)), DecSeparator, "")
-    End Function
-    Private Function GetX(ByVal Pos As Single) As String
-        Return GetPositionString(GetMachinePosition_X(Pos, 3), DecSeparator, "")
-    End Function
-    Private Function GetY(ByVal Pos As Single) As String
-        Return GetPositionString(GetMachinePosition_Y(Pos, 3), DecSeparator, "")
-    End Function
     Private Function GetZ() As String
         ' The milling depth TI is the panel depth; direction -1 writes it negative.
-        Return GetValue(getSVal(txtDepth.Text, 0) * myZ_Axis_Direction)
+        Return GetValue(getSVal(txtDepth.Text, 0) * Z_Axis)
     End Function
-
-    Private Sub SaveSettings()
-        Try
-            Dim myKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(RegFolder & "\WoodWoop")
-            myKey.SetValue("txtTool", txtTool.Text)
-            myKey.SetValue("txtSpindle", txtSpindle.Text)
-            myKey.SetValue("txtFeed", txtFeed.Text)
-            myKey.SetValue("txtDepth", txtDepth.Text)
-            myKey.SetValue("txtPlatteZ", txtPlatteZ.Text)
-            myKey.SetValue("ZDirection", myZ_Axis_Direction)
-            myKey.Flush()
-            myKey.Close()
-            myKey.Dispose()
-        Catch ex As Exception
-            ErrorReporting()
-        End Try
-    End Sub
-
-    Private Sub LoadSetting()
-        Try
-            Dim myKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\WoodWoop")
-            If myKey Is Nothing Then Exit Sub
-            txtTool.Text = myKey.GetValue("txtTool", "105")
-            txtSpindle.Text = myKey.GetValue("txtSpindle", "18000")
-            txtFeed.Text = myKey.GetValue("txtFeed", "5")
-            txtDepth.Text = myKey.GetValue("txtDepth", "1")
-            txtPlatteZ.Text = myKey.GetValue("txtPlatteZ", "19")
-            myZ_Axis_Direction = myKey.GetValue("ZDirection", 1)
-            myKey.Close()
-            myKey.Dispose()
-        Catch ex As Exception
-            ErrorReporting()
-        End Try
-    End Sub
-
-    Private Sub WoodWoop_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
-        Try
-            ' Hiding the panel disposes it through the cancel path.
-            If Not Me.Visible Then cmdCancel_Click(Nothing, Nothing)
-        Catch ex As Exception
-            ErrorReporting()
-        End Try
-    End Sub
 End Class
