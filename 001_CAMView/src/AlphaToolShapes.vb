@@ -870,27 +870,10 @@ Exit_Err:
     End Sub
 
     ''' <summary>
-    ''' Turns the whole profile by myRotAngle about 0,0, the way GraphCalc.RotatePoints turns
-    ''' points. Arcs turn their centre, Rectangle and start angle with it.
+    ''' Turns the whole profile by myRotAngle about 0,0.
     ''' </summary>
     Private Sub RotateProfile(ByRef actContour As aContour)
-        Dim ix As Integer
-        Dim pts() As PointF
-
-        If myRotAngle = 0 Then Exit Sub
-        For ix = 0 To actContour.Elements.Count - 1
-            If Not actContour.Elements(ix) Is Nothing Then
-                pts = {actContour.Elements(ix).Startpoint, actContour.Elements(ix).Endpoint, actContour.Elements(ix).Centerpoint}
-                GraphCalc.RotatePoints(pts, New PointF(0, 0), myRotAngle)
-                actContour.Elements(ix).Startpoint = pts(0)
-                actContour.Elements(ix).Endpoint = pts(1)
-                If actContour.Elements(ix).Type = ElementType.Arc Then
-                    actContour.Elements(ix).Centerpoint = pts(2)
-                    actContour.Elements(ix).Startang = GraphCalc.GetAng360(actContour.Elements(ix).Startang - myRotAngle)
-                    actContour.Elements(ix).Rectangle.Location = New PointF(pts(2).X - Math.Abs(actContour.Elements(ix).Radius), pts(2).Y - Math.Abs(actContour.Elements(ix).Radius))
-                End If
-            End If
-        Next
+        GraphCalc.RotateContour(actContour, myRotAngle)
     End Sub
 
 End Class

@@ -1050,31 +1050,12 @@ ErrorOut:
     End Sub
 
     ''' <summary>
-    ''' Turn all elements about 0,0 by Values.RotAngle, the way GraphCalc.RotatePoints turns points
+    ''' Turn all elements about 0,0 by Values.RotAngle
     ''' </summary>
     ''' <param name="actContour">Contour to manipulate</param>
     ''' <param name="Values">Angle Value</param>
     Private Sub RotateProfile(ByRef actContour As aContour, ByRef Values As ShapeInfoClass)
-        Dim i As Integer
-        Dim pts() As PointF
-
-        '- check if rotation is necessary
-        If Values.RotAngle = 0 Then Exit Sub
-
-        For i = 0 To (actContour.Elements.Count - 1)
-            If Not actContour.Elements(i) Is Nothing Then
-                pts = {actContour.Elements(i).Startpoint, actContour.Elements(i).Endpoint, actContour.Elements(i).Centerpoint}
-                GraphCalc.RotatePoints(pts, New PointF(0, 0), CSng(Values.RotAngle))
-                actContour.Elements(i).Startpoint = pts(0)
-                actContour.Elements(i).Endpoint = pts(1)
-                If actContour.Elements(i).Type = ElementType.Arc Then
-                    actContour.Elements(i).Centerpoint = pts(2)
-                    actContour.Elements(i).Startang = GraphCalc.GetAng360(actContour.Elements(i).Startang - Values.RotAngle)
-                    actContour.Elements(i).Rectangle.Location = New PointF(pts(2).X - Math.Abs(actContour.Elements(i).Radius), pts(2).Y - Math.Abs(actContour.Elements(i).Radius))
-                End If
-            End If
-        Next
-
+        GraphCalc.RotateContour(actContour, CSng(Values.RotAngle))
     End Sub
 
     ''' <summary>

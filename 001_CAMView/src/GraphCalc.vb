@@ -752,6 +752,29 @@ L0:
 
     End Sub
     ''' <summary>
+    ''' Turns every element of the contour by Angle about 0,0, the way RotatePoints turns points.
+    ''' Arcs turn their centre, Rectangle and start angle with it.
+    ''' </summary>
+    Public Sub RotateContour(ByRef actContour As aContour, ByVal Angle As Single)
+        Dim pts() As PointF
+
+        If Angle = 0 Then Exit Sub
+        For Each Elmt As aElement In actContour.Elements
+            If Not Elmt Is Nothing Then
+                pts = {Elmt.Startpoint, Elmt.Endpoint, Elmt.Centerpoint}
+                RotatePoints(pts, New PointF(0, 0), Angle)
+                Elmt.Startpoint = pts(0)
+                Elmt.Endpoint = pts(1)
+                If Elmt.Type = ElementType.Arc Then
+                    Elmt.Centerpoint = pts(2)
+                    Elmt.Startang = GetAng360(Elmt.Startang - Angle)
+                    Elmt.Rectangle.Location = New PointF(pts(2).X - Math.Abs(Elmt.Radius), pts(2).Y - Math.Abs(Elmt.Radius))
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The points are changed in place in the array.
     ''' </summary>
     Public Sub RotatePoints(ByRef points() As PointF, ByVal Origin As PointF, ByVal Angle As Single)
