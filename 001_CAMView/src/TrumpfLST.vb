@@ -53,7 +53,6 @@ Module TrumpfLST
             Dim Moved As Boolean
             Dim LastPos As New PointF(0, 0)
             Dim ActPos, Center As PointF
-            Dim Radius As Single
             Dim Slot, i As Integer
 
             Dim Textstr = Trim(sr.ReadLine)
@@ -80,39 +79,7 @@ Module TrumpfLST
                 ' Table lines (ZA, MM, DA and their "*" continuations) hold commas, section and
                 ' cycle names an underscore: both are skipped.
                 If inProgramm And InStr(Textstr, ",") = 0 And InStr(Textstr, "_") = 0 Then
-                    ' Every letter starts a code: "G01X10" and "G01 X 10" give G01, X10.
-                    Textstr = Replace(Textstr, " ", "")
-                    For Each Buchstabe As Char In "ABCDEFGHIJKLMNOPQRSTUVWXYZ".ToCharArray
-                        Textstr = Replace(Textstr, Buchstabe, " " & Buchstabe)
-                    Next
-                    ActPara = Split(Trim(Textstr), " ")
-                    ActPos = LastPos
-                    Center = LastPos
-                    Moved = False
-                    For i = 0 To UBound(ActPara)
-                        Select Case Left(ActPara(i), 1)
-                            Case "G"
-                                Select Case getIVal(Mid(ActPara(i), 2), -1)
-                                    Case 0, 1, 2, 3 : lastG = getIVal(Mid(ActPara(i), 2))
-                                    Case 90 : Absolute = True
-                                    Case 91 : Absolute = False
-                                    Case 4 : Exit For ' G04 X is a dwell time, not a move
-                                End Select
-                            Case "X"
-                                ActPos.X = If(Absolute, 0, LastPos.X) + getSVal(Mid(ActPara(i), 2))
-                                Moved = True
-                            Case "Y"
-                                ' Y is stored negated as in the DIN readers.
-                                ActPos.Y = If(Absolute, 0, LastPos.Y) - getSVal(Mid(ActPara(i), 2))
-                                Moved = True
-                            Case "I"
-                                Center.X = LastPos.X + getSVal(Mid(ActPara(i), 2))
-                                Moved = True
-                            Case "J"
-                                Center.Y = LastPos.Y - getSVal(Mid(ActPara(i), 2))
-                                Moved = True
-                        End Select
-                    Next
+                    Moved = EsabDin.ReadDinMove(Textstr, lastG, Absolute, LastPos, ActPos, Center)
 
                     ' A rapid (G00) ends the contour; cuts (G01-G03) are drawn.
                     If Moved And lastG = 0 Then inAktCNT = False
@@ -122,13 +89,7 @@ Module TrumpfLST
                             IniFileContours(Slot).addContour(Color.Black, col)
                             inAktCNT = True
                         End If
-                        If lastG = 1 Then
-                            IniFileContours(Slot).LastContour.addLine(LastPos, ActPos)
-                        Else
-                            ' G02 gives a positive radius, G03 a negative one; start = end is a full circle.
-                            Radius = Math.Sqrt((ActPos.X - Center.X) ^ 2 + (ActPos.Y - Center.Y) ^ 2)
-                            IniFileContours(Slot).LastContour.AddArc3PtNC(LastPos, ActPos, Center, If(lastG = 2, Radius, -Radius))
-                        End If
+                        EsabDin.AddDinMove(IniFileContours(Slot).LastContour, lastG, LastPos, ActPos, Center)
                     End If
                     If Moved Then LastPos = ActPos
                 End If
