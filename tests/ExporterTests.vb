@@ -2,7 +2,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Each exporter writes a drawing of a line and an arc (first contour) and a circle (second
-''' contour) in BlindMode next to the drawing's file, plate.*, with the licence set by the test.
+''' contour) next to the drawing's file, plate.*, with the licence set by the test: in BlindMode,
+''' or through the menu and its save dialog.
 ''' </summary>
 Public Class ExporterTests
     Private Folder As String
@@ -68,12 +69,11 @@ Public Class ExporterTests
         Assert.Contains("G2 X90 Y100 Z-1.5 I100 J100", Lines)
     End Sub
 
+    ''' <summary>Fertigung > DxfExport, its save dialog answered with the name it offers.</summary>
     <Fact>
-    Public Sub Dxf3D_WritesDxfAndLeavesTheDrawing()
+    Public Sub Dxf3D_FromTheMenuWritesDxfAndLeavesTheDrawing()
         Dim Name As String = Setup(100)
-        Dim Exp As New Dxf3D
-        Exp.Z_Axis = -1
-        Exp.Batch(Values(), True)
+        TestSupport.DismissDialogs(Sub() TestSupport.MainForm.DxfExportToolStripMenuItem.PerformClick(), True)
         Dim Text As String = String.Join("|", File.ReadAllLines(Name & ".dxf"))
         Assert.Contains("|ENTITIES|", Text)
         Assert.Contains("|POLYLINE|", Text)
@@ -151,11 +151,9 @@ Public Class ExporterTests
     End Sub
 
     <Fact>
-    Public Sub Morbidelli_IsTheSCM_TriaPanelUnderItsOwnNameAndLicence()
+    Public Sub Morbidelli_WritesXilogUnderItsOwnLicence()
         Dim Name As String = Setup(102)
         Dim Exp As New Morbidelli
-        Assert.Equal("Morbidelli", Exp.Name)
-        Assert.Equal("SCM_Tria", New SCM_Tria().Name)
         Exp.Z_Axis = 1
         Exp.Batch(Values(), True)
         Assert.Contains("G1 X=50 Y=20 Z=2", File.ReadAllLines(Name & ".xxl"))

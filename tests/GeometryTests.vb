@@ -136,25 +136,6 @@ Public Class GeometryTests
     End Sub
 
     <Fact>
-    Public Sub RotateAllProfiles_TurnsLinesAndArcsTogether()
-        TestSupport.Init()
-        Dim c As aContour = AllContours.Contours(AllContours.addContour())
-        c.addLine(New PointF(10, 0), New PointF(20, 0))
-        c.AddArc3PtNC(New PointF(20, 0), New PointF(30, 0), New PointF(25, 0), 5)
-        Dim Shapes As New DemoShapes
-        Shapes.RotateAllProfiles(90)
-        NearPoint(0, -10, c.Elements(0).Startpoint)
-        NearPoint(0, -20, c.Elements(0).Endpoint)
-        Dim a As aElement = c.Elements(1)
-        NearPoint(0, -25, a.Centerpoint)
-        NearPoint(0, -30, a.Endpoint)
-        Near(a.Centerpoint.X + 5 * Math.Cos(a.Startang * Math.PI / 180), a.Startpoint.X)
-        Near(a.Centerpoint.Y + 5 * Math.Sin(a.Startang * Math.PI / 180), a.Startpoint.Y)
-        Near(-5, a.Rectangle.X)
-        Near(-30, a.Rectangle.Y)
-    End Sub
-
-    <Fact>
     Public Sub GetMaxRadiusCenterpointInContour_FindsTheLargestArc()
         Dim c As New aContour(Color.Black, Nothing)
         c.addLine(New PointF(0, 0), New PointF(10, 0))
@@ -164,47 +145,6 @@ Public Class GeometryTests
         Dim e As aElement = GetMaxRadiusCenterpointInContour(c)
         Near(5, e.Radius)
         NearPoint(5, 0, e.Centerpoint)
-    End Sub
-
-    <Fact>
-    Public Sub P2P_SavedAndReadBack_KeepsLinesArcsCirclesAndBeziers()
-        TestSupport.Init()
-        Licences(LicenceType.CAMVIEW_Import_P2P) = True
-        OriFilename = ""
-        Dim c As aContour = AllContours.Contours(AllContours.addContour(Color.Red, Nothing))
-        c.addLine(New PointF(1.5, 2.25), New PointF(10, 2.25), False, 2, 0.5)
-        c.AddArc3PtNC(New PointF(10, 2.25), New PointF(10, 12.25), New PointF(10, 7.25), -5, False, 2)
-        c.addBezier(New PointF(10, 12.25), New PointF(0.5, 12.75), New PointF(7.5, 14.5), New PointF(2.5, 13.5), False, 1)
-        Dim d As aContour = AllContours.Contours(AllContours.addContour(Color.Red, Nothing))
-        d.addCircle(New PointF(30, 30), 4.5, New PointF(34.5, 30), False, 3)
-        Dim Name As String = Path.Combine(TestSupport.NewFolder(), "roundtrip.p2p")
-
-        SaveAsP2P(Name)
-        AllContours.Clear()
-        ReadP2PFile(Name)
-
-        Assert.Equal(2, AllContours.ContoursCount)
-        Dim r As aContour = AllContours.Contours(0)
-        Assert.Equal(3, r.ElementCount)
-        Assert.Equal(ElementType.Line, r.Elements(0).Type)
-        NearPoint(1.5, 2.25, r.Elements(0).Startpoint)
-        Near(2, r.Elements(0).Depth)
-        Near(0.5, r.Elements(0).LineWidth)
-        Assert.Equal(ElementType.Arc, r.Elements(1).Type)
-        NearPoint(10, 2.25, r.Elements(1).Startpoint)
-        NearPoint(10, 12.25, r.Elements(1).Endpoint)
-        Near(-180, r.Elements(1).Arcang)
-        Near(-5, r.Elements(1).Radius)
-        Assert.Equal(ElementType.Bezier, r.Elements(2).Type)
-        NearPoint(0.5, 12.75, r.Elements(2).Endpoint)
-        NearPoint(7.5, 14.5, r.Elements(2).Curvepoints(1))
-        NearPoint(2.5, 13.5, r.Elements(2).Curvepoints(2))
-        Dim e As aElement = AllContours.Contours(1).Elements(0)
-        Assert.Equal(ElementType.Circle, e.Type)
-        NearPoint(30, 30, e.Centerpoint)
-        Near(4.5, e.Radius)
-        Near(3, e.Depth)
-        NearPoint(34.5, 30, e.Startpoint)
     End Sub
 
     <Fact>

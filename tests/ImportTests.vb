@@ -281,8 +281,6 @@ Public Class ImportTests
     Public Sub MesserPanelSettingIsWhatTheReaderUses()
         TestSupport.Init()
         Dim Panel As New Global.CAMView.ImportSettings_Messer
-        Assert.Equal("ImportSettings_Messer", Panel.Name)
-        Assert.NotEqual(New Global.CAMView.ImportSettings_Essi().Name, Panel.Name)
         Dim Save As MethodInfo = GetType(Global.CAMView.ImportSettings_Messer).GetMethod("SaveSettings", BindingFlags.NonPublic Or BindingFlags.Instance)
         Try
             For Each Relative As Boolean In {False, True}

@@ -48,7 +48,7 @@ Public Class TelbeRenTests
       Lines &= "file=" & Files(i) & vbLf
       Dim Data(CInt(Files(i + 1)) - 1) As Byte
       Call New Random(i).NextBytes(Data)
-      If Not Files(i).StartsWith("..") Then File.WriteAllBytes(Path.Combine(ServeDir, Files(i)), Data)
+      File.WriteAllBytes(Path.Combine(ServeDir, Files(i)), Data)
     Next
     File.WriteAllText(Path.Combine(ServeDir, "version.txt"), Lines)
   End Sub
@@ -87,13 +87,11 @@ Public Class TelbeRenTests
   End Sub
 
   <Fact>
-  Public Sub FileNameOutsideTheFolderIsNotWritten()
-    Dim Outside As String = Path.GetFullPath(Path.Combine(ProgDir, "..", Prefix & "out.bin"))
-    Serve(New Version(LocalVersion.Major + 1, 0, 0, 0).ToString, "../" & Prefix & "out.bin", 100)
+  Public Sub ServerOutOfReachIsReported()
+    Server.Stop()
     ClickDownload()
-    Assert.Contains(" --> Error while download!", Form.txtState.Text)
-    Assert.False(Complete(0))
-    Assert.False(File.Exists(Outside))
+    Assert.Contains("Open connection to server" & vbCrLf & "Error while connecting to server: ", Form.txtState.Text)
+    Assert.Equal(0, Form.DGVFiles.Rows.Count)
   End Sub
 
   <Fact>

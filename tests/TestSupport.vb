@@ -60,13 +60,18 @@ Public Module TestSupport
 
     ''' <summary>
     ''' Runs Action while closing every modal window (message boxes, file dialogs) that it opens,
-    ''' as a user would press Escape.
+    ''' as a user would press Escape; with Accept, as a user would press Enter (a file dialog then
+    ''' takes the name it offers).
     ''' </summary>
-    Public Sub DismissDialogs(ByVal Action As Action)
+    Public Sub DismissDialogs(ByVal Action As Action, Optional ByVal Accept As Boolean = False)
         Dim Closer As New System.Windows.Forms.Timer With {.Interval = 200}
         AddHandler Closer.Tick, Sub()
                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                        If f.Modal Then f.Close()
+                                        If f.Modal And Accept And f.AcceptButton IsNot Nothing Then
+                                            f.AcceptButton.PerformClick()
+                                        ElseIf f.Modal Then
+                                            f.Close()
+                                        End If
                                     Next
                                 End Sub
         Closer.Start()

@@ -18,7 +18,6 @@ Public Class Dxf3D
     Private myrect As RectangleF
     Private myZ_Axis_Direction As Integer = -1  '1=positive Richtung nach oben -1 = negative Richtung nach oben
     Private ZOffset As Single = 0.0
-    Private RunBlind As Boolean
 
     ''' <summary>
     ''' The value is stored with CInt. GetZ multiplies every depth by it, 1 or -1 per the field
@@ -76,11 +75,9 @@ Public Class Dxf3D
     End Function
     ''' <summary>
     ''' Values(1) is the tool number and Values(10) the cutter angle. Shorter arrays leave the
-    ''' current texts. The export then runs the same path as the OK button, with the save dialog
-    ''' unless BlindMode is set.
+    ''' current texts. The export then runs the same path as the OK button, save dialog included.
     ''' </summary>
-    Public Sub Batch(ByVal Values() As String, Optional ByVal BlindMode As Boolean = False)
-        RunBlind = BlindMode
+    Public Sub Batch(ByVal Values() As String)
         If UBound(Values) >= 1 Then
             txtTool.Text = Values(1)
         End If
@@ -158,12 +155,7 @@ ErrorHandler:
             Savedxf3D.InitialDirectory = System.IO.Path.GetDirectoryName(OriFilename)
             Savedxf3D.FileName = System.IO.Path.GetFileNameWithoutExtension(OriFilename)
         End If
-        If RunBlind And Savedxf3D.InitialDirectory <> "" And Savedxf3D.FileName <> "" Then
-            Dummy = DialogResult.OK
-            Savedxf3D.FileName = System.IO.Path.Combine(Savedxf3D.InitialDirectory, Savedxf3D.FileName & ".dxf")
-        Else
-            Dummy = Savedxf3D.ShowDialog
-        End If
+        Dummy = Savedxf3D.ShowDialog
         If Dummy = DialogResult.OK Or Dummy = DialogResult.Yes Then
             Outfile = Savedxf3D.FileName
             OutfilePartNr = 0
@@ -266,7 +258,7 @@ ErrorHandler:
         If LaserContours.ContoursCount > 0 Then
             Contours = LaserContours.GetCopy
             Contours.ConvertAllToLines()
-            Dim LaserDummy As String = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2"))
+            Dim LaserDummy As String = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2")
             ' Both "0,2" and "0.2" are accepted. Commas first become ".", then every "." becomes
             ' the culture's mark, e.g. "0,2" under a comma culture.
             LaserDummy = Replace(Replace(LaserDummy, ",", DecSeparator), ".", RealDecSeparator)
@@ -288,7 +280,7 @@ ErrorHandler:
         If CNFileContours.ContoursCount > 0 Then
             Contours = CNFileContours.GetCopy
             Contours.ConvertAllToLines()
-            Dim CNDummy As String = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2"))
+            Dim CNDummy As String = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Lasergravur ein:", "LaserGravur", "0.2")
             CNDummy = Replace(Replace(CNDummy, ",", DecSeparator), ".", RealDecSeparator)
             If IsNumeric(CNDummy) Then
                 DepthLaserEngrave = Math.Abs(CSng(CNDummy))
@@ -308,7 +300,7 @@ ErrorHandler:
         If PunchContours.ContoursCount > 0 Then
             ' Punch contours are written straight from the shared collection, not from a converted
             ' copy.
-            Dim LaserDummy As String = If(RunBlind, "0.2", InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2"))
+            Dim LaserDummy As String = InputBox("Bitte geben Sie eine Frästiefe zur Wandlung der Stanzkonturen ein:", "Stanzkonturen", "0.2")
             LaserDummy = Replace(Replace(LaserDummy, ",", DecSeparator), ".", RealDecSeparator)
             If IsNumeric(LaserDummy) Then
                 DepthLaserEngrave = Math.Abs(CSng(LaserDummy))

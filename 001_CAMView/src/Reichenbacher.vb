@@ -417,9 +417,6 @@ ErrorHandler:
                         Output.WriteLine()
 
                     Case ElementType.Bezier
-                        ' Ellipses are turned into arcs with tolerance 0.1 in a temporary contour
-                        ' list and written without approach or retract. Curves below use tolerance
-                        ' 0.2.
                         tmpContours = New theContours(Color.Black, ContoursType.tmpContour, False)
                         tmpContours.Clear()
                         tmpContours.addContour(tmpColor, tmpColor)

@@ -31,7 +31,6 @@ Fehler:
                 CutPictureToSize(c * PieceW, r * PieceH, If(c = Cols - 1, PBPicture.Width - c * PieceW, PieceW), If(r = Rows - 1, PBPicture.Height - r * PieceH, PieceH)).Save(BaseName & "_" & (r + 1) & "_" & (c + 1) & ".png", Imaging.ImageFormat.Png)
             Next
         Next
-        CAMView.lblStatus.Text = ""
         cmdCancel_Click(sender, e)
 
         Exit Sub

@@ -6,10 +6,6 @@ Public Class WebFileDownloader
   Public Event FileDownloadComplete()
   Public Event FileDownloadFailed(ByVal ex As Exception)
 
-  Public Sub New()
-    MyBase.New()
-  End Sub
-
   Public Function DownloadFileWithProgress(ByVal URL As String, ByVal Location As String) As Boolean
     Dim aResponse As WebResponse = Nothing
     Dim FS As FileStream = Nothing

@@ -76,7 +76,7 @@ Public Class UpdateServer
       Head &= "Content-Length: " & Body.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
       Dim HeadBytes() As Byte = Encoding.ASCII.GetBytes(Head)
       aStream.Write(HeadBytes, 0, HeadBytes.Length)
-      If Parts(0) <> "HEAD" Then aStream.Write(Body, 0, Body.Length)
+      aStream.Write(Body, 0, Body.Length)
       aStream.Flush()
     Catch ex As Exception
     Finally
