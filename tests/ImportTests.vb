@@ -45,14 +45,21 @@ Public Class ImportTests
     Public Sub Pic2PlateRoundTrip()
         TestSupport.Init()
         Licences(LicenceType.CAMVIEW_Import_P2P) = True
-        OriFilename = ""
+        ' the background picture goes into the package with the contours
+        Dim Picture As String = Path.Combine(TestSupport.NewFolder(), "plate.png")
+        Using Pic As New Bitmap(30, 20)
+            Pic.Save(Picture, Imaging.ImageFormat.Png)
+        End Using
+        Global.CAMView.Utils.ReadGeoFile(Picture, "bilddateien")
         AllContours.Contours(AllContours.addContour(Color.Black)).addLine(New PointF(0, 0), New PointF(10, 5))
         Dim FileName As String = Path.Combine(TestSupport.NewFolder(), "part.p2p")
         Global.CAMView.Utils.SaveAsP2P(FileName)
         AllContours.Clear()
+        PBPicture = New Bitmap(1, 1)
         Global.CAMView.Utils.ReadGeoFile(FileName, "pic2plate")
         Assert.Equal(1, AllContours.ContoursCount)
         AssertLine(AllContours.Contours(0).Elements(0), 0, 0, 10, 5)
+        Assert.Equal(New Size(30, 20), PBPicture.Size)
     End Sub
 
     <Fact>
@@ -72,13 +79,15 @@ Public Class ImportTests
     <Fact>
     Public Sub ActIniReadsPartsIntoTheFileList()
         TestSupport.Init()
-        Read("act-ini", LicenceType.CAMVIEW_Import_INI, "part.ini", "*id", "TEIL1", "*ge", "0 0 0 0 10 0", "1 0 10 0 20 0 15 0 1", "/end")
+        Read("act-ini", LicenceType.CAMVIEW_Import_INI, "part.ini", "*id", "TEIL1", "*ge", "0 0 0 0 10 0", "1 0 10 0 20 0 15 0 1", "1 0 30 0 30 0 25 0 1", "/end")
         Assert.Equal("TEIL1", IniFileContours(0).Id)
-        Assert.Equal(2, IniFileContours(0).ContoursCount)
+        Assert.Equal(3, IniFileContours(0).ContoursCount)
         AssertLine(IniFileContours(0).Contours(0).Elements(0), 0, 0, 10, 0)
         Dim Arc = IniFileContours(0).Contours(1).Elements(0)
         Assert.Equal(Global.CAMView.ElementType.Arc, Arc.Type)
         AssertPt(15, 0, Arc.Centerpoint)
+        ' start = end is a full circle
+        Assert.Equal(360, Math.Abs(IniFileContours(0).Contours(2).Elements(0).Arcang), 1)
     End Sub
 
     <Fact>
@@ -154,23 +163,37 @@ Public Class ImportTests
     Public Sub KimlaReadsIntoTheFileListAndClearsTheOldImport()
         TestSupport.Init()
         CNFileContours.addContour(Color.Black)
-        Read("kimla", LicenceType.CAMVIEW_Import_Kimla, "part.nc", "G0 X0 Y0", "G1 X10 Y0", "G2 X20 Y0 I15 J0")
+        Read("kimla", LicenceType.CAMVIEW_Import_Kimla, "part.nc", {"G0 X0 Y0", "G1 X10 Y0", "G2 X20 Y0 I15 J0"}.Concat(ArcsByR).ToArray)
         Assert.Equal(0, CNFileContours.ContoursCount)
         Dim Part = IniFileContours(0).Contours(0)
         AssertLine(Part.Elements(0), 0, 0, 10, 0)
         AssertPt(15, 0, Part.Elements(1).Centerpoint)
         AssertPt(20, 0, Part.Elements(1).Endpoint)
+        AssertArcsByR(Part.Elements.Skip(3).ToList)
+    End Sub
+
+    ''' <summary>From (130,30): G3 and G2 with R10 the short way, G2 with R-10 the long way.</summary>
+    Private ReadOnly ArcsByR() As String = {"G1 X130 Y30", "G3 X140 Y40 R10", "G2 X150 Y50 R10", "G2 X160 Y40 R-10"}
+
+    Private Sub AssertArcsByR(ByVal Arcs As List(Of Global.CAMView.aElement))
+        AssertPt(130, 40, Arcs(0).Centerpoint)
+        Assert.Equal(90, Arcs(0).Arcang, 1)
+        AssertPt(150, 40, Arcs(1).Centerpoint)
+        Assert.Equal(-90, Arcs(1).Arcang, 1)
+        AssertPt(160, 50, Arcs(2).Centerpoint)
+        Assert.Equal(-270, Arcs(2).Arcang, 1)
     End Sub
 
     <Fact>
     Public Sub MulticamReadsEngravingsAndClearsTheOldImport()
         TestSupport.Init()
         CNFileContours.addContour(Color.Black)
-        Read("multicam", LicenceType.CAMVIEW_Import_Multicam, "part.cnc", "G0 X0 Y0", "G1 X10 Y0", "G2 X20 Y0 I15 J0")
+        Read("multicam", LicenceType.CAMVIEW_Import_Multicam, "part.cnc", {"G0 X0 Y0", "G1 X10 Y0", "G2 X20 Y0 I15 J0"}.Concat(ArcsByR).ToArray)
         Assert.Equal(0, CNFileContours.ContoursCount)
         Assert.Equal(1, GravContours.ContoursCount)
         AssertLine(GravContours.Contours(0).Elements(0), 0, 0, 10, 0)
         AssertPt(15, 0, GravContours.Contours(0).Elements(1).Centerpoint)
+        AssertArcsByR(GravContours.Contours(0).Elements.Skip(3).ToList)
     End Sub
 
     ''' <summary>Essi 1-5 and 9 count in 1/10 mm, Essi 6-8 in 1/100 mm.</summary>

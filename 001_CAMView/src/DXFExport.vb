@@ -297,11 +297,11 @@ err_:
 
 		Dim Arc1 As Arc
 		' DXF arcs run counterclockwise from start to end angle. With Startang 30 and ArcAng 60
-		' this writes -90 to -30.
+		' this writes -90 to -30. The direction is in the angles, so the radius is written unsigned.
 		If ArcAng > 0 Then
-			Arc1 = New Arc(New Vector2(CenterPt.X, -CenterPt.Y), Radius, -Startang - ArcAng, -Startang)
+			Arc1 = New Arc(New Vector2(CenterPt.X, -CenterPt.Y), Math.Abs(Radius), -Startang - ArcAng, -Startang)
 		Else
-			Arc1 = New Arc(New Vector2(CenterPt.X, -CenterPt.Y), Radius, -Startang, -Startang - ArcAng)
+			Arc1 = New Arc(New Vector2(CenterPt.X, -CenterPt.Y), Math.Abs(Radius), -Startang, -Startang - ArcAng)
 		End If
 		Arc1.Layer = aLayer
 		Arc1.Color = New AciColor(acolor)

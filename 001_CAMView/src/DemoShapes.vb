@@ -708,7 +708,7 @@ ErrorOut:
             Call actContour.addLine(Startpoint, Endpoint, True, 0, 0, 0)
         Else
             Endpoint.X = CSng((Values.Diameter1 / 2))
-            Endpoint.Y = Startpoint.Y
+            Endpoint.Y = 0
         End If
 
         '- drawing first in eastern direction

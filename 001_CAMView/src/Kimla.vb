@@ -310,8 +310,8 @@ Module Kimla
         End If
 
         If Radius <> 0S Then
-            CalcArc2Pt_Radius(LastPos, New PointF(xVal, yVal), Radius, fp, fr, fq)
-            Restag = Radius
+            CalcArc2Pt_Radius(LastPos, New PointF(xVal, yVal), If(Cw, -Radius, Radius), fp, fr, fq)
+            Restag = Math.Abs(Radius)
             Xcenter = fp.X : Ycenter = fp.Y
         Else
             Restag = Math.Sqrt((xVal - Xcenter) ^ 2 + (yVal - Ycenter) ^ 2)

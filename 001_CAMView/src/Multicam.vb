@@ -286,9 +286,10 @@ Module Multicam
             Dim tmppoint As PointF
             Dim tmpad As Single
             Dim tmpstart As Single
-            CalcArc2Pt_Radius(LastPos, New PointF(NewX, NewY), NewR, tmppoint, tmpad, tmpstart)
+            CalcArc2Pt_Radius(LastPos, New PointF(NewX, NewY), If(Cw, -NewR, NewR), tmppoint, tmpad, tmpstart)
             NewI = tmppoint.X
             NewJ = tmppoint.Y
+            NewR = Math.Abs(NewR)
         Else
             ' Radius is the distance from the end point to the centre, e.g. end (10,0) and centre
             ' (0,0) give 10.

@@ -424,9 +424,10 @@ errhandler: : Call ErrorReporting()
     End Sub
 
     ''' <summary>
-    ''' The centre is sought on the perpendicular bisector of AB at distance Radius from A. When two
-    ''' candidates exist and inElement is False, the one nearer the midpoint is taken. When no
-    ''' intersection is reported, Centerpt keeps the value passed in. The sweep then follows the
+    ''' The centre is sought on the perpendicular bisector of AB at distance Radius from A. Of two
+    ''' candidates, a positive Radius takes the one left of the way from A to B (the short arc
+    ''' turning to growing angles, as G3 with a positive R), a negative one the one right of it. When
+    ''' no intersection is reported, Centerpt keeps the value passed in. The sweep then follows the
     ''' same rule as CalcArc2Pt.
     ''' </summary>
     Public Sub CalcArc2Pt_Radius(ByVal A As PointF, ByVal B As PointF, ByVal Radius As Single, ByRef Centerpt As PointF, ByRef Startang As Single, ByRef Arcang As Single)
@@ -437,13 +438,13 @@ errhandler: : Call ErrorReporting()
         Winkel = GraphCalc.GetAng360(GraphCalc.atan2b(A.X - B.X, A.Y - B.Y))
         Winkel = Winkel + 90
         Dim inCutCenter As Boolean, inElement As Boolean
-        GraphCalc.Intersection_Line_Circle(v1.X, v1.Y, v1.X + Math.Cos(Winkel), v1.Y + Math.Sin(Winkel), A.X, A.Y, Radius, Schnitt1X, Schnitt1Y, Schnitt2X, Schnitt2Y, inCutCenter, inElement)
+        GraphCalc.Intersection_Line_Circle(v1.X, v1.Y, Math.Cos(GetPiAngle(Winkel)), Math.Sin(GetPiAngle(Winkel)), A.X, A.Y, Radius, Schnitt1X, Schnitt1Y, Schnitt2X, Schnitt2Y, inCutCenter, inElement)
         If inCutCenter Then
             If inElement Then
                 Centerpt.X = Schnitt1X
                 Centerpt.Y = Schnitt1Y
             Else
-                If CalcDist(v1.X, v1.Y, Schnitt1X, Schnitt1Y) <= CalcDist(v1.X, v1.Y, Schnitt2X, Schnitt2Y) Then
+                If ((B.X - A.X) * (Schnitt1Y - A.Y) - (B.Y - A.Y) * (Schnitt1X - A.X) > 0) = (Radius > 0) Then
                     Centerpt.X = Schnitt1X
                     Centerpt.Y = Schnitt1Y
                 Else
@@ -895,7 +896,7 @@ errhandler: : Call ErrorReporting()
         If File.Exists(Path.GetDirectoryName(filename) & "\" & Path.GetFileNameWithoutExtension(filename) & ".p2p") Then
             File.Delete(Path.GetDirectoryName(filename) & "\" & Path.GetFileNameWithoutExtension(filename) & ".p2p")
         End If
-        Dim JPEGFile As String = Environ("TEMP") & "\" & Path.GetFileNameWithoutExtension(filename) & ".jpeg"
+        Dim JPEGFile As String = Path.Combine(Environ("TEMP"), Path.GetFileNameWithoutExtension(filename) & ".jpeg")
 
         If OriFilename <> "" Then
             If File.Exists(JPEGFile) Then
@@ -956,8 +957,8 @@ errhandler: : Call ErrorReporting()
             CNFileContours.Clear()
             Zip.ExtractZipFile(Filename, Environ("TEMP"))
 
-            If System.IO.File.Exists(Environ("TEMP") & "\" & Path.GetFileNameWithoutExtension(Filename) & ".jpeg") Then
-                OpenBackgroundImage(Environ("TEMP") & "\" & Path.GetFileNameWithoutExtension(Filename) & ".jpeg")
+            If System.IO.File.Exists(Path.Combine(Environ("TEMP"), Path.GetFileNameWithoutExtension(Filename) & ".jpeg")) Then
+                OpenBackgroundImage(Path.Combine(Environ("TEMP"), Path.GetFileNameWithoutExtension(Filename) & ".jpeg"))
             End If
 
             If System.IO.File.Exists(Environ("TEMP") & "\" & Path.GetFileNameWithoutExtension(Filename) & ".contour") Then

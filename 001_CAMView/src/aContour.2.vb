@@ -3,11 +3,14 @@ Partial Public Class aContour
 #Region "---------------- Arcs, reversing and splitting -------------"
     ''' <summary>
     ''' Arc around aCenter from aStart to aEnd the short way (CalcArc2Pt): the sweep stays within
-    ''' 180 degrees and Radius takes the sweep's sign.
+    ''' 180 degrees and Radius takes the sweep's sign. Start and end on the same point give a full
+    ''' circle of 360 degrees in the direction of the Radius passed in, as in AddArc3PtNC.
     ''' </summary>
     Public Sub addArc2Pt(ByVal aStart As PointF, ByVal aEnd As PointF, ByVal aCenter As PointF, ByVal Radius As Single, Optional ByVal Depth As Single = Nothing, Optional ByVal Linewidth As Single = Nothing, Optional ByVal Startdepth As Single = Nothing)
         Dim Startang, Arcang As Single
+        Dim Direction As Integer = If(Radius < 0, -1, 1)
         CalcArc2Pt(aStart, aEnd, aCenter, Radius, Startang, Arcang)
+        If aStart = aEnd Then Arcang = 360 * Direction : Radius = Math.Abs(Radius) * Direction
         AddArcElement(aStart, aEnd, aCenter, Radius, Startang, Arcang, False, Depth, Linewidth, Startdepth)
     End Sub
 
