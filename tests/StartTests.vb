@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports Microsoft.Win32
 Imports CAMView.Licence
+Imports CAMView.Vars
 
 Public Class StartTests
     <Fact>
@@ -62,5 +63,58 @@ Public Class StartTests
         TestSupport.MainForm.DeutschToolStripMenuItem.PerformClick()
         Assert.NotEqual(German, English)
         Assert.Equal(German, Menu.Text)
+    End Sub
+
+    ''' <summary>
+    ''' A first start, in an AppDomain of its own, with no saved settings where LoadSetting reads
+    ''' them: language, axis directions and font have their start values and an exported point
+    ''' keeps its coordinates.
+    ''' </summary>
+    <Fact>
+    Public Sub FirstStartWithoutSettingsHasTheStartValues()
+        TestSupport.Init()
+        Dim Domain As AppDomain = AppDomain.CreateDomain("FirstStart", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            Domain.SetData("RegFolder", "Software\CamView_" & Guid.NewGuid.ToString("N"))
+            Domain.DoCallBack(AddressOf FirstStart)
+            Assert.Equal(New Object() {"DE", 1, 1, 100, TestSupport.MainForm.Font.FontFamily.Name, CByte(255), 30.0F, 50.0F}, DirectCast(Domain.GetData("Values"), Object()))
+        Finally
+            AppDomain.Unload(Domain)
+        End Try
+    End Sub
+
+    Private Shared Sub FirstStart()
+        RegFolder = AppDomain.CurrentDomain.GetData("RegFolder")
+        GetType(Global.CAMView.InitApp).GetMethod("LoadSetting", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        AppDomain.CurrentDomain.SetData("Values", New Object() {ActLanguage, X_Axis_Direction, Y_Axis_Direction, Ini_FontScale, Ini_FontFamily?.Name, Ini_FontColor.A, Global.CAMView.Utils.GetMachinePosition_X(30), Global.CAMView.Utils.GetMachinePosition_Y(50)})
+    End Sub
+
+    ''' <summary>
+    ''' The Koordinaten panel after a mouse move over the drawing shows the point of a Microstep
+    ''' file as the file writes it, to the width of one pixel.
+    ''' </summary>
+    <Fact>
+    Public Sub MouseMoveOverTheDrawingShowsTheFileCoordinates()
+        TestSupport.Init()
+        Licences(LicenceType.CAMVIEW_Import_MicrostepDIN) = True
+        Dim FileName As String = Path.Combine(TestSupport.NewFolder(), "part.cnc")
+        File.WriteAllLines(FileName, {"G90", "G00 X0 Y0", "M03", "G01 X30 Y50"})
+        Global.CAMView.Utils.ReadGeoFile(FileName, "microstep-din")
+        With CNFileContours.Contours.Last.LastElement.Endpoint
+            Dim x As Integer = CInt(PBOrigin.X + (.X - PBScalePosition.X) * PBScale)
+            Dim y As Integer = CInt(PBOrigin.Y + (.Y - PBScalePosition.Y) * PBScale)
+            TestSupport.MainForm.PBDraw_MouseMove(TestSupport.MainForm.PBDraw, New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
+        End With
+        Dim Pixel As Double = 1 / PBScale
+        Assert.InRange(CDbl(TestSupport.MainForm.Coordform.Controls("lblX").Text.Substring(3)), 30 - Pixel, 30 + Pixel)
+        Assert.InRange(CDbl(TestSupport.MainForm.Coordform.Controls("lblY").Text.Substring(3)), 50 - Pixel, 50 + Pixel)
+    End Sub
+
+    ''' <summary>? > Über closes by itself and the main window can be used again.</summary>
+    <Fact>
+    Public Sub AboutClosesAndLeavesTheMainWindowUsable()
+        TestSupport.Init()
+        TestSupport.MainForm.ÜberToolStripMenuItem1.PerformClick()
+        Assert.True(TestSupport.MainForm.Enabled)
     End Sub
 End Class

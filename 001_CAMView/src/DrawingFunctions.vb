@@ -231,7 +231,8 @@ ErrorTrap:
         Dim tmpRadius As Single
 
         'Anzeige der linken und oberen Panels je nach Auflösung
-        CAMView.Coordform.RefreshCtrl(XPos, YPos)
+        ' The readers turn the file's Y for the drawing, so the panel turns it back.
+        CAMView.Coordform.RefreshCtrl(XPos, -YPos)
 
         'Wenn kein Bild vorhanden wird beendet
         If PGMState = PGMStateEnum.MovePic Then Exit Sub

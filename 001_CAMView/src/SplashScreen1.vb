@@ -51,9 +51,10 @@ Partial Public NotInheritable Class SplashScreen1
         Waittime = Waittime + 1
 
         If Waittime >= TimeToWait Then
-            ' Disposing closes the form, which ends ShowDialog in Showme and stops the timer. A
-            ' wait of 0 or 1 still closes on the first tick, about one second in.
-            Me.Dispose()
+            ' Closing ends ShowDialog in Showme. A wait of 0 or 1 still closes on the first tick,
+            ' about one second in.
+            TimerSplash.Enabled = False
+            Me.Close()
         End If
     End Sub
 End Class

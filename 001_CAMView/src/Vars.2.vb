@@ -26,7 +26,7 @@ Partial Module Vars
     Public PBDrawCursors() As Cursor
 
     'Language
-    Public ActLanguage As String
+    Public ActLanguage As String = "DE"
 
     ''' <summary>
     ''' Every setting is held as text. Vars_Available stays False until something fills it in.
@@ -225,8 +225,8 @@ errhand:
 
     Public MachineOrigin As PointF
     Public tmpMachineOrigin As PointF
-    Public X_Axis_Direction As Integer
-    Public Y_Axis_Direction As Integer
+    Public X_Axis_Direction As Integer = 1
+    Public Y_Axis_Direction As Integer = 1
     Public MachineOriginPosition
     Public SplineConvert As New SplineConvertClass
 
@@ -234,9 +234,9 @@ errhand:
     Public DefinedColors As New ColorDefinitionList
 
     Public IsDemoMode As Boolean = True
-    Public Ini_FontFamily As System.Drawing.FontFamily
-    Public Ini_FontColor As Color
-    Public Ini_FontScale As Integer
+    Public Ini_FontFamily As System.Drawing.FontFamily = New FontFamily("Microsoft Sans Serif")
+    Public Ini_FontColor As Color = Color.Black
+    Public Ini_FontScale As Integer = 100
 
     Public Enum SpgTypeType
         Without_Punching_NoApSpindle = 0
