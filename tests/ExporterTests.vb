@@ -241,9 +241,11 @@ Public Class ExporterTests
         Dim Name As String = Setup(101)
         ' read the shipped configurations again, as the program's start does
         GetConfigurations()
-        Dim Item As ToolStripItem = TestSupport.MainForm.MachineConfigurationsToolStripMenuItem.DropDownItems("MachConfig1ToolStripMenuItem1")
+        ' the menu lists the shipped files in the order the folder gives them
+        Dim Nr As Integer = Array.FindIndex(PPC_Configuration, Function(c) c.ConfigName = "DIN")
+        Dim Item As ToolStripItem = TestSupport.MainForm.MachineConfigurationsToolStripMenuItem.DropDownItems("MachConfig" & Nr & "ToolStripMenuItem1")
         Assert.Equal("DIN", Item.Text)
-        Assert.True(PPC_Configuration(1).LaunchMachine(True))
+        Assert.True(PPC_Configuration(Nr).LaunchMachine(True))
         ' the shipped tool angle 60 gives depth 1 / tan(30)
         Assert.Contains("G1 X50 Y20 Z-1.732", File.ReadAllLines(Name & ".din"))
     End Sub

@@ -434,7 +434,7 @@ errhand:
         ProgState.Value = 0
         ' When the main window is hidden, the batch form is the only user interface, so closing it
         ' ends the application.
-        If My.Forms.CAMView.Visible = False Then
+        If My.Forms.CAMView.Visible = False And e.CloseReason <> CloseReason.ApplicationExitCall Then
             Application.Exit()
         End If
 

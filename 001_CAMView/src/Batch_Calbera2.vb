@@ -322,7 +322,7 @@ ErrorHandler:
       ProgState.Value = 0
       ' When the main CAMView form is hidden, this window is the only one shown, so closing it
       ' ends the application.
-      If My.Forms.CAMView.Visible = False Then
+      If My.Forms.CAMView.Visible = False And e.CloseReason <> CloseReason.ApplicationExitCall Then
          Application.Exit()
       End If
 

@@ -300,7 +300,7 @@ L0:
         lblInfo.Text = ""
         ProgState.Value = 0
         ' When the main form is hidden, closing this window ends the application.
-        If My.Forms.CAMView.Visible = False Then Application.Exit()
+        If My.Forms.CAMView.Visible = False And e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
         Exit Sub
 L0:
         Reporting.ErrorReporting()

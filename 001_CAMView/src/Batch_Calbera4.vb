@@ -324,7 +324,7 @@ ErrorHandler:
         ProgState.Value = 0
         ' When the main CAMView form is hidden, this window is the whole application, so closing
         ' it exits.
-        If My.Forms.CAMView.Visible Then
+        If My.Forms.CAMView.Visible Or e.CloseReason = CloseReason.ApplicationExitCall Then
             'ist die Normale Camview. Ansonsten schließen
         Else
             Application.Exit()

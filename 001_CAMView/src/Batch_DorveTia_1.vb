@@ -349,7 +349,7 @@ BatchError:
         lblInfo.Text = ""
         ProgState.Value = 0
         ' The batch window can be the only open window; closing it then ends the application.
-        If Not My.Forms.CAMView.Visible Then Application.Exit()
+        If Not My.Forms.CAMView.Visible And e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
 
         Exit Sub
 L1:     ErrorReporting()

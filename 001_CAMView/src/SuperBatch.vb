@@ -502,7 +502,7 @@ L0:
         ProgState.Value = 0
 
         ' If CAMView is not visible, closing this window ends the application.
-        If Not CAMView.Visible Then
+        If Not CAMView.Visible And e.CloseReason <> CloseReason.ApplicationExitCall Then
             Application.Exit()
         End If
 

@@ -176,6 +176,8 @@ Module Translation
                             End If
                         Next
                     End If
+                    ' The labels of a group box get their texts as the group's own controls.
+                    If oitem.GetType.Name = "GroupBox" Then Translate_Childform(oitem)
                 Next
             End If
         Catch ex As Exception

@@ -154,13 +154,11 @@ errhandler: : Call ErrorReporting()
     ''' <summary>
     ''' Draws the collections in a fixed order, and first is True only for the first collection
     ''' drawn. If all are empty the preview is still drawn with first True, so every call passes
-    ''' True exactly once. Only the preview gets True as second argument. Nothing is drawn while
-    ''' CAMView is hidden.
+    ''' True exactly once. Only the preview gets True as second argument.
     ''' </summary>
     Public Sub RefreshDrawings(Optional ByRef aImage As Image = Nothing, Optional ByVal doRefresh As Boolean = True, Optional ByVal first As Boolean = True)
 
         On Error GoTo errhandler
-        If Not CAMView.Visible Then Exit Sub
 
         If GravContours.ContoursCount > 0 Then
             GravContours.DrawAll(first, False, aImage)
