@@ -27,6 +27,7 @@ L0:
     End Sub
     Public Sub Init()
         On Error GoTo L0
+        Translate_Childform(Me)
         cmdColor.BackColor = Vars.Ini_FontColor
         ' The group box is hidden by default and is shown only once Init has loaded the color.
         gpText.Visible = True

@@ -48,6 +48,7 @@ L0:
     ''' </summary>
     Public Sub Init(ByVal ImportType As String)
         On Error GoTo L0
+        Translate_Childform(Me)
         MyImportType = ImportType
         LoadSetting()
         ' Hides every type-specific control first, so a reused panel shows nothing left over from

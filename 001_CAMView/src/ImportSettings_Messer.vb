@@ -30,6 +30,7 @@ ErrorHandler:
     ''' </summary>
     Public Sub Init(ByVal ImportType As String)
         On Error GoTo ErrorHandler
+        Translate_Childform(Me)
         MyImportType = ImportType
         LoadSetting()
         Exit Sub
