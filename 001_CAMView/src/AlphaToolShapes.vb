@@ -267,6 +267,7 @@ Partial Public Class AlphaToolShapes
                 'Schneidenform 12 = Abgesetzter Fasenfräser
                 LAT = L3
                 DAT = D3
+                RAT = R3
                 If ((L3 < L2) Or (L1 <= L3) Or (F1 > L2)) Then
                     LogOutput("Fehlerhafte Konturinformationen Form Typ " & Type.ToString & " : (L2 + R2) > L1 Or L3 > L1 Or L2 < L3   --> " & _
                               "R1: " & D1.ToString & " / R2: " & R2.ToString & " / R3: " & R3.ToString & _
@@ -285,6 +286,7 @@ Partial Public Class AlphaToolShapes
                 'Schneidenform 13 = Abgesetzter Fräser mit Eckenradius
                 LAT = L3
                 DAT = D3
+                RAT = R3
                 If ((L3 < L2) Or (L1 <= L3) Or (F1 > L2) Or (R4 > L2)) Then
                     LogOutput("Fehlerhafte Konturinformationen Form Typ " & Type.ToString & " : (L3 < L2) Or (L1 <= L3) Or (F1 > L2) Or (R4 > L2)   --> " & _
                                    "D1: " & D1.ToString & " / D2: " & D2.ToString & " / D3: " & D3.ToString & _
@@ -753,7 +755,7 @@ Exit_Err:
             actContour.addLine(actContour.LastElement.Endpoint, Endpoint, True, 0, 0, 0)
         Else
             Endpoint.X = actContour.LastElement.Endpoint.X
-            Endpoint.Y = R2
+            Endpoint.Y = -R2
             actContour.addLine(actContour.LastElement.Endpoint, Endpoint, True, 0, 0, 0)
         End If
     End Sub
