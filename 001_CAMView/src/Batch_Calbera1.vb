@@ -143,7 +143,7 @@ errhand:
         ProgState.Value = 10
 
         line = Trim$(FileReader.ReadLine())
-        Do While Not FileReader.EndOfStream
+        Do
 
             If line.Trim.Length >= 2 Then
                 ' Only a line whose trimmed text starts with a digit 0 to 6 and a dot counts as a
@@ -202,6 +202,7 @@ errhand:
             ' that holds nothing after its prefix.
             If Trim$(line) <> "" Then FileWriter.WriteLine(line)
 
+            If FileReader.EndOfStream Then Exit Do
             line = Trim$(FileReader.ReadLine())
 
         Loop
@@ -216,9 +217,12 @@ errhand:
         Exit Sub
 errhand:
         ErrorReporting()
-        Resume Next
+        If FileWriter IsNot Nothing Then FileWriter.Close()
+        If FileReader IsNot Nothing Then FileReader.Close()
+        Exit Sub
 errhand2:
         ErrorReporting()
+        FileReader.Close()
     End Sub
 
     Public Sub CallBatchExt(ByVal Filename As String)
@@ -296,6 +300,8 @@ errhand:
         Dim ret = FileOpen.ShowDialog
         If ret = Windows.Forms.DialogResult.OK Then
             If FileOpen.FileName = "" Then Exit Sub
+        Else
+            Exit Sub
         End If
 
         ' Only the folder of the picked file is kept, because the file dialog is used here to
@@ -316,6 +322,8 @@ errhand:
         Dim ret = FileOpen.ShowDialog
         If ret = Windows.Forms.DialogResult.OK Then
             If FileOpen.FileName = "" Then Exit Sub
+        Else
+            Exit Sub
         End If
 
         DefaultDest = Path.GetDirectoryName(FileOpen.FileName)
@@ -482,8 +490,12 @@ errhand:
     End Function
 
     Private Sub FontScaleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FontScaleToolStripMenuItem.Click
+        On Error GoTo errhand
         Dim ret As String = InputBox("Bitte Skalierung in % eintragen." & vbCrLf & "Please enter Font-Scale in %", "FontScale", Ini_FontScale.ToString)
         ' Input that is not numeric leaves the scale unchanged.
-        If IsNumeric(ret) Then Ini_FontScale = Convert.ToInt32(ret)
+        If IsNumeric(ret) Then Ini_FontScale = CInt(ret)
+        Exit Sub
+errhand:
+        ErrorReporting()
     End Sub
 End Class
