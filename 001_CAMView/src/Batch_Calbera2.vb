@@ -369,12 +369,16 @@ ErrorHandler:
    End Function
 
    Private Sub FontScaleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FontScaleToolStripMenuItem.Click
+      On Error GoTo ErrorHandler
       Dim Aresult = InputBox("Bitte Skalierung in % eintragen." & vbCrLf & "Please enter Font-Scale in %", "FontScale", Ini_FontScale.ToString)
 
       ' Non-numeric or cancelled input keeps the current scale. The value is saved to the registry
       ' on closing.
       If IsNumeric(Aresult) = True Then
-         Ini_FontScale = Convert.ToInt32(Aresult)
+         Ini_FontScale = CInt(Aresult)
       End If
+      Exit Sub
+ErrorHandler:
+      ErrorReporting()
    End Sub
 End Class
