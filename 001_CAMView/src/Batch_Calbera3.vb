@@ -109,7 +109,7 @@ L0:
         Exit Sub
 L0:
         Reporting.ErrorReporting()
-        Resume Next
+        Exit Sub
     End Sub
 
     ''' <summary>
@@ -340,11 +340,15 @@ L0:
     End Function
 
     Private Sub FontScaleToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles FontScaleToolStripMenuItem.Click
+        On Error GoTo L0
         Dim anumber = InputBox("Bitte Skalierung in % eintragen." & vbCrLf & "Please enter Font-Scale in %", "FontScale", Ini_FontScale.ToString)
         ' Cancel returns an empty string, which fails IsNumeric, so the current scale is kept.
         If IsNumeric(anumber) Then
-            Ini_FontScale = Convert.ToInt32(anumber)
+            Ini_FontScale = CInt(anumber)
         End If
 
+        Exit Sub
+L0:
+        Reporting.ErrorReporting()
     End Sub
 End Class
