@@ -106,7 +106,7 @@ ErrorHandler:
         Tl.Add(ToolsType.Cut1)
         ' The mode is the text before the first space, so every item must start with its digit and
         ' a space.
-        Select Case cmbHCont.SelectedItem.Split(" ")(0).Trim
+        Select Case CStr(If(cmbHCont.SelectedItem, "")).Split(" ")(0).Trim
             Case "0" 'Nicht hinzufügen
             Case "1" 'Immer Höhensteuerung aktiv
                 ' Modes 1 to 3 all call RemoveHeightControl first. Modes 2 and 3 add their points
@@ -363,13 +363,17 @@ ErrorHandler:
 
 
     Private Sub FontScaleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FontScaleToolStripMenuItem.Click
+        On Error GoTo ErrorHandler
         Dim Ergebnis As String
 
         Ergebnis = InputBox("Bitte Skalierung in % eintragen." & vbNewLine & "Please enter Font-Scale in %", "FontScale", Vars.Ini_FontScale.ToString)
         If IsNumeric(Ergebnis) Then
             ' The value is only kept in Vars. SaveSettings writes it to the registry on close.
-            Vars.Ini_FontScale = System.Convert.ToInt32(Ergebnis)
+            Vars.Ini_FontScale = CInt(Ergebnis)
         End If
+        Exit Sub
+ErrorHandler:
+        ErrorReporting()
     End Sub
 
 
