@@ -26,7 +26,7 @@ Partial Public Class CAMView
             ElseIf DrawState = DrawStateEnum.SelectColor Then
                 ' Any point outside the picture, including 0 or below, falls back to the control's
                 ' back colour instead of reading a pixel.
-                If PosX > 0 And CInt(PosX) <= PBPicture.Width And Posy > 0 And CInt(Posy) <= PBPicture.Height Then
+                If PosX > 0 And CInt(PosX) < PBPicture.Width And Posy > 0 And CInt(Posy) < PBPicture.Height Then
                     ColorSelection.EnterSelectedColor(PBPicture.GetPixel(CInt(PosX), CInt(Posy)))
                 Else
                     ColorSelection.EnterSelectedColor(PBDraw.BackColor)
@@ -108,15 +108,15 @@ ErrorHandler:
         ' This local hides the field of the same name and has a different type. It only holds
         ' PGMState so it can be put back at the end.
         Dim LastAction As PGMStateEnum = PGMState
-        ' While PGMState is Zoom, the ValueChanged handlers fired by ActualizeScrollBars still set
-        ' PBScalePosition from the percentage, but they skip the redraw.
+        ' While PGMState is Zoom, the ValueChanged handlers fired by ActualizeScrollBars leave
+        ' PBScalePosition as it is and skip the redraw.
         PGMState = PGMStateEnum.Zoom
         ' The shift is the cursor distance from PBOrigin in drawing units, times (PBScaleWheel -
         ' 1). For example, a cursor at 300 with the origin at 100, scale 2 and wheel factor 1.25
         ' gives 200 / 2 * 0.25 = 25. The carried remainder is then added.
         PosX = ((e.Location.X - PBOrigin.X) / PBScale * (PBScaleWheel - 1)) + ScaleError.X
-        ' Y is rounded to a whole number before the remainder is added. X is not.
-        Posy = CInt((e.Location.Y - PBOrigin.Y) / PBScale * (PBScaleWheel - 1)) + ScaleError.Y
+        ' Y is computed the same way as X.
+        Posy = ((e.Location.Y - PBOrigin.Y) / PBScale * (PBScaleWheel - 1)) + ScaleError.Y
         ' The rounding remainder is kept in ScaleError and added to the next wheel step, so
         ' fractions can build up across steps. PosX and Posy now hold this offset, not a cursor
         ' position.
@@ -144,12 +144,11 @@ ErrorHandler:
 
     Private Sub VScrollBar1_ValueChanged(sender As Object, e As EventArgs) Handles VScrollBar1.ValueChanged
         On Error GoTo ErrorHandler
-        ' During a right-drag pan, the drag alone controls the position.
-        If PGMState = PGMStateEnum.MovePic Then Exit Sub
+        ' During a right-drag pan or a wheel zoom, the drag or the zoom alone controls the position.
+        If PGMState = PGMStateEnum.MovePic Or PGMState = PGMStateEnum.Zoom Then Exit Sub
         ' The scrollbar value is a percentage of the picture size. For example, a height of 2000
         ' with a value of 25 gives position 500.
         PBScalePosition.Y = (PBPicture.Height / 100 * VScrollBar1.Value)
-        If PGMState = PGMStateEnum.Zoom Then Exit Sub
         ZoomIn()
         Exit Sub
 ErrorHandler:
@@ -159,9 +158,8 @@ ErrorHandler:
 
     Private Sub HScrollBar1_ValueChanged(sender As Object, e As EventArgs) Handles HScrollBar1.ValueChanged
         On Error GoTo ErrorHandler
-        If PGMState = PGMStateEnum.MovePic Then Exit Sub
+        If PGMState = PGMStateEnum.MovePic Or PGMState = PGMStateEnum.Zoom Then Exit Sub
         PBScalePosition.X = (PBPicture.Width / 100 * HScrollBar1.Value)
-        If PGMState = PGMStateEnum.Zoom Then Exit Sub
         ZoomIn()
         Exit Sub
 ErrorHandler:
