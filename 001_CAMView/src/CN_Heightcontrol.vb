@@ -209,11 +209,11 @@ ErrorHandler:
                                         End If
                                     ElseIf PrepContour.Elements(j).Type = ElementType.Arc Then
                                         If PrepContour.SplitArc(j, Length, True) Then
-                                            Call PrepContour.addCommand(PrepContour.Elements(j).Endpoint, CommandsType.Heightcontrol_Off, "", j + 2)
+                                            Call PrepContour.addCommand(PrepContour.Elements(j).Endpoint, CommandsType.Heightcontrol_Off, "", j + 1)
                                         End If
                                     ElseIf PrepContour.Elements(j).Type = ElementType.Circle Then
                                         If PrepContour.SplitCircle(j, Length, True) Then
-                                            Call PrepContour.addCommand(PrepContour.Elements(j).Endpoint, CommandsType.Heightcontrol_Off, "", j + 2)
+                                            Call PrepContour.addCommand(PrepContour.Elements(j).Endpoint, CommandsType.Heightcontrol_Off, "", j + 1)
                                         End If
                                     End If
                                 Else
@@ -296,6 +296,7 @@ ErrorHandler:
         Else
             ' If no cut element reaches the window, nothing is inserted.
             While i >= 0
+                Length = 0
                 If PrepContour.Elements(i).Type = ElementType.Arc Or PrepContour.Elements(i).Type = ElementType.Line Or PrepContour.Elements(i).Type = ElementType.Circle Then
                     Length = PrepContour.Elements(i).Length
                     If Length >= Min Then
