@@ -163,12 +163,18 @@ error_:
     End Sub
 
     Private Sub DGVColor_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGVColor.CellEndEdit
+        On Error GoTo error_
 
         ' Both width and tolerance are written back on every cell edit. Edits reach DefinedColors
         ' at once, so Cancel only skips SaveSettings.
         DefinedColors.ModLineWidth(Me.DGVColor.SelectedCells(0).RowIndex + 1, CSng(Me.DGVColor.Rows(Me.DGVColor.SelectedCells(0).RowIndex).Cells("aWidth").Value))
         ' CInt rounds a fractional tolerance to a whole number.
         DefinedColors.ModTolerance(Me.DGVColor.SelectedCells(0).RowIndex + 1, CInt(Me.DGVColor.Rows(Me.DGVColor.SelectedCells(0).RowIndex).Cells("Tol").Value))
+
+        Exit Sub
+error_:
+        ErrorReporting()
+        Resume Next
 
     End Sub
 
