@@ -257,7 +257,7 @@ ErrorHandler:
         Dim Wechsel As Boolean
         Dim bueff As Single
         For I = 0 To UBound(Sizes) - 1
-            For J = I + 1 To 5
+            For J = I + 1 To UBound(Sizes) - 1
                 If Sizes(I) = Sizes(J) Then Sizes(J) = 0.0
             Next J
         Next I
@@ -411,7 +411,11 @@ ErrorHandler:
             ' as Nothing, which leaves its text box empty or CheckBox1 unchecked.
             If punchkey Is Nothing Then Exit Sub
             If aFunction < 0 Then
-                cmbForm.SelectedIndex = punchkey.GetValue("Selection")
+                If cmbForm.SelectedIndex = punchkey.GetValue("Selection") Then
+                    cmbForm_SelectedIndexChanged(cmbForm, EventArgs.Empty)
+                Else
+                    cmbForm.SelectedIndex = punchkey.GetValue("Selection")
+                End If
             Else
                 txtRaster.Text = punchkey.GetValue("txtRaster")
                 txtRasterY.Text = punchkey.GetValue("txtRasterY")
@@ -567,6 +571,14 @@ ErrorHandler:
                 End While 'Hilfsschleife
             End If 'ElementCount Cntr*
         Next Cntr 'Contour loop Cntr
+        For Cntr = 0 To PreviewContour.ContoursCount - 1
+            If PreviewContour.Contours(Cntr).ElementCount > 0 Then
+                actIndex = AllContours.addContour
+                For Cntr1 = 0 To PreviewContour.Contours(Cntr).ElementCount - 1
+                    AllContours.Contours(actIndex).AddElement(PreviewContour.Contours(Cntr).Elements(Cntr1))
+                Next Cntr1
+            End If
+        Next Cntr
         ' The joined result now lives only in AllContours.
         PreviewContour.Clear()
 
