@@ -74,8 +74,8 @@ Public Class CtrlPunch_new
         ' txtVal99 to "0". With raster 10 the maximum shows "9" and NullSize is not kept.
         CheckBox1.Checked = True
 
-        ' Reads "Selection" from the Startup key. Setting SelectedIndex then loads that shape's
-        ' values through cmbForm_SelectedIndexChanged. If the key is missing, the defaults stay.
+        ' Reads "Selection" from the Startup key and loads that shape's values through
+        ' cmbForm_SelectedIndexChanged. If the key is missing, the defaults stay.
         LoadSetting()
 
         ' LoadSetting does not check the borders. Missing or non-numeric values become "0".
@@ -261,7 +261,7 @@ Fehler:
     End Sub
 
     ''' <summary>
-    ''' Zeroes equal values among the first six slots, then bubble-sorts slots 0 to 7 from large to
+    ''' Zeroes equal values among slots 0 to 7, then bubble-sorts slots 0 to 7 from large to
     ''' small, so zeros end up last. Example: 9,7,5,7,3 becomes 9,7,5,0,3 and then 9,7,5,3,0.
     ''' Sizes(8) takes no part.
     ''' </summary>
@@ -273,7 +273,7 @@ Fehler:
         Dim Zwischenspeicher As Single
 
         For Counter = 0 To UBound(Sizes) - 1
-            For Counter2 = Counter + 1 To 5
+            For Counter2 = Counter + 1 To UBound(Sizes) - 1
                 If Sizes(Counter) = Sizes(Counter2) Then Sizes(Counter2) = 0
             Next
         Next
@@ -335,7 +335,7 @@ Fehler:
     End Sub
     ''' <summary>
     ''' Both comma and dot become the culture separator, so "0.5" and "0,5" both parse, but "1.000"
-    ''' reads as 1. Invalid text becomes "0" and leaves the Sizes slot unchanged. A negative index
+    ''' reads as 1. Invalid text becomes "0" and clears the Sizes slot to 0. A negative index
     ''' only normalizes the text.
     ''' </summary>
     Private Sub CheckNumericText(ByVal sender As Object, ByVal index As Integer)
@@ -343,6 +343,9 @@ Fehler:
         sender.Text = Replace(Replace(sender.Text, ",", DecSeparator), ".", DecSeparator)
         If Not IsNumeric(sender.Text) Then
             sender.Text = "0"
+            If index >= 0 Then
+                Sizes(index) = 0
+            End If
         Else
             If index >= 0 Then
                 Sizes(index) = sender.text
@@ -417,8 +420,8 @@ Fehler:
                 ActSetting.DimMax = txtMaxBreite.Text
                 ActSetting.DimMin = txtVal99.Text
             Else
-                ' Nine entries, of which only 0 to 7 are filled. The first and last size fields
-                ' serve as max and min.
+                ' Nine entries, of which only 0 to 7 are filled. The first size field and the last
+                ' filled size field serve as max and min.
                 ReDim ActSetting.Dims(8)
                 ActSetting.Dims(0) = txtVal1.Text
                 ActSetting.Dims(1) = TxtVal2.Text
@@ -430,6 +433,12 @@ Fehler:
                 ActSetting.Dims(7) = txtVal8.Text
                 ActSetting.DimMax = txtVal1.Text
                 ActSetting.DimMin = txtVal8.Text
+                For Each SizeField As Object In New Object() {txtVal8, txtVal7, txtVal6, txtVal5, txtVal4, txtVal3, TxtVal2, txtVal1}
+                    If SizeField.Text <> "" Then
+                        ActSetting.DimMin = SizeField.Text
+                        Exit For
+                    End If
+                Next
                 ActSetting.Vars_Available = True
             End If
         Catch ex As Exception
@@ -460,7 +469,11 @@ Fehler:
 
             If aFunction < 0 Then
                 ' A missing value converts to index 0.
-                cmbForm.SelectedIndex = regkey.GetValue("Selection")
+                If cmbForm.SelectedIndex = CInt(regkey.GetValue("Selection")) Then
+                    cmbForm_SelectedIndexChanged(cmbForm, EventArgs.Empty)
+                Else
+                    cmbForm.SelectedIndex = regkey.GetValue("Selection")
+                End If
             Else
                 txtRaster.Text = regkey.GetValue("txtRaster")
                 txtRasterY.Text = regkey.GetValue("txtRasterY")
