@@ -9,6 +9,8 @@ Public Class DefaultFontSelection
     Dim ActFontFamily As Drawing.FontFamily
     Dim Direction As Boolean = True
     Dim actDrawDepth As Single = 0.0
+    Dim SavedFontColor As Drawing.Color
+    Dim SavedFontFamily As Drawing.FontFamily
     Public Sub New()
         On Error GoTo L0
 
@@ -19,6 +21,8 @@ Public Class DefaultFontSelection
         InitFonts()
 
         txtScale.Text = Vars.Ini_FontScale.ToString
+        SavedFontColor = Vars.Ini_FontColor
+        SavedFontFamily = Vars.Ini_FontFamily
         Exit Sub
 L0:
         ErrorReporting()
@@ -29,6 +33,8 @@ L0:
         On Error GoTo L0
         Translate_Childform(Me)
         cmdColor.BackColor = Vars.Ini_FontColor
+        SavedFontColor = Vars.Ini_FontColor
+        SavedFontFamily = Vars.Ini_FontFamily
         ' The group box is hidden by default and is shown only once Init has loaded the color.
         gpText.Visible = True
         Exit Sub
@@ -38,7 +44,7 @@ L0:
     End Sub
     Private Sub cmdColor_Click(sender As System.Object, e As System.EventArgs) Handles cmdColor.Click
         On Error GoTo L0
-        ColorDialog1.ShowDialog()
+        If ColorDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         cmdColor.BackColor = ColorDialog1.Color
         Vars.Ini_FontColor = cmdColor.BackColor
         Exit Sub
@@ -112,7 +118,9 @@ L0:
         ' Text that is not numeric falls back to 100 percent.
         If IsNumeric(txtScale.Text) = False Then txtScale.Text = "100"
         Vars.Ini_FontColor = cmdColor.BackColor
-        Vars.Ini_FontScale = Integer.Parse(txtScale.Text)
+        Vars.Ini_FontScale = CInt(CDbl(txtScale.Text))
+        SavedFontColor = Vars.Ini_FontColor
+        SavedFontFamily = Vars.Ini_FontFamily
         SaveSettings()
         If IsNothing(AllContours) = False Then
             AllContours.Clear()
@@ -129,6 +137,10 @@ L0:
     End Sub
 
     Private Sub cmdCancel_Click(sender As System.Object, e As System.EventArgs) Handles cmdCancel.Click
+        cmdColor.BackColor = SavedFontColor
+        cmbFont.SelectedIndex = cmbFont.Items.IndexOf(SavedFontFamily.Name.ToString)
+        Vars.Ini_FontColor = SavedFontColor
+        Vars.Ini_FontFamily = SavedFontFamily
         Me.Visible = False
     End Sub
 
