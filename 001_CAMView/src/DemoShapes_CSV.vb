@@ -31,6 +31,8 @@ Module DemoShapes_CSV
 
       If File.Exists(Filename) Then
         GetAllLinesFromFile(Filename)
+      Else
+        ShapeInfos.Clear()
       End If
 
     Catch ex As Exception
@@ -39,6 +41,7 @@ Module DemoShapes_CSV
 
     Try
       For Each aInfo In ShapeInfos
+        Try
         If IsNothing(aInfo) = False Then
           ' make sure, that no other outstanding contours will be exportet
           AllContours.Clear()
@@ -58,6 +61,9 @@ Module DemoShapes_CSV
         Else
           LogOutput("No Shape-Item found in Values")
         End If
+        Catch ex As Exception
+          ErrorReporting()
+        End Try
       Next
     Catch ex As Exception
 
@@ -71,7 +77,7 @@ Module DemoShapes_CSV
 
   Private Sub GetAllLinesFromFile(Filename As String)
     Dim aline As String
-    Dim myStream As StreamReader
+    Dim myStream As StreamReader = Nothing
     Try
       AllContours.Clear()
       PunchContours.Clear()
@@ -94,9 +100,12 @@ Module DemoShapes_CSV
         aline = Trim(myStream.ReadLine)
       Loop
       InsertValues(aline)
-      myStream.Close()
     Catch ex As Exception
       ErrorReporting()
+    Finally
+      If myStream IsNot Nothing Then
+        myStream.Close()
+      End If
     End Try
     ' The last group is never closed by a following item, so it is added here. This also runs
     ' after a read error, keeping the groups parsed so far.
