@@ -88,6 +88,7 @@ Module DorveTia_CSV
       ' Ident_Name.
       For Each taInf In ToolInfoList
         If Not taInf Is Nothing Then
+          Try
           If taInf.aType > 0 Then
             Dim flag = myAlphaToolShapes.DrawToolshapeToFile(taInf, 0)
             If flag = True Then
@@ -104,9 +105,14 @@ Module DorveTia_CSV
           Else
             LogOutput("No Type found in Values: " + taInf.csvValues)
           End If
+          Catch ex As Exception
+            LogOutput("Can´t create Toolshape from Values: " + taInf.csvValues)
+            ErrorReporting()
+          End Try
         End If
       Next
     Catch ex As Exception
+      ErrorReporting()
     End Try
 
     ' List and contours are cleared after exporting, so nothing from the import stays in the view.
