@@ -66,7 +66,7 @@ ErrorTrap:
         If DrawState <> DrawStateEnum.NoAction Then
 
             'exit freehand/Spline drawing 
-            If DrawState = DrawStateEnum.Spline Then
+            If DrawState = DrawStateEnum.Spline AndAlso PreviewContour.ContoursCount > 0 Then
 
                 ' The spline must be copied into AllContours before the preview is cleared below,
                 ' because its curve points are read from preview element 0.
@@ -191,7 +191,7 @@ ErrorTrap:
         If DrawState <> DrawStateEnum.NoAction Then
 
             'exit freehand/Spline drawing 
-            If DrawState = DrawStateEnum.Spline Then
+            If DrawState = DrawStateEnum.Spline AndAlso PreviewContour.ContoursCount > 0 Then
 
                 PreviewContour.Contours(0).delLastCurvePoint(2)
                 PreviewContour.Contours(0).delPoints()
@@ -442,6 +442,7 @@ ErrorTrap:
             Next
         End If
 
+        aGraphicsPath.Dispose()
         aGraphicsPath = Nothing
         Return tmpString
 
@@ -629,6 +630,7 @@ ErrorTrap1:
                     Cnt = 0
             End Select
         Next
+        aGraphicsPath.Dispose()
         Exit Sub
 
 
@@ -757,11 +759,12 @@ ErrorTrap:
             ' The center is clamped so the shape stays inside 0 to Width and 0 to Height of
             ' PBPicture. For example, width 100, DimX 30 and cursor X 95 give 85. If DimX exceeds
             ' the width, the second check wins and the left edge goes below zero. For a circle,
-            ' the Y checks use DimY although the radius comes from DimX.
+            ' the Y checks use DimX, which also sets the radius.
             If XPos - Cutout_DimX / 2 < 0 Then XPos = Cutout_DimX / 2
             If XPos + Cutout_DimX / 2 > PBPicture.Width Then XPos = PBPicture.Width - Cutout_DimX / 2
-            If YPos - Cutout_DimY / 2 < 0 Then YPos = Cutout_DimY / 2
-            If YPos + Cutout_DimY / 2 > PBPicture.Height Then YPos = PBPicture.Height - Cutout_DimY / 2
+            Dim lDimY As Single = If(Cutout_Type = 2, Cutout_DimX, Cutout_DimY)
+            If YPos - lDimY / 2 < 0 Then YPos = lDimY / 2
+            If YPos + lDimY / 2 > PBPicture.Height Then YPos = PBPicture.Height - lDimY / 2
             If Cutout_Type = 1 Then
                 PreviewContour.Contours(0).addRectangle(New PointF(XPos - Cutout_DimX / 2, YPos - Cutout_DimY / 2), New PointF(XPos + Cutout_DimX / 2, YPos + Cutout_DimY / 2), True, 0, 0)
             ElseIf Cutout_Type = 2 Then
@@ -786,8 +789,9 @@ ErrorTrap:
 
             If XPos - Cutout_DimX / 2 < 0 Then XPos = Cutout_DimX / 2
             If XPos + Cutout_DimX / 2 > PBPicture.Width Then XPos = PBPicture.Width - Cutout_DimX / 2
-            If YPos - Cutout_DimY / 2 < 0 Then YPos = Cutout_DimY / 2
-            If YPos + Cutout_DimY / 2 > PBPicture.Height Then YPos = PBPicture.Height - Cutout_DimY / 2
+            Dim lDimY As Single = If(Cutout_Type = 2, Cutout_DimX, Cutout_DimY)
+            If YPos - lDimY / 2 < 0 Then YPos = lDimY / 2
+            If YPos + lDimY / 2 > PBPicture.Height Then YPos = PBPicture.Height - lDimY / 2
 
             ' The clamp above matches the preview, so the placed area differs from it only by
             ' rounding.
