@@ -37,8 +37,9 @@ errorhandler:
 
     Private Sub cmdColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColor.Click
         On Error GoTo errorhandler
-        ColorDialog1.ShowDialog()
-        cmdColor.BackColor = ColorDialog1.Color
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
+            cmdColor.BackColor = ColorDialog1.Color
+        End If
         Exit Sub
 errorhandler:
         ErrorReporting()
