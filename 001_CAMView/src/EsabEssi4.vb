@@ -19,8 +19,7 @@ Module EsabEssi4
     Private MyImportType As String = "4"
     Private MaxCCThickness As Single = 20
     ''' <summary>
-    ''' These module-level values are not reset at the start of a read. SupressCoordinate and
-    ''' Thickness therefore carry over from a previous file, and CoordsAbsolute and
+    ''' SupressCoordinate and Thickness are reset at the start of each read. CoordsAbsolute and
     ''' ResetCCAfterContour keep their last values when the registry key is missing.
     ''' </summary>
     Private SupressCoordinate As Boolean = False
@@ -79,6 +78,7 @@ Module EsabEssi4
         Dim Radius As Single, OldPos As PointF, SaveReadMode As Boolean
         Dim SplitData() As String, FoundContourBegin As Boolean, ArcAV As Boolean, TextHeight As Single, TextAngle As Single
         Dim Z As Integer
+        Dim ReadStream As StreamReader = Nothing
 
         '= neuer Contour
         '3 = Schnitt an
@@ -139,10 +139,12 @@ Module EsabEssi4
             If Vars.IniFileContours IsNot Nothing Then ReDim Vars.IniFileContours(0)
 
             '## Read nc - file ##
-            Dim ReadStream As New StreamReader(Filename)
+            ReadStream = New StreamReader(Filename)
             NCVersion = "3"
             KomString = "#"
             SkipObject = False
+            SupressCoordinate = False
+            Thickness = 0
             SuppressNextElement = False
             ActContSupp = 0
             ReDim SplitData(0)
@@ -578,7 +580,7 @@ Module EsabEssi4
                         ' first, so "+10" becomes "254" and ends up as 25.4. The loop stops at
                         ' index 3, so the direction sign at index 5 stays text.
                         If skipIO Then 'Numeric in inch to mm
-                            For Z = 0 To SplitData.Length - 1
+                            For Z = 1 To SplitData.Length - 1
                                 SplitData(Z) = (CInt(SplitData(Z)) * 25.4).ToString
                                 If Z >= 3 Then Exit For
                             Next
@@ -639,6 +641,7 @@ Module EsabEssi4
             ReadStream.Dispose()
 
         Catch ex As Exception
+            If ReadStream IsNot Nothing Then ReadStream.Close()
             ErrorReporting()
         End Try
     End Sub
