@@ -97,6 +97,7 @@ Module EsabEssi8
     ''' or text.
     ''' </summary>
     Private Sub GetContoursFromFile(Filename As String)
+        Dim DXFFile As System.IO.StreamReader = Nothing
 
         Try
             AllContours.Clear()
@@ -111,7 +112,7 @@ Module EsabEssi8
                 ReDim IniFileContours(0)
             End If
 
-            Dim DXFFile As New System.IO.StreamReader(Filename)
+            DXFFile = New System.IO.StreamReader(Filename)
 
             Dim GWert As String = "3"
             Dim KWert As String = "#"
@@ -504,10 +505,10 @@ Module EsabEssi8
 
                             Case "206"
                                 'marks klein
+                                If SpeedOn Then CNFileContours.Contours(ActContour).addCommand(ActPos, CommandsType.Stop_Cut, "", -1)
                                 SpeedOn = False
                                 ActTextAngle = 0.0
                                 EKBegin = False
-                                If SpeedOn Then CNFileContours.Contours(ActContour).addCommand(ActPos, CommandsType.Stop_Cut, "", -1)
 
                             Case "224"
                                 'text begin
@@ -574,7 +575,7 @@ Module EsabEssi8
 
                         If CoordsIn100mm Then
                             ' values in 1/10 inch
-                            For i = 0 To SplitLine.Length - 1
+                            For i = 1 To SplitLine.Length - 1
                                 SplitLine(i) = (CInt(SplitLine(i)) * 25.4).ToString
                                 If i >= 3 Then Exit For
                             Next
@@ -646,6 +647,7 @@ Module EsabEssi8
             DXFFile.Dispose()
 
         Catch ex As Exception
+            If DXFFile IsNot Nothing Then DXFFile.Dispose()
             ErrorReporting()
         End Try
 
@@ -1134,7 +1136,7 @@ L0:     ErrorReporting()
     ''' used in this sub.
     ''' </summary>
     Private Sub LoadSetting(Optional ByVal aFunction As Integer = -1)
-        Dim Key As Microsoft.Win32.RegistryKey
+        Dim Key As Microsoft.Win32.RegistryKey = Nothing
 
         Try
             Key = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\ESAB_ESSI" & MyImportType)
@@ -1156,6 +1158,7 @@ L0:     ErrorReporting()
             Key.Dispose()
 
         Catch ex As Exception
+            If Key IsNot Nothing Then Key.Dispose()
             ErrorReporting()
         End Try
     End Sub
