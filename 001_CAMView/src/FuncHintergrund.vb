@@ -379,7 +379,7 @@ Errorhandler:
 
                     If diam > 0 Then
                         'Ignore circle if outside the cutout area or inside cutout
-                        If CheckPosInCutout((i + 0.5) * Raster + BorderLeft, (j + 0.5) * Rastery + BorderTop, -1) Then diam = -1
+                        If CheckPosInCutout((i + 0.5) * Raster / 2 + BorderLeft, (j + 0.5) * Rastery / 2 + BorderTop, -1) Then diam = -1
                     End If
 
                     If diam > 0 Then
@@ -1448,8 +1448,9 @@ Errorhandler:
 
         'convert bitmap to raster size
         If Not bm Is Nothing Then bm.Dispose()
-        ' bm has already been disposed at this point. On this exit and the next, bm is left
-        ' disposed, keeps its reference and is not replaced.
+        bm = Nothing
+        ' bm has already been disposed and cleared at this point. On this exit and the next, bm
+        ' stays Nothing and is not replaced.
         If Borderleft + BorderRight >= PBPicture.Width Or BorderTop + BorderBottom >= PBPicture.Height Then Exit Sub
         ' If either axis would need more than 16000 cells, no new bitmap is built.
         If CInt((PBPicture.Height - BorderTop - BorderBottom) / Rastery) > 16000 Or CInt((PBPicture.Width - Borderleft - BorderRight) / Raster) > 16000 Then Exit Sub
