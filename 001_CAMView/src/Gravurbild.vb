@@ -240,7 +240,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         Dim m As Single
         For I As Integer = 0 To UBound(Sizes) - 1
-            For J As Integer = I + 1 To 5
+            For J As Integer = I + 1 To UBound(Sizes) - 1
                 If Sizes(I) = Sizes(J) Then Sizes(J) = 0
             Next J
         Next I
@@ -410,19 +410,20 @@ ErrorHandler:
     End Sub
 
     Private Sub LoadSetting(Optional ByVal aFunction As Integer = -1)
+        Dim regSubKey As RegistryKey = Nothing
         Try
-            Dim regSubKey As RegistryKey = Nothing
             Dim ParamName As String = "Startup"
             If aFunction < 0 Then
                 regSubKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\Gravur")
                 If regSubKey IsNot Nothing Then
                     aFunction = CInt(regSubKey.GetValue("Selection", -1))
+                    regSubKey.Close()
                 End If
             End If
 
             If aFunction >= 0 Then
-                If Converters(aFunction) <> "" Then ParamName = Converters(aFunction)
-                If cmbForm.Items.Count >= aFunction Then
+                If aFunction <= UBound(Converters) AndAlso Converters(aFunction) <> "" Then ParamName = Converters(aFunction)
+                If cmbForm.Items.Count > aFunction Then
                     ' Setting a different index raises cmbForm_SelectedIndexChanged, which calls
                     ' LoadSetting again with that index. In that call the index is already set, so
                     ' no further event follows.
@@ -468,6 +469,8 @@ ErrorHandler:
             End If
         Catch ex As Exception
             ErrorReporting()
+        Finally
+            If regSubKey IsNot Nothing Then regSubKey.Close()
         End Try
     End Sub
 
