@@ -103,6 +103,8 @@ newError:
         Catch ex As Exception
             ' After an error the remaining settings are not loaded and earlier ones stay applied.
             Call ErrorReporting()
+        Finally
+            If Settings1 IsNot Nothing Then Settings1.Close()
         End Try
     End Sub
 
@@ -228,7 +230,12 @@ newError:
         Dim x, y As Integer
         On Error GoTo newError
         ' The images are detached from the control before the bitmaps behind them are replaced.
+        Dim OldImage As Image = CAMView.PBDraw.Image, OldBackground As Image = CAMView.PBDraw.BackgroundImage
         CAMView.PBDraw.BackgroundImage = Nothing : CAMView.PBDraw.Image = Nothing
+        If OldImage IsNot Nothing Then OldImage.Dispose()
+        If OldBackground IsNot Nothing Then OldBackground.Dispose()
+        If PBPicture IsNot Nothing Then PBPicture.Dispose()
+        If Oripic IsNot Nothing Then Oripic.Dispose()
         PBPicture = Nothing : Oripic = Nothing
         ' This is a 10x10 white placeholder, so 100 pixels are set one by one.
         PBPicture = New Bitmap(10, 10)
