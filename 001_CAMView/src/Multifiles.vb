@@ -129,6 +129,8 @@ ErrorHandler:
         ' Clamps Item to 0 through Rows.Count - 1.
         If Item <= 0 Then Item = 0
         If Item >= DGVFiles.Rows.Count - 1 Then Item = DGVFiles.Rows.Count - 1
+        ' The Nr cell holds the contour array index plus one.
+        Item = CInt(DGVFiles.Rows(Item).Cells("Nr").Value) - 1
 
         CursorTypes.SetCursor(EnumCursorTypes.Busy)
         My.Forms.CAMView.lblStatus.Text = "Vorschau erstellen"
