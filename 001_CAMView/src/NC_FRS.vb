@@ -206,8 +206,8 @@ ErrorHandler:
         TotContCount += GravContours.ContoursCount
 
         Dim resume_contournr As Integer
-        ' Only this first call drills circles. Parts resumed after a split, and all other contour
-        ' sets, pass False and write circles as G2/G3 moves.
+        ' Engraving contours drill circles, in the first file and in parts resumed after a split.
+        ' All other contour sets pass False and write circles as G2/G3 moves.
         resume_contournr = WriteTheContours(GravContours, Output, 0, , True)
 
         ' Write the Part Contours (gravcontours)
@@ -217,7 +217,7 @@ ErrorHandler:
 
             Output = New StreamWriter(Filename2, False)
             WriteHeader(Output)
-            resume_contournr = WriteTheContours(GravContours, Output, resume_contournr, , False)
+            resume_contournr = WriteTheContours(GravContours, Output, resume_contournr, , True)
 
         End While
 
@@ -308,8 +308,8 @@ ErrorHandler:
 
         ' The header is written at the top of every part file, so each file carries the same feed
         ' and plate values.
-        LineText = "%100 P0 FA1 G40 X0 Y0 " & "Z" & txtVorschubZp.Text & " F" & GetZ(CSng(txtPlatteZ.Text)) & _
-                    " FZ" & FormatPosition_String(CSng(txtPlatteY.Text)) & " Zm" & FormatPosition_String(CSng(txtPlatteX.Text)) & _
+        LineText = "%100 P0 FA1 G40 X0 Y0 " & "Z" & txtVorschubZp.Text & " F" & GetZ(CSng(Replace(txtPlatteZ.Text, DecSeparator, RealDecSeparator))) & _
+                    " FZ" & FormatPosition_String(CSng(Replace(txtPlatteY.Text, DecSeparator, RealDecSeparator))) & " Zm" & FormatPosition_String(CSng(Replace(txtPlatteX.Text, DecSeparator, RealDecSeparator))) & _
                     " D0 I0 J0 K0 R0 T 1 Fräser"
         Output.WriteLine(LineText)
         Exit Sub
@@ -366,7 +366,7 @@ ErrorHandler:
                                             " Z" & GetZ(Contours.Contours(i).Elements(0).Depth / DepthFaktor) & _
                                             " F" & txtVorschubZp.Text & _
                                             " FZ" & txtVorschubZ.Text & _
-                                            " Zm" & GetZ(CSng(txtZustellungZ.Text)) & _
+                                            " Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))) & _
                                             " D100 I0 J0 K0 R0 " & _
                                             " T 1 Fräser")
                         Else
@@ -378,7 +378,7 @@ ErrorHandler:
                                             " Z" & GetZ(Contours.Contours(i).Elements(0).Depth / DepthFaktor) & _
                                             " F" & txtVorschubZp.Text & _
                                             " FZ" & txtVorschubZ.Text & _
-                                            " Zm" & GetZ(CSng(txtZustellungZ.Text)) & _
+                                            " Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))) & _
                                             " D100 I0 J0 K0 R0 " & _
                                             " T 1 Fräser")
                         End If
@@ -424,7 +424,7 @@ ErrorHandler:
 
                             Output.Write(" F" & txtVorschubZp.Text)
                             Output.Write(" FZ" & txtVorschubZ.Text)
-                            Output.Write(" Zm" & GetZ(CSng(txtZustellungZ.Text)))
+                            Output.Write(" Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))))
                             Output.Write(" D100 ")
                             Output.Write(" I" & GetX(Contours.Contours(i).Elements(j).Centerpoint.X))
                             Output.Write(" J" & GetY(Contours.Contours(i).Elements(j).Centerpoint.Y))
@@ -450,7 +450,7 @@ ErrorHandler:
 
                             Output.Write(" F" & txtVorschubZp.Text)
                             Output.Write(" FZ" & txtVorschubZ.Text)
-                            Output.Write(" Zm" & GetZ(CSng(txtZustellungZ.Text)))
+                            Output.Write(" Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))))
                             Output.Write(" D100 ")
                             Output.Write(" I" & GetX(Contours.Contours(i).Elements(j).Centerpoint.X))
                             Output.Write(" J" & GetY(Contours.Contours(i).Elements(j).Centerpoint.Y))
@@ -460,9 +460,9 @@ ErrorHandler:
 
                         Case ElementType.Bezier
                             ' A fresh one-contour helper set receives the arcs approximating the
-                            ' Bezier, at a tolerance of 0.1. It is written by a nested call with
-                            ' default arguments, so no start offset, no fixed depth and no
-                            ' drilling apply to it.
+                            ' Bezier, at a tolerance of 0.1. It is written by a nested call that
+                            ' passes on the fixed depth, so no start offset and no drilling
+                            ' apply to it.
                             HelperContours = New theContours(Color.Black, ContoursType.tmpContour, False)
                             HelperContours.Clear()
                             HelperContours.addContour(tmpColor, tmpColor)
@@ -471,7 +471,7 @@ ErrorHandler:
                                         HelperContours.Contours.Item(0), _
                                         Contours.Contours(i).Elements(j).Depth, _
                                         Contours.Contours(i).Elements(j).LineWidth, 0.1)
-                            WriteTheContours(HelperContours, Output)
+                            WriteTheContours(HelperContours, Output, 0, LaserDepth)
 
                         Case ElementType.Curve
                             ' A spline is handled the same way as a Bezier, at a tolerance of 0.2.
@@ -482,7 +482,7 @@ ErrorHandler:
                             ConvertCurveToArcs(Contours.Contours(i).Elements(j), _
                                         HelperContours.Contours.Item(0), _
                                         0.2)
-                            WriteTheContours(HelperContours, Output)
+                            WriteTheContours(HelperContours, Output, 0, LaserDepth)
 
 
                         Case ElementType.Point
@@ -500,7 +500,7 @@ ErrorHandler:
 
                             Output.Write(" F" & txtVorschubZp.Text)
                             Output.Write(" FZ" & txtVorschubZ.Text)
-                            Output.Write(" Zm" & GetZ(CSng(txtZustellungZ.Text)))
+                            Output.Write(" Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))))
                             Output.Write(" D100 ")
                             Output.Write(" I0")
                             Output.Write(" J0")
@@ -525,7 +525,7 @@ ErrorHandler:
 
                             Output.Write(" F" & txtVorschubZp.Text)
                             Output.Write(" FZ" & txtVorschubZ.Text)
-                            Output.Write(" Zm" & GetZ(CSng(txtZustellungZ.Text)))
+                            Output.Write(" Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))))
                             Output.Write(" D100 ")
                             Output.Write(" I0")
                             Output.Write(" J0")
@@ -545,7 +545,7 @@ ErrorHandler:
 
                             Output.Write(" F" & txtVorschubZp.Text)
                             Output.Write(" FZ" & txtVorschubZ.Text)
-                            Output.Write(" Zm" & GetZ(CSng(txtZustellungZ.Text)))
+                            Output.Write(" Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))))
                             Output.Write(" D100 ")
                             Output.Write(" I0")
                             Output.Write(" J0")
@@ -566,7 +566,7 @@ ErrorHandler:
 
                             Output.Write(" F" & txtVorschubZp.Text)
                             Output.Write(" FZ" & txtVorschubZ.Text)
-                            Output.Write(" Zm" & GetZ(CSng(txtZustellungZ.Text)))
+                            Output.Write(" Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))))
                             Output.Write(" D100 ")
                             Output.Write(" I0")
                             Output.Write(" J0")
@@ -588,7 +588,7 @@ ErrorHandler:
 
                             Output.Write(" F" & txtVorschubZp.Text)
                             Output.Write(" FZ" & txtVorschubZ.Text)
-                            Output.Write(" Zm" & GetZ(CSng(txtZustellungZ.Text)))
+                            Output.Write(" Zm" & GetZ(CSng(Replace(txtZustellungZ.Text, DecSeparator, RealDecSeparator))))
                             Output.Write(" D100 ")
                             Output.Write(" I0")
                             Output.Write(" J0")
