@@ -129,8 +129,9 @@ Public Class PPC_Draft
         ' "dd.MM.yyyy" are literal, so the culture does not change them.
         Output.WriteLine("DA,'L20',1,'Sin 840D',1,'RendaVan','14691',' ','" & Format(Now, "dd.MM.yyyy") & "',' ',1,")
         ' Lines beginning with an asterisk continue the record of the previous line, which ends on
-        ' a comma. The file name is placed between single quotes as it is, with ".lst" appended.
-        Output.WriteLine("*  '" & [Vars].OriFilename & ".lst',,'1.4301',4.00,")
+        ' a comma. The file name is placed between single quotes, with any single quote in it
+        ' written as an underscore, and with ".lst" appended.
+        Output.WriteLine("*  '" & Replace([Vars].OriFilename, "'", "_") & ".lst',,'1.4301',4.00,")
         Output.WriteLine("*  13.34,'  ',0,1,'','',0,1,1,1,'',0,0,'TruLaser 3030 (L20)'")
         Output.WriteLine("C")
         Output.WriteLine("ENDE_EINRICHTEPLAN_INFO")
