@@ -60,6 +60,7 @@ Public Class PPC_General
         ' Formatting 0.5 in the current culture gives "0,5" or "0.5", and the second character is
         ' the culture's decimal separator. DecSeparator stays "." for the output file.
         RealDecSeparator = Mid(CSng(0.5).ToString(), 2, 1)
+        LoadSetting()
         TotElmtCount = getTotalElementCount()
 
         CAMView.lblInfo.Text = "Anzahl Elemente: " & TotElmtCount.ToString("N0")
@@ -377,10 +378,10 @@ ErrorHandler:
             If actPPC.SpgType = 2 Then       ' Ende des Unterprogramms und annullieren der geschützen Formeln
                 actPPC.End_Subprogram(Output)
             End If
-            ' A positive x means contours remain. The current file gets its footer, the next part
-            ' file is opened with a fresh header and element count, and output resumes at contour
-            ' x.
-            Do While x > 0
+            ' A positive x below the contour count means contours remain. The current file gets its
+            ' footer, the next part file is opened with a fresh header and element count, and output
+            ' resumes at contour x.
+            Do While x > 0 AndAlso x < Contours_to_Launch.ContoursCount
                 If actPPC.SpgType > 0 Then
                     actPPC.WriteMainAfterSub(Output)            ' Footer nach Unterprogrammen , z.B Mxxx
                 End If
@@ -477,7 +478,11 @@ ErrorHandler:
                             ' with its own rapid move and switching. Its return value is not used,
                             ' so splitting is decided only at the outer level.
                             ConvertBezierToArcs(Contours.Contours(i).Elements(ii).Curvepoints, tmpContour.Contours(0), Contours.Contours(i).Elements(ii).Depth, Contours.Contours(i).Elements(ii).LineWidth, 0.1F)
+                            actPPC.actContours = tmpContour
                             OutputTheContours(tmpContour, Output)
+                            actPPC.actContours = Contours
+                            actPPC.actContourNumber = i
+                            actPPC.actElementNumber = ii
 
                         Case ElementType.Curve
                             Dim tmpContour As theContours
@@ -486,7 +491,11 @@ ErrorHandler:
                             tmpContour.Clear()
                             tmpContour.addContour(idummy, idummy)
                             ConvertCurveToArcs(Contours.Contours(i).Elements(ii), tmpContour.Contours(0), 0.2F)
+                            actPPC.actContours = tmpContour
                             OutputTheContours(tmpContour, Output)
+                            actPPC.actContours = Contours
+                            actPPC.actContourNumber = i
+                            actPPC.actElementNumber = ii
 
                         Case ElementType.Point
 
@@ -564,9 +573,7 @@ ErrorHandler:
 
             ' Accepts 1 to 179 only. CInt rounds, so 179.6 becomes 180 and is rejected, and 0.4
             ' becomes 0.
-            If CInt(txtTool_Angle.Text) > 0 And CInt(txtTool_Angle.Text) < 180 Then
-                ReturnValue = True
-            End If
+            ReturnValue = CInt(txtTool_Angle.Text) > 0 And CInt(txtTool_Angle.Text) < 180
         End If
 
         Return ReturnValue
@@ -683,17 +690,17 @@ ErrorHandler:
             Next
 
             ' A missing value falls back to the default given here.
-            txtToolnumber.Text = regkey.GetValue("txtTool", "105")            ' Werkzeugnummer
-            txtRotSpeed.Text = regkey.GetValue("txtSpindle", "12000")             ' Rotationsgeschw.
-            txtPlate_Z.Text = regkey.GetValue("txtPlatteZ", "19")             ' Platte_Z 
-            txtTool_Angle.Text = regkey.GetValue("TextToolAng", "60")             ' Werkzeugwinkel
-            chkFile_Split.Checked = regkey.GetValue("chkSplit", False)             ' Dateisplit
-            txtFile_Split.Text = regkey.GetValue("txtSplit", "30000")            ' Dateisplit Anzahl Elemente
-            txtFeed_XY.Text = regkey.GetValue("txtForce", "30000")            ' Vorschub
-            txtOrigin_X.Text = regkey.GetValue("txtOriginX", "0")             ' Nullpunkt X
-            txtOrigin_Y.Text = regkey.GetValue("txtOriginY", "0")             ' Nullpunkt Y
-            txtThick_Mountingplate.Text = regkey.GetValue("txtUnterb", "0")             ' Unterbau Dicke
-            txtThick_Succerplate.Text = regkey.GetValue("txtSauger", "0")             ' Saugerplatte Dicke 
+            txtToolnumber.Text = regkey.GetValue("txtToolnumber", "105")            ' Werkzeugnummer
+            txtRotSpeed.Text = regkey.GetValue("txtRotSpeed", "12000")             ' Rotationsgeschw.
+            txtPlate_Z.Text = regkey.GetValue("txtPlate_Z", "19")             ' Platte_Z 
+            txtTool_Angle.Text = regkey.GetValue("txtTool_Angle", "60")             ' Werkzeugwinkel
+            chkFile_Split.Checked = regkey.GetValue("chkFile_Split", False)             ' Dateisplit
+            txtFile_Split.Text = regkey.GetValue("txtFile_Split", "30000")            ' Dateisplit Anzahl Elemente
+            txtFeed_XY.Text = regkey.GetValue("txtFeed_XY", "30000")            ' Vorschub
+            txtOrigin_X.Text = regkey.GetValue("txtOrigin_X", "0")             ' Nullpunkt X
+            txtOrigin_Y.Text = regkey.GetValue("txtOrigin_Y", "0")             ' Nullpunkt Y
+            txtThick_Mountingplate.Text = regkey.GetValue("txtThick_Mountingplate", "0")             ' Unterbau Dicke
+            txtThick_Succerplate.Text = regkey.GetValue("txtThick_Succerplate", "0")             ' Saugerplatte Dicke 
 
             regkey.Close()
             regkey.Dispose()
