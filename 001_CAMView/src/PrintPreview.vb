@@ -109,6 +109,7 @@ Module PrintPreview
         CAMView.PBDraw.Width = printwidth
         CAMView.PBDraw.Height = printheight
         FuncHintergrund.ZoomBest()
+        newfont.Dispose()
 
     End Sub
 
