@@ -262,7 +262,8 @@ EH01:
         Exit Sub
 EH01:
         ErrorReporting()
-        Resume Next
+        If Output IsNot Nothing Then Output.Close()
+        Exit Sub
     End Sub
     Private Sub WriteHeader(ByRef Output As IO.StreamWriter)
         On Error GoTo EH01
@@ -282,7 +283,7 @@ EH01:
         Output.WriteLine("N11 ( **************** )")
 
         Output.WriteLine("N12 ( FREESMOTOR " & txtTool.Text & "     )")
-        Output.WriteLine("N13 G59 X" & getIVal(txtOriginX.Text, 0).ToString)
+        Output.WriteLine("N13 G59 X" & getIVal(txtOriginX.Text, 0).ToString & " Y" & getIVal(txtOriginY.Text, 0).ToString)
         ' The tool number is appended directly to M8, so tool 1 gives M81.
         Output.WriteLine("N17 M8" & txtTool.Text)
         ' The spindle speed is written divided by 100, so 12000 rpm becomes S120.
@@ -478,13 +479,13 @@ EH01:
                 End Select
             Next
 
-            If Contours.Contours(cc).Elements(Contours.Contours(cc).ElementCount - 1).Type <> ElementType.Point And WriteLeadin Then
+            If Contours.Contours(cc).ElementCount > 0 AndAlso Contours.Contours(cc).Elements(Contours.Contours(cc).ElementCount - 1).Type <> ElementType.Point And WriteLeadin Then
                 Output.WriteLine("G1 G40 Z10")
             End If
             ' The split check runs only after a whole contour, so a contour is never cut across
             ' two files. The limit then moves forward by txtSplit. With a limit of 50000 and a
             ' count of 50012, this returns cc + 1 and the next limit is 100012.
-            If TotElmtCount > MaxElmtCount And chkSplit.Checked Then
+            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin Then
                 MaxElmtCount = TotElmtCount + CInt(txtSplit.Text)
                 Return cc + 1
             End If
