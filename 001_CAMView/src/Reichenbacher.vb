@@ -427,7 +427,7 @@ ErrorHandler:
                                             0.1)
                         ' The return value of the nested call is not used, so a split is only
                         ' taken at the outer contour level.
-                        WriteTheContours(tmpContours, Output, 0, -1, False)
+                        WriteTheContours(tmpContours, Output, 0, LaserDepth, False)
 
                     Case ElementType.Curve
                         tmpContours = New theContours(Color.Black, ContoursType.tmpContour, False)
@@ -436,7 +436,7 @@ ErrorHandler:
                         ConvertCurveToArcs(Contours.Contours(ci).Elements(ei), _
                                            tmpContours.Contours(0), _
                                            0.2)
-                        WriteTheContours(tmpContours, Output, 0, -1, False)
+                        WriteTheContours(tmpContours, Output, 0, LaserDepth, False)
 
                     Case ElementType.Line
                         Output.Write("G1 X")
@@ -508,7 +508,7 @@ ErrorHandler:
             Next
             ' The retract to Z10 follows the same rule as the approach, so approach and retract
             ' stay paired.
-            If Contours.Contours(ci).Elements(Contours.Contours(ci).ElementCount - 1).Type = ElementType.Point Or Not WriteLeadin Then
+            If Contours.Contours(ci).ElementCount = 0 OrElse Contours.Contours(ci).Elements(Contours.Contours(ci).ElementCount - 1).Type = ElementType.Point Or Not WriteLeadin Then
             Else
                 Output.WriteLine("G1 G40 Z10")
             End If
@@ -516,7 +516,7 @@ ErrorHandler:
             ' The check runs only after a whole contour, so a contour is never split across files.
             ' A file may therefore pass the limit by one contour. With a split value of 50000,
             ' reaching 50012 sets the next limit to 100012 and returns ci + 1.
-            If TotElmtCount > MaxElmtCount And chkSplit.Checked Then
+            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin Then
                 MaxElmtCount = TotElmtCount + CInt(txtSplit.Text)
                 Return ci + 1
             End If
