@@ -135,8 +135,9 @@ ERR_Printing:
 
         ' Either result is taken as confirmation.
         If retbutt = Windows.Forms.DialogResult.OK Or retbutt = Windows.Forms.DialogResult.Yes Then
-            ' This is the first split limit. CInt fails on non-numeric text, which is reported and
-            ' skipped.
+            ' This is the first split limit. A non-numeric count is replaced by 50000, the count a
+            ' new panel shows.
+            If Not IsNumeric(txtSplit.Text) Then txtSplit.Text = "50000"
             MaxElmtCount = CInt(txtSplit.Text)
             Outfile = SaveMorbidelli.FileName
             OutfilePartNr = 0
@@ -182,7 +183,7 @@ ERR_Printing:
             Exit Sub
         End If
         Dim FaktorToolAng As Double = 0
-        If CInt(TextToolAng.Text) > 0 And CInt(TextToolAng.Text) < 180 Then
+        If getIVal(TextToolAng.Text) > 0 And getIVal(TextToolAng.Text) < 180 Then
             ' Engraving depths are divided by 2·tan(angle/2). For 60° that is 2·tan 30° ≈ 1.1547,
             ' so a Depth of 1.0 is written as Z ≈ 0.866. Angles of 0 and 180 are refused because
             ' they give a factor of 0 or an unbounded tangent.
@@ -572,8 +573,9 @@ ERR_Printing:
 
 
             ' This is the same split rule as in WriteGravContours; the returned index is where the
-            ' caller resumes in a new part.
-            If TotElmtCount > MaxElmtCount And chkSplit.Checked Then
+            ' caller resumes in a new part. Nested temporary contours leave the check to the outer
+            ' contour.
+            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin Then
                 MaxElmtCount = TotElmtCount + CInt(txtSplit.Text)
                 Return ContCount + 1
             End If
