@@ -183,6 +183,8 @@ ErrHandler:
         Dim NewHeight As Integer
         Dim MyRat As Double
 
+        On Error GoTo ErrHandler
+
         If DoCalc = True Then Exit Sub
         CheckNumericText(sender, 5)
 
@@ -200,6 +202,13 @@ ErrHandler:
                 End If
             End If
         End If
+
+Cleanup:
+        Exit Sub
+
+ErrHandler:
+        ErrorReporting()
+        Resume Next
         
     End Sub
 
@@ -214,7 +223,9 @@ ErrHandler:
     ''' Either separator becomes the local one, and text that is not numeric is cleared.
     ''' </summary>
     Private Sub CheckNumericText(ByVal sender As Object, ByVal index As Integer)
+        Dim Caret As Integer = CType(sender, System.Object).SelectionStart
         CType(sender, System.Object).Text = Replace(Replace(CType(sender, System.Object).Text, ",", CStr(DecSeparator)), ".", CStr(DecSeparator))
+        CType(sender, System.Object).SelectionStart = Caret
         If IsNumeric(CType(sender, System.Object).Text) = False Then
             CType(sender, System.Object).Text = ""
         End If
@@ -235,6 +246,8 @@ ErrHandler:
 
         Catch ex As Exception
 
+        Finally
+            DoCalc = False
         End Try
     End Sub
 
