@@ -96,7 +96,7 @@ Public Class ShapeDemo
             cntr2 = cntr2 + 1
             If Algorithms(cntr2 - 1) <> "" Then
                 cntr1 = cntr1 + 1
-                ReDim Preserve Converters(cntr1)
+                ReDim Preserve Converters(cntr1 - 1)
                 Converters(cntr1 - 1) = Algorithms(cntr2 - 1)
             End If
         Next
