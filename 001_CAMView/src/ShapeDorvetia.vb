@@ -114,8 +114,8 @@ Public Class ShapeDorvetia
             If Algorithms(ActualFunction - 1) <> "" Then
                 ValidFunctions += 1
                 ' Preserve keeps the entries already copied. For Type 3 the loop runs over three
-                ' slots, keeps two texts, and leaves Converters with bounds 0 to 2.
-                ReDim Preserve Converters(ValidFunctions)
+                ' slots, keeps two texts, and leaves Converters with bounds 0 to 1.
+                ReDim Preserve Converters(ValidFunctions - 1)
                 Converters(ValidFunctions - 1) = Algorithms(ActualFunction - 1)
             End If
         Next
