@@ -54,6 +54,7 @@ Err_:
 
     Private myX_Axis_Direction As Integer = 1
     Private myY_Axis_Direction As Integer = 1
+    Private myMachineOriginPosition As OriginPosition
 
     ''' <summary>
     ''' Commits the working origin and axis directions to the globals. The control disposes itself
@@ -77,12 +78,13 @@ Err_:
 
     ''' <summary>
     ''' Discards the working origin and axis directions. MachineOriginPosition was already written
-    ''' by the option handlers and is not reset here.
+    ''' by the option handlers and is restored here to the value it had on load.
     ''' </summary>
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         On Error GoTo Err_
         PreviewContour.Clear()
         DrawState = DrawStateEnum.NoAction
+        MachineOriginPosition = myMachineOriginPosition
         ZoomIn(1)
         Me.Dispose()
         Exit Sub
@@ -99,6 +101,7 @@ Err_:
     Private Sub Spec_Origin_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         myX_Axis_Direction = X_Axis_Direction
         myY_Axis_Direction = Y_Axis_Direction
+        myMachineOriginPosition = MachineOriginPosition
         tmpMachineOrigin.X = MachineOrigin.X
         tmpMachineOrigin.Y = MachineOrigin.Y
         SetAxisDirection()
