@@ -92,9 +92,8 @@ ErrorHandler:
                 ' Eine Liste von Positionen anhand einer Farbe lesen.
                 ' ----------------------------------------------------------------- 
                 On Error GoTo ErrorHandler
-                ' Matches every colour at or above the given value, unlike the area overload,
-                ' which needs an exact colour.
-                dbRows = Me.Select("Color >= " & Color)
+                ' Matches exactly the given colour, like the area overload.
+                dbRows = Me.Select("Color = " & Color)
                 If dbRows.Length = 0 Then Return Nothing
                 Return dbRows
 ErrorHandler:
@@ -139,7 +138,7 @@ ErrorHandler:
                 ' ----------------------------------------------------------------- 
                 Dim dbRows() As DataRow
                 On Error GoTo ErrorHandler
-                dbRows = Me.Select("group by Color")
+                dbRows = Me.DefaultView.ToTable(True, "Color").Select()
                 Return dbRows
 ErrorHandler:
                 ErrorReporting()
