@@ -83,9 +83,9 @@ ErrorHandler:
             My.Forms.CAMView.ProgressBar.Value = X + 1
 
             ' This limit keeps X+1 inside the picture for the horizontal neighbour read.
-            If X < PBPicture.Width - 2 Then
+            If X < PBPicture.Width - 1 Then
                 For Y = BorderTop To PBPicture.Height - 1 - BorderBottom
-                    If X < PBPicture.Width - 2 Then
+                    If X < PBPicture.Width - 1 Then
                         Col0 = Vars.PBPicture.GetPixel(X, Y)
                         Col1 = Vars.PBPicture.GetPixel(X + 1, Y)
                         If Col0.ToArgb <> Col1.ToArgb Then
@@ -112,12 +112,13 @@ ErrorHandler:
 
         My.Forms.CAMView.lblStatus.Text = "Sequenzbildung"
 
-        For X = 0 To TracingTable.Rows.Count - 1
+        My.Forms.CAMView.ProgressBar.Maximum = TracingDT.Rows.Count + 1
+        For X = 0 To TracingDT.Rows.Count - 1
             My.Forms.CAMView.ProgressBar.Value = X + 1
             If TracingDT.Rows(X).Item("State") = 0 Then
-                TmpTable.Rows.Add(TracingTable.Rows(X))
+                TmpTable.ImportRow(TracingDT.Rows(X))
                 Y = X
-                Key = 100000 * (TracingDT.Rows(Y).Item("X") + 1) + TracingTable.Rows(Y).Item("Y") + 1
+                Key = 100000 * (TracingDT.Rows(Y).Item("X") + 1) + TracingDT.Rows(Y).Item("Y") + 1
                 adbRow = TracingDT.Rows.Find(Key)
                 If adbRow Is Nothing Then 'No Previous point
 
