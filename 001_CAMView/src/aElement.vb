@@ -16,7 +16,7 @@ Public Class aElement
     Public Depth As Single
     Public Startdepth As Single
     Public LineWidth As Single
-    Public Direction As Double
+    Public Direction As Double = -1
     Public Text As String
     Public TextHeight As Single
     Public CommandType As CommandsType
@@ -94,8 +94,9 @@ Public Class aElement
     Public ReadOnly Property GetDirection() As Double
         Get
             ' A negative Direction means "not yet computed". The result is cached in Direction,
-            ' and GetDirectionEnd writes the same field. After either property is read, both
-            ' return that cached value until Direction is set negative again.
+            ' and for lines GetDirectionEnd writes the same field. After either property is read,
+            ' both return that cached value for lines until Direction is set negative again. For
+            ' arcs GetDirectionEnd computes the exit tangent each time and leaves Direction alone.
             If Direction < 0 Then
                 If Type = ElementType.Line Then
 
@@ -140,7 +141,7 @@ Public Class aElement
 
     Public ReadOnly Property GetDirectionEnd() As Double
         Get
-            If Direction < 0 Then
+            If Direction < 0 Or Type = ElementType.Arc Then
                 If Type = ElementType.Line Then
 
 
@@ -157,13 +158,13 @@ Public Class aElement
 
                 ElseIf Type = ElementType.Arc Then
                     'here we calculate the exit direction
-                    Direction = RadToDeg(Math.atan2(DistanceY_End_to_Center, DistanceX_End_to_Center))
+                    Dim ExitDirection As Double = RadToDeg(Math.atan2(DistanceY_End_to_Center, DistanceX_End_to_Center))
                     If Radius > 0 Then
-                        Direction = Direction + 90
+                        ExitDirection = ExitDirection + 90
                     Else
-                        Direction = Direction - 90
+                        ExitDirection = ExitDirection - 90
                     End If
-                    Direction = GetAng360(Direction)
+                    Return GetAng360(ExitDirection)
 
                 Else
                     Return 0
