@@ -183,6 +183,7 @@ ErrorHandler:
                             GetMinMax(Contours(cnr - 1).Elements(n - 1).Endpoint.X, Contours(cnr - 1).Elements(n - 1).Endpoint.Y, first)
                         Case ElementType.Point
                             GetMinMax(Contours(cnr - 1).Elements(n - 1).Startpoint.X, Contours(cnr - 1).Elements(n - 1).Startpoint.Y, first)
+                            first = False
                         Case ElementType.Rectangle
                             GetMinMax(Contours(cnr - 1).Elements(n - 1).Rectangle.X, Contours(cnr - 1).Elements(n - 1).Rectangle.Y, first)
                             first = False
@@ -582,13 +583,13 @@ ErrorHandler:
             If Not tmpContours.Contours(n).Checked Then
                 tmpContours2.Insertcontour(tmpContours.Contours(n))
                 If n > 0 Then
-                    For m As Integer = n To 0 Step -1
+                    For m As Integer = n - 1 To 0 Step -1
                         If IsEqualPoint(tmpContours.Contours(m).FirstElement.Startpoint, tmpContours.Contours(n).LastElement.Endpoint, 0.01) Then
                             For q As Integer = 0 To tmpContours.Contours(m).ElementCount - 1
                                 tmpContours2.LastContour.AddElement(tmpContours.Contours(m).Elements.Item(q), -1)
                             Next
                             Changes = True
-                            Contours(m).Checked = True
+                            tmpContours.Contours(m).Checked = True
                         End If
                     Next
                 End If
@@ -641,7 +642,7 @@ ErrorHandler:
 
         Dim n As Integer = 0
 
-        If ContoursCount < 1 Then Exit Sub
+        If ContoursCount < 1 Then Savepath = theSavepath : Exit Sub
 
         ' A single contour is outside by definition; the loop below then finds nothing left to
         ' test.
@@ -718,6 +719,7 @@ NextContour:
 
 ErrorHandler:
         ErrorReporting()
+        Savepath = theSavepath
     End Sub
 
 
@@ -851,8 +853,8 @@ ErrorHandler:
                                         End If
                                     Case ElementType.Drill
                                         If Contours(ItemCounter).Elements(p).Radius < 3 Then
-                                            theCircle.X = Contours(ItemCounter).Elements(p).Centerpoint.X + ThePoint.X - 3
-                                            theCircle.Y = Contours(ItemCounter).Elements(p).Centerpoint.Y + ThePoint.Y - 3
+                                            theCircle.X = Contours(ItemCounter).Elements(p).Centerpoint.X - 3
+                                            theCircle.Y = Contours(ItemCounter).Elements(p).Centerpoint.Y - 3
                                             theCircle.Width = 6
                                             theCircle.Height = 6
                                         Else
@@ -901,6 +903,8 @@ ErrorHandler:
                         End If
 
                         If Contours.Item(ItemCounter).ElementCount > 0 Then
+                            ContourPen.Width = Contours(ItemCounter).LastElement.LineWidth * PBScale
+                            If ContourPen.Width < 1 Then ContourPen.Width = 1
                             If Contours.Item(ItemCounter).ContourPath.PathData.Points.Length > 0 Then
                                 theGraphicsPath.Reset()
                                 theGraphicsPath.AddPath(Contours.Item(ItemCounter).ContourPath, False)
@@ -919,7 +923,9 @@ ErrorHandler:
                                     End If
                                 Else
                                     If Contours.Item(ItemCounter).MultiFillColors.Count > 0 Then
-                                        g.FillPath(GetTexureBrush(theGraphicsPath.GetBounds.Width, theGraphicsPath.GetBounds.Height, Contours.Item(ItemCounter).MultiFillColors, Contours.Item(ItemCounter).FillColorAngle, theGraphicsPath.GetBounds.X, theGraphicsPath.GetBounds.Y), theGraphicsPath)   'Draw the textured filling
+                                        Using aTextureBrush As TextureBrush = GetTexureBrush(theGraphicsPath.GetBounds.Width, theGraphicsPath.GetBounds.Height, Contours.Item(ItemCounter).MultiFillColors, Contours.Item(ItemCounter).FillColorAngle, theGraphicsPath.GetBounds.X, theGraphicsPath.GetBounds.Y)
+                                            g.FillPath(aTextureBrush, theGraphicsPath)   'Draw the textured filling
+                                        End Using
                                         g.DrawPath(ContourPen, theGraphicsPath)
                                     Else
                                         If Contours.Item(ItemCounter).FillColor = Nothing Then
@@ -1051,7 +1057,9 @@ ErrorHandler:
                                     points(0).X = Contours(ItemCounter).Elements(p).Startpoint.X * PBScale + ThePoint.X
                                     points(0).Y = Contours(ItemCounter).Elements(p).Startpoint.Y * PBScale + ThePoint.Y
 
-                                    g.DrawString(Contours(ItemCounter).Elements(p).Text, New Font(Ini_FontFamily, CSng(Contours(ItemCounter).Elements(p).TextHeight * PBScale)), Brushes.Black, points(0))
+                                    Using aFont As New Font(Ini_FontFamily, CSng(Contours(ItemCounter).Elements(p).TextHeight * PBScale))
+                                        g.DrawString(Contours(ItemCounter).Elements(p).Text, aFont, Brushes.Black, points(0))
+                                    End Using
 
                                 ' Command elements draw nothing in this mode; piercing marks
                                 ' appear only when paths are used.
@@ -1173,7 +1181,9 @@ ErrorHandler:
         For ContourNumber As Integer = 0 To ContoursCount - 1
             ' The path is in model units, so a pen 6 / PBScale wide gives a hit band about 6
             ' pixels wide at any zoom. The first contour in list order wins.
-            If Contours(ContourNumber).ContourPath.IsOutlineVisible(Posx, PosY, New Pen(Color.Black, CSng(6 / PBScale))) Then Return ContourNumber
+            Using HitPen As New Pen(Color.Black, CSng(6 / PBScale))
+                If Contours(ContourNumber).ContourPath.IsOutlineVisible(Posx, PosY, HitPen) Then Return ContourNumber
+            End Using
         Next
 
         Return -1
@@ -1216,6 +1226,8 @@ ErrorHandler:
         Dim mH As Integer
         Dim mW As Integer
 
+        Angle = GetAng360(Angle)
+
         ' For angles near 90 and 270 the bitmap is built with width and height swapped, because it
         ' is turned a quarter turn below and must then match the path bounds again.
         If Angle >= 45 And Angle < 135 Then
@@ -1233,13 +1245,12 @@ ErrorHandler:
         Dim g As Graphics = Graphics.FromImage(theBitmap)
         MColor = New SolidBrush(Color.Silver)
 
-        Angle = GetAng360(Angle)
-
         ' Each step fills from x = 0 to mW * aStep, so a later step paints over the left part of
         ' earlier ones. Steps 1.0 red then 0.5 blue on a 200 pixel strip give blue from 0 to 100
         ' and red from 100 to 200. In the opposite order only red shows.
         For Each OneColor In ColorSteps
 
+            MColor.Dispose()
             MColor = New SolidBrush(OneColor.aColor)
 
             g.FillRectangle(MColor, New Rectangle(0, 0, mW * OneColor.aStep, mH))
