@@ -45,10 +45,9 @@ Module Zip
                 Dim partPath As String = "\" & Path.GetFileNameWithoutExtension(zipFilename) & Path.GetExtension(part.Uri.OriginalString)
                 ' partPath begins with a backslash, so Destinationfolder is joined to it without a
                 ' trailing one.
-                Dim targetStream As New FileStream(Destinationfolder + partPath, FileMode.Create)
-                part.GetStream().CopyTo(targetStream)
-                targetStream.Close()
-                targetStream.Dispose()
+                Using targetStream As New FileStream(Destinationfolder + partPath, FileMode.Create)
+                    part.GetStream().CopyTo(targetStream)
+                End Using
             Next
         End Using
 
