@@ -25,7 +25,7 @@ Public Class frmMain
     Public Complete As Boolean
     Public Sub New(ByVal aType As String, ByVal aFilename As String)
       Type = aType.ToLower.Trim
-      Filename = aFilename.Replace("""", "")
+      Filename = aFilename.Replace("""", "").Trim
     End Sub
   End Class
 
@@ -126,13 +126,15 @@ Public Class frmMain
               End If
             End If
           End If
+        ElseIf (chkAnyVersion.Checked = False) Then
+          Throw New FileNotFoundException("No local Installation found. Abort execution")
         End If
         If (chkAnyVersion.Checked = True) Then Return True
       Else
         AddStateInfo("No local Installation found. Abort execution")
       End If
     Catch ex As Exception
-
+      Throw
     End Try
     Return False
   End Function
