@@ -337,6 +337,7 @@ ErrorHandler:
         sender.Text = Replace(Replace(sender.Text, ",", DecSeparator), ".", DecSeparator)
         If Not IsNumeric(sender.Text) Then
             sender.Text = "0"
+            If index >= 0 Then Sizes(index) = 0
         Else
             If index >= 0 Then Sizes(index) = sender.text
         End If
