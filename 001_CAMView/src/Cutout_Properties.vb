@@ -226,7 +226,11 @@ Fehler:
             If aFunction < 0 Then
                 ' Setting the index raises SelectedIndexChanged, which loads that shape's stored
                 ' sizes.
-                cmbForm.SelectedIndex = setting.GetValue("Selection")
+                If cmbForm.SelectedIndex = setting.GetValue("Selection") Then
+                    cmbForm_SelectedIndexChanged(cmbForm, EventArgs.Empty)
+                Else
+                    cmbForm.SelectedIndex = setting.GetValue("Selection")
+                End If
             Else
                 Dim RegValue As String = setting.GetValue("DimX")
                 If RegValue <> "" Then
