@@ -10,15 +10,14 @@ Module EsabEssi1
     Dim LastPos As PointF = New PointF(0.0!, 0.0!)
 
     ''' <summary>
-    ''' Set only by command "129" and never reset, so a file without "129" uses the thickness of the
-    ''' previous import.
+    ''' Set by command "129" and reset to 0 at the start of each import.
     ''' </summary>
     Private Thickness As Single = 0.0!
     Private MinTorchDist As Integer = 0
     Private MaxCCThickness As Single = 20.0!
     ''' <summary>
-    ''' This is not reset at the start of an import, so a file that ends inside a "32" block starts
-    ''' the next import with coordinates suppressed.
+    ''' Reset at the start of each import, so a file that ends inside a "32" block does not suppress
+    ''' the coordinates of the next import.
     ''' </summary>
     Private SupressCoordinate As Boolean = False
     Private CoordsAbsolute As Boolean = True
@@ -97,6 +96,7 @@ Module EsabEssi1
         Dim TmpInt As Integer
         Dim RelativeCutter As Boolean
         Dim DefaultMirrorX As Boolean
+        Dim mStreamReader As IO.StreamReader = Nothing
 
 
         ' Any exception, such as CSng on a non-numeric value, ends reading at that line. Contours
@@ -117,7 +117,7 @@ Module EsabEssi1
                 ReDim IniFileContours(0)
             End If
 
-            Dim mStreamReader As IO.StreamReader = New IO.StreamReader(Filename)
+            mStreamReader = New IO.StreamReader(Filename)
 
             CommentContourNewLineText = "3"                 'text at the beginng to place a carriage return
             CharToFind = "#"
@@ -138,6 +138,8 @@ Module EsabEssi1
             WireCleaningFlag = False
             FirstElement = True
             RelativeCutter = False
+            SupressCoordinate = False
+            Thickness = 0.0!
             ' The default text height is 10 scaled by Ini_FontScale as a percentage. For example,
             ' 80 gives 8.
             TextContourTmpSize = CSng(10 * (Ini_FontScale / 100))
@@ -485,10 +487,10 @@ Module EsabEssi1
                                 CNFileContours.Contours(Actcont).addCommand(NewPosition, CommandsType.Start_Cut, "", -1)
 
                             Case "206"                      'End of Engraving/Text
+                                If CutOnFlag Then CNFileContours.Contours(Actcont).addCommand(NewPosition, CommandsType.Stop_Cut, "", -1)
                                 CutOnFlag = False
                                 TextContourTmpAngle = 0.0!
                                 TextContourOpen = False
-                                If CutOnFlag Then CNFileContours.Contours(Actcont).addCommand(NewPosition, CommandsType.Stop_Cut, "", -1)
 
                             Case "224"                      'Start of Text
                                 Actcont = CNFileContours.addContour(Color.Black, cColor)
@@ -628,6 +630,7 @@ Module EsabEssi1
 
 
         Catch ex As Exception
+            If mStreamReader IsNot Nothing Then mStreamReader.Close()
             Call ErrorReporting()
         End Try
 
