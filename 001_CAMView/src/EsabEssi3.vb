@@ -107,6 +107,7 @@ Module EsabEssi3
             LaserKerf = KerfType.NoKerf
             LaserVorschub = 1
             FixedWidth = 0.0
+            Thickness = 0
             IsPunching = False
             IsCuttingSpeed = False
             IstFirstLaser = True
@@ -446,10 +447,10 @@ Module EsabEssi3
                                 CNFileContours.Contours(ContourIndex).DistTorches = FixedWidth
                                 CNFileContours.Contours(ContourIndex).addCommand(LastPoint, CommandsType.Start_Cut, "", -1)
                             Case "206" 'Ende Markieren
+                                If IsPlasmaCut = True Then CNFileContours.Contours(ContourIndex).addCommand(LastPoint, CommandsType.Stop_Cut, "", -1)
                                 IsPlasmaCut = False
                                 AngleSpeed = 0.0
                                 IsCutterKerf = False
-                                If IsPlasmaCut = True Then CNFileContours.Contours(ContourIndex).addCommand(LastPoint, CommandsType.Stop_Cut, "", -1)
                             Case "224" 'Text (Kommentar)
                                 ContourIndex = CNFileContours.addContour(System.Drawing.Color.Black, ContourPlColor)
                                 IsPlasmaCut = True
@@ -563,6 +564,7 @@ Module EsabEssi3
             s.Dispose()
 
         Catch ex As Exception
+            If s IsNot Nothing Then s.Close()
             Call Reporting.ErrorReporting()
         End Try
     End Sub
