@@ -16,8 +16,7 @@ Module EsabEssi2
     Private WidthFactor As Single = 1
     Private FixedWidth As Single = 0
     ''' <summary>
-    ''' Thickness is not reset between imports. Until a "129" line appears, it keeps the value from
-    ''' the previous file, or 0.
+    ''' Thickness is reset to 0 at the start of each import and set by a "129" line.
     ''' </summary>
     Private Thickness As Single = 0
     Private MinTorchDist As Integer = 0
@@ -62,6 +61,7 @@ Module EsabEssi2
     End Sub
 
     Private Sub GetContoursFromFile(Filename As String)
+        Dim DXFReader As System.IO.StreamReader = Nothing
         Try
 
             AllContours.Clear()
@@ -74,7 +74,7 @@ Module EsabEssi2
             ' The array is only shrunk when it already exists.
             If Not IniFileContours Is Nothing Then ReDim IniFileContours(0)
 
-            Dim DXFReader As New System.IO.StreamReader(Filename)
+            DXFReader = New System.IO.StreamReader(Filename)
             Dim Line As String
             Dim ImportTypeText As String
             Dim ImportTypeCode As String
@@ -127,6 +127,7 @@ Module EsabEssi2
             LowCC = False
             ProcessLine = True
             NewLayerFound = False
+            Thickness = 0
             ' The default size is 10, scaled by Ini_FontScale in percent the same way as "225".
             NcTextFs = 10 * (Vars.Ini_FontScale / 100)
             NcTextAngle = 0
@@ -567,7 +568,7 @@ Module EsabEssi2
                     Else
                         If NewLayerFound Then
 
-                            For L As Integer = 0 To FoundLine.Length - 1
+                            For L As Integer = 1 To FoundLine.Length - 1
                                 FoundLine(L) = (CInt(FoundLine(L)) * 25.4).ToString
                                 If L >= 3 Then Exit For
                             Next
@@ -638,6 +639,7 @@ Module EsabEssi2
             DXFReader.Dispose()
 
         Catch ex As Exception
+            If DXFReader IsNot Nothing Then DXFReader.Close()
             Reporting.ErrorReporting()
         End Try
 
