@@ -53,6 +53,7 @@ Module EsabEssi5
     End Sub
     '----------------------------------------------------------------------------------
     Private Sub GetContoursFromFile(ByVal Filename As String)
+        Dim SF As StreamReader = Nothing
         Try
             AllContours.Clear()
             PunchContours.Clear()
@@ -66,7 +67,8 @@ Module EsabEssi5
                 ReDim IniFileContours(0)
             End If
 
-            Dim SF As StreamReader = New StreamReader(Filename)
+            SF = New StreamReader(Filename)
+            Thickness = 0
             Dim Version As String = "3"
             Dim CommentStart As String = "#"
             Dim ContourSpray As Boolean = False
@@ -458,9 +460,7 @@ Module EsabEssi5
 
                             Case "129"
                                 If SplitStr.Length > 1 Then
-                                    ' The thickness is in tenths, so 150 gives 15. The value is
-                                    ' module-level, so a file without 129 keeps the thickness of
-                                    ' the previous file.
+                                    ' The thickness is in tenths, so 150 gives 15.
                                     If IsNumeric(SplitStr(1)) Then Thickness = CSng(SplitStr(1)) / 10
                                 End If
 
@@ -499,12 +499,12 @@ Module EsabEssi5
                                 CNFileContours.Contours(ContourOpen).addCommand(ActPos, CommandsType.Start_Cut, "")
 
                             Case "206" 'Ende Profil
-                                ContourType = False
-                                ActTextAngel = 0
-                                InText = False
                                 If ContourType = True Then
                                     CNFileContours.Contours(ContourOpen).addCommand(ActPos, CommandsType.Stop_Cut, "")
                                 End If
+                                ContourType = False
+                                ActTextAngel = 0
+                                InText = False
 
                             Case "224" 'Text
                                 ContourOpen = CNFileContours.addContour(Color.Black, Nothing)
@@ -636,6 +636,7 @@ Module EsabEssi5
             SF.Dispose()
 
         Catch ex As Exception
+            If SF IsNot Nothing Then SF.Close()
             ErrorReporting()
         End Try
 
