@@ -56,6 +56,7 @@ Module EsabEssi6
     End Sub
 
     Private Sub GetContoursFromFile(ByVal Filename As String)
+        Dim FilereadCNC As System.IO.StreamReader = Nothing
         Try
             Dim Line As String
             Dim messarray() As String
@@ -101,7 +102,7 @@ Module EsabEssi6
             Vars.CNFileContours.Clear()
             If Vars.IniFileContours Is Nothing = False Then ReDim Vars.IniFileContours(0)
 
-            Dim FilereadCNC As New System.IO.StreamReader(Filename)
+            FilereadCNC = New System.IO.StreamReader(Filename)
             StartCommentChar = "3"
             SplitCommentChar = "#"
             CommentOpen = False
@@ -421,10 +422,10 @@ Module EsabEssi6
                                 CNFileContours.Contours(CurContourNumber).DistTorches = TorchesDist
                                 CNFileContours.Contours(CurContourNumber).addCommand(TempPos, CommandsType.Start_Cut, "")
                             Case "206"
+                                If ContourOpen = True Then CNFileContours.Contours(CurContourNumber).addCommand(TempPos, CommandsType.Stop_Cut, "")
                                 ContourOpen = False
                                 TextSlope = 0
                                 FaceTextFlag = False
-                                If ContourOpen = True Then CNFileContours.Contours(CurContourNumber).addCommand(TempPos, CommandsType.Stop_Cut, "")
                             Case "224"
                                 CurContourNumber = CNFileContours.addContour(Drawing.Color.Black)
                                 ContourOpen = True
@@ -481,7 +482,7 @@ Module EsabEssi6
                         ' Each entry is scaled by 25.4, e.g. 10 becomes 254. The loop stops
                         ' after index 3.
                         If Is1000 = True Then
-                            For j = 0 To messarray.Length - 1
+                            For j = 1 To messarray.Length - 1
                                 messarray(j) = (CInt(messarray(j)) * 25.4).ToString : If j >= 3 Then Exit For
                             Next
                         End If
@@ -537,6 +538,7 @@ Module EsabEssi6
             FilereadCNC.Close()
             FilereadCNC.Dispose()
         Catch ex As Exception
+            If FilereadCNC IsNot Nothing Then FilereadCNC.Close()
             ErrorReporting()
         End Try
     End Sub
