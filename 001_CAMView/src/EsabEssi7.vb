@@ -60,6 +60,7 @@ Module EsabEssi7
     'ESSI 
     Private Sub GetContoursFromFile(ByVal Filename As String)
         Dim Line As String
+        Dim DXFStream As System.IO.StreamReader = Nothing
 
         Try
             ' The import replaces everything that was loaded before.
@@ -74,7 +75,7 @@ Module EsabEssi7
             ' Nothing.
             If Not Vars.IniFileContours Is Nothing Then ReDim Vars.IniFileContours(0)
 
-            Dim DXFStream As New System.IO.StreamReader(Filename)
+            DXFStream = New System.IO.StreamReader(Filename)
             Dim PunchStart As String = "3"
             Dim PunchEnd As String = "#"
             Dim CutContourFlag As Boolean = False
@@ -535,7 +536,7 @@ Module EsabEssi7
                     Else
                         'New version "into Contour" code elements
                         If WurzelpunktSetzen Then
-                            For I As Integer = 0 To Names.Length - 1
+                            For I As Integer = 1 To Names.Length - 1
                                 Names(I) = (CInt(Names(I)) * 25.4).ToString 'in raus bei in auf mm geandert
                                 If I >= 3 Then Exit For
                             Next
@@ -597,6 +598,7 @@ Module EsabEssi7
             DXFStream.Close()
             DXFStream.Dispose()
         Catch ex As Exception
+            If DXFStream IsNot Nothing Then DXFStream.Close()
             ErrorReporting()
         End Try
     End Sub
