@@ -84,6 +84,7 @@ Module EsabEssi9
     End Sub
 
     Private Sub GetContoursFromFile(ByVal Filename As String)
+        Dim objreader As System.IO.StreamReader = Nothing
         Try
             AllContours.Clear()
             PunchContours.Clear()
@@ -94,7 +95,7 @@ Module EsabEssi9
             ' An existing IniFileContours is replaced by a new one-element array rather than
             ' cleared.
             If IniFileContours Is Nothing = False Then IniFileContours = New theContours(0) {}
-            Dim objreader As New System.IO.StreamReader(Filename)
+            objreader = New System.IO.StreamReader(Filename)
             Dim ToolSpeedPattern As String = "3"
             Dim ToolSpeedCommentChar As String = "#"
             Dim CutResumed As Boolean = False
@@ -459,10 +460,10 @@ Module EsabEssi9
                                 CNFileContours.Contours(lineNb).addCommand(pt1, CommandsType.Start_Cut, "", -1)
 
                             Case "206" 'end of Time shape
+                                If CutStarted Then CNFileContours.Contours(lineNb).addCommand(pt1, CommandsType.Stop_Cut, "", -1)
                                 CutStarted = False
                                 TextAngle = 0.0
                                 CutCommentOpen = False
-                                If CutStarted Then CNFileContours.Contours(lineNb).addCommand(pt1, CommandsType.Stop_Cut, "", -1)
 
                             Case "224" 'start text
                                 lineNb = CNFileContours.addContour(Color.Black, ActColor)
@@ -519,7 +520,7 @@ Module EsabEssi9
 
                     Else
                         If Milling = True Then
-                            For ctr = 0 To strarr.Length - 1
+                            For ctr = 1 To strarr.Length - 1
                                 strarr(ctr) = (CInt(strarr(ctr)) * 25.4).ToString
                                 If ctr >= 3 Then Exit For
                             Next
@@ -575,6 +576,7 @@ Module EsabEssi9
             objreader.Close()
             objreader.Dispose()
         Catch ex As Exception
+            If objreader IsNot Nothing Then objreader.Close()
             ErrorReporting()
         End Try
     End Sub
