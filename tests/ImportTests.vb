@@ -221,6 +221,20 @@ Public Class ImportTests
         Next
     End Sub
 
+    ''' <summary>After code 85, X and Y count in inches: "+10" is 254 tenths of a millimetre.</summary>
+    <Theory>
+    <InlineData(2, 89, 10)>
+    <InlineData(4, 91, 10)>
+    <InlineData(6, 93, 100)>
+    <InlineData(7, 97, 100)>
+    <InlineData(8, 98, 100)>
+    <InlineData(9, 125, 10)>
+    Public Sub EsabEssiReadsInchCoordinates(ByVal Nr As Integer, ByVal Lic As Integer, ByVal Divider As Single)
+        TestSupport.Init()
+        Read("esabessi_" & Nr, Lic, "part.esi", "81", "85", "7", "+10+0")
+        AssertPt(254 / Divider, 0, Elements(CNFileContours, Global.CAMView.ElementType.Line).Last.Endpoint)
+    End Sub
+
     ' ---- the rules ----
 
     <Fact>
