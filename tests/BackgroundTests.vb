@@ -175,4 +175,15 @@ Public Class BackgroundTests
         Assert.Equal({0.0F, 20.0F, 0.0F}, O.Select(Function(s) s(0).X))
         Assert.Equal({10.0F, 30.0F, 30.0F}, O.Select(Function(s) s(1).X))
     End Sub
+
+    <Fact>
+    Public Sub PunchesSkipOnlyTheCutout()
+        TestSupport.Init()
+        ' Raster 10 on 40 x 20: punches at x 2.5, 12.5, 22.5, 32.5 (row 0) and 7.5, 17.5, 27.5 (row 1)
+        PBPicture = Picture(40, 20)
+        InitOripic()
+        CutoutContour.Contours(CutoutContour.addContour()).addLine(New PointF(20, 0), New PointF(40, 20))
+        Stanzbild(False, 10, 10, {5, 0, 0, 0, 0, 0, 0, 0}, 0)
+        Assert.Equal({2.5F, 7.5F, 12.5F, 17.5F}, PunchContours.Contours.Select(Function(c) c.Elements(0).Centerpoint.X).OrderBy(Function(x) x))
+    End Sub
 End Class
