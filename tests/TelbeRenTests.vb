@@ -87,6 +87,15 @@ Public Class TelbeRenTests
   End Sub
 
   <Fact>
+  Public Sub CrlfVersionListDownloadsTheFile()
+    Serve(New Version(LocalVersion.Major, LocalVersion.Minor, LocalVersion.Build, LocalVersion.Revision + 1).ToString, Prefix & "a.bin", 100)
+    File.WriteAllText(Path.Combine(ServeDir, "version.txt"), File.ReadAllText(Path.Combine(ServeDir, "version.txt")).Replace(vbLf, vbCrLf))
+    ClickDownload()
+    Assert.True(Complete(0))
+    Assert.Equal(File.ReadAllBytes(Path.Combine(ServeDir, Prefix & "a.bin")), File.ReadAllBytes(Path.Combine(ProgDir, Prefix & "a.bin")))
+  End Sub
+
+  <Fact>
   Public Sub ServerOutOfReachIsReported()
     Server.Stop()
     ClickDownload()
