@@ -119,6 +119,21 @@ Public Class GeometryTests
     End Sub
 
     <Fact>
+    Public Sub HeightcontrolAfterCorners_OnlyAfterTheSharpCorner()
+        ' A line, a tangent quarter arc, a tangent line up, then a right-angled turn
+        Dim t As New theContours(Color.Black, ContoursType.tmpContour)
+        Dim c As aContour = t.Contours(t.addContour())
+        c.addLine(New PointF(0, 0), New PointF(100, 0))
+        c.addArc2Pt(New PointF(100, 0), New PointF(200, 100), New PointF(100, 100), 100)
+        c.addLine(New PointF(200, 100), New PointF(200, 200))
+        c.addLine(New PointF(200, 200), New PointF(100, 200))
+        SetHeightcontrolAfterCorners(t, 60)
+        Dim Commands() As aElement = c.Elements.Where(Function(e) e.Type = ElementType.Command).ToArray
+        Assert.Single(Commands)
+        NearPoint(200, 200, Commands(0).Startpoint)
+    End Sub
+
+    <Fact>
     Public Sub AddCurve_EndsOnTheLastPoint_AndAdCurvePointExtendsIt()
         Dim c As New aContour(Color.Black, Nothing)
         c.adCurvePoint(New PointF(0, 0))
