@@ -146,7 +146,9 @@ ErrorHandler:
         ' Both OK and Yes count as confirming the file name.
         If answer = System.Windows.Forms.DialogResult.OK Or answer = Windows.Forms.DialogResult.Yes Then
             ' The first split limit is read here even when splitting is off. WriteTheContours only
-            ' checks the limit when chkSplit is checked.
+            ' checks the limit when chkSplit is checked. A non-numeric count is replaced by 50000,
+            ' the count a new panel shows.
+            If Not IsNumeric(txtSplit.Text) Then txtSplit.Text = "50000"
             MaxElmtCount = CInt(txtSplit.Text)
             Outfile = SaveNC_FRS.FileName
             OutfilePartNr = 0
@@ -294,7 +296,8 @@ ErrorHandler:
 
 ErrorHandler:
         ErrorReporting()
-        Resume Next
+        If Output IsNot Nothing Then Output.Close()
+        Exit Sub
     End Sub
 
     '****************************************************************************
@@ -387,7 +390,7 @@ ErrorHandler:
 
             ' For a drilled circle the element loop is skipped, because the G00 above already
             ' covers the whole contour.
-            If Contours.Contours(i).Elements(0).Type = ElementType.Circle And DrillCircles = True Then
+            If Contours.Contours(i).ElementCount > 0 AndAlso Contours.Contours(i).Elements(0).Type = ElementType.Circle And DrillCircles = True Then
                 ' The contour is an circle and will be torned
             Else
                 For j = 0 To Contours.Contours(i).ElementCount - 1
@@ -604,7 +607,9 @@ ErrorHandler:
             ' one contour's elements. The next limit counts from the actual total: with a split
             ' size of 50000 and a total of 50200, the next file closes after 100200 elements. The
             ' returned index is at least 1, so the caller always tells a split from the final 0.
-            If TotElmtCount > MaxElmtCount And chkSplit.Checked = True Then
+            ' After the last contour of a set the split is left to the next set, so no part file
+            ' stays empty and the one-contour helper set of a nested call never splits.
+            If TotElmtCount > MaxElmtCount And chkSplit.Checked = True And i < Contours.ContoursCount - 1 Then
                 MaxElmtCount = TotElmtCount + CInt(txtSplit.Text)
                 Return i + 1
             End If
