@@ -126,7 +126,9 @@ EH01:
         Select Case result
             Case DialogResult.OK, DialogResult.Yes
                 ' The first split limit is the txtSplit value itself. Later limits are moved in
-                ' WriteTheContours.
+                ' WriteTheContours. A non-numeric count is replaced by 50000, the count a new panel
+                ' shows.
+                If Not IsNumeric(txtSplit.Text) Then txtSplit.Text = "50000"
                 MaxElmtCount = CInt(txtSplit.Text)
                 Outfile = SaveRANC3M.FileName
                 OutfilePartNr = 0
@@ -166,7 +168,7 @@ EH01:
         If Trim(Filename) = "" Then Exit Sub
         ' Only 1° to 179° are accepted. At 0° the factor would be 0 and the depth division would
         ' fail. Near 180° the tangent grows without bound.
-        If CInt(TextToolAng.Text) > 0 And CInt(TextToolAng.Text) < 180 Then
+        If getIVal(TextToolAng.Text) > 0 And getIVal(TextToolAng.Text) < 180 Then
             ' Z depth for cut moves is Depth / DepthFaktor, where DepthFaktor = 2·tan(angle/2). At
             ' the default 60° this gives 2·tan 30° ≈ 1.1547, so a Depth of 1.0 becomes Z ≈ 0.866.
             ' At 90° it gives 2, so 1.0 becomes 0.5.
@@ -412,9 +414,8 @@ EH01:
                         ConvertBezierToArcs(Contours.Contours(cc).Elements(dc).Curvepoints, tmpcontours.Contours(0), Contours.Contours(cc).Elements(dc).Depth, Contours.Contours(cc).Elements(dc).LineWidth, 0.1F)
                         ' Curve pieces are written through a nested call with lead-in off, so they
                         ' continue the current contour without their own retract and plunge.
-                        ' Passing -1 means their depth comes from the element Depth, not from
-                        ' LaserDepth.
-                        WriteTheContours(tmpcontours, Output, 0, -1, False)
+                        ' LaserDepth is passed on, so a fixed depth holds for them too.
+                        WriteTheContours(tmpcontours, Output, 0, LaserDepth, False)
 
                     Case ElementType.Curve
                         Dim tmpcontours As New theContours(Color.Black, ContoursType.tmpContour, False)
@@ -422,7 +423,7 @@ EH01:
                         tmpcontours.Clear()
                         tmpcontours.addContour(Nothing, Nothing)
                         ConvertCurveToArcs(Contours.Contours(cc).Elements(dc), tmpcontours.Contours(0), 0.2F)
-                        WriteTheContours(tmpcontours, Output, 0, -1, False)
+                        WriteTheContours(tmpcontours, Output, 0, LaserDepth, False)
 
                     Case ElementType.Point
 
@@ -484,8 +485,9 @@ EH01:
             End If
             ' The split check runs only after a whole contour, so a contour is never cut across
             ' two files. The limit then moves forward by txtSplit. With a limit of 50000 and a
-            ' count of 50012, this returns cc + 1 and the next limit is 100012.
-            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin Then
+            ' count of 50012, this returns cc + 1 and the next limit is 100012. After the last
+            ' contour of a set the split is left to the next set, so no part file stays empty.
+            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin And cc < Contours.ContoursCount - 1 Then
                 MaxElmtCount = TotElmtCount + CInt(txtSplit.Text)
                 Return cc + 1
             End If
