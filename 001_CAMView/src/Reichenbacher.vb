@@ -129,7 +129,9 @@ ErrorHandler:
         Select Case result
             Case DialogResult.OK, DialogResult.Yes
                 ' This is the element count at which the first file ends. It is only used when
-                ' chkSplit is checked.
+                ' chkSplit is checked. A non-numeric count is replaced by 50000, the count a new
+                ' panel shows.
+                If Not IsNumeric(txtSplit.Text) Then txtSplit.Text = "50000"
                 MaxElmtCount = CInt(txtSplit.Text)
                 Outfile = SaveReichenbacher.FileName
                 ' Part numbers start at 1. The first file keeps the chosen name, and later files
@@ -180,7 +182,7 @@ ErrorHandler:
 
         ' Only whole angles from 1 to 179 are accepted. At 0 the factor would be zero, and element
         ' depths are divided by it. Near 180 the tangent grows without bound.
-        If CInt(TextToolAng.Text) > 0 And CInt(TextToolAng.Text) < 180 Then
+        If getIVal(TextToolAng.Text) > 0 And getIVal(TextToolAng.Text) < 180 Then
             ' The factor is twice the tangent of half the cutter angle, and element depths are
             ' divided by it below. For 60°, tan(30°) = 0.5774, so the factor is 1.1547 and a Depth
             ' of 1.0 is written as Z-0.866.
@@ -264,7 +266,8 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         ErrorReporting()
-        Resume Next
+        If Output IsNot Nothing Then Output.Close()
+        Exit Sub
     End Sub
 
     Private Sub WriteHeader(ByRef Output As StreamWriter)
@@ -515,8 +518,9 @@ ErrorHandler:
 
             ' The check runs only after a whole contour, so a contour is never split across files.
             ' A file may therefore pass the limit by one contour. With a split value of 50000,
-            ' reaching 50012 sets the next limit to 100012 and returns ci + 1.
-            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin Then
+            ' reaching 50012 sets the next limit to 100012 and returns ci + 1. After the last contour
+            ' of a set the split is left to the next set, so no part file stays empty.
+            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin And ci < Contours.ContoursCount - 1 Then
                 MaxElmtCount = TotElmtCount + CInt(txtSplit.Text)
                 Return ci + 1
             End If
