@@ -278,7 +278,8 @@ ERR_Printing:
 
 ERR_Printing:
         ErrorReporting()
-        Resume Next
+        If Output IsNot Nothing Then Output.Close()
+        Exit Sub
     End Sub
 
 
@@ -365,7 +366,7 @@ ERR_Printing:
 
             Next
 
-            If GravContours.Contours(ContCount).Elements(0).Type = ElementType.Circle Then    'Punches don't have an Endpoint!
+            If GravContours.Contours(ContCount).ElementCount > 0 AndAlso GravContours.Contours(ContCount).Elements(0).Type = ElementType.Circle Then    'Punches don't have an Endpoint!
 
             Else
 
@@ -375,8 +376,9 @@ ERR_Printing:
             ' the limit by up to one contour. The next limit counts from the actual total: with a
             ' limit of 50000 and a total of 50120 after this contour, the next limit is 100120.
             ' TotElmtCount and MaxElmtCount carry over across the engraving, general, laser and
-            ' punch passes.
-            If TotElmtCount > MaxElmtCount And chkSplit.Checked Then
+            ' punch passes. After the last contour of a set the split is left to the next set, so
+            ' no part file stays empty.
+            If TotElmtCount > MaxElmtCount And chkSplit.Checked And ContCount < GravContours.ContoursCount - 1 Then
                 MaxElmtCount = TotElmtCount + CInt(txtSplit.Text)
                 Return ContCount + 1
             End If
@@ -485,14 +487,14 @@ ERR_Printing:
                         TMPC.Clear()
                         TMPC.addContour(Nothing, Nothing)
                         ConvertBezierToArcs(Contours.Contours(ContCount).Elements(ElmtCount).Curvepoints, TMPC.Contours.Item(0), Contours.Contours(ContCount).Elements(ElmtCount).Depth, Contours.Contours(ContCount).Elements(ElmtCount).LineWidth, 0.1F)
-                        WriteTheContours(TMPC, Output, 0, -1, False)
+                        WriteTheContours(TMPC, Output, 0, LaserDepth, False)
 
                     Case ElementType.Curve
                         Dim TMPC As New theContours(Color.Black, ContoursType.tmpContour, False)
                         TMPC.Clear()
                         TMPC.addContour(Nothing, Nothing)
                         ConvertCurveToArcs(Contours.Contours(ContCount).Elements(ElmtCount), TMPC.Contours.Item(0), 0.2F)
-                        WriteTheContours(TMPC, Output, 0, -1, False)
+                        WriteTheContours(TMPC, Output, 0, LaserDepth, False)
 
                     Case ElementType.Point
 
@@ -565,7 +567,7 @@ ERR_Printing:
 
             Next
 
-            If Contours.Contours(ContCount).Elements(Contours.Contours(ContCount).ElementCount - 1).Type = ElementType.Point Or WriteLeadin = False Then
+            If Contours.Contours(ContCount).ElementCount = 0 OrElse Contours.Contours(ContCount).Elements(Contours.Contours(ContCount).ElementCount - 1).Type = ElementType.Point Or WriteLeadin = False Then
 
             Else
 
@@ -575,7 +577,7 @@ ERR_Printing:
             ' This is the same split rule as in WriteGravContours; the returned index is where the
             ' caller resumes in a new part. Nested temporary contours leave the check to the outer
             ' contour.
-            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin Then
+            If TotElmtCount > MaxElmtCount And chkSplit.Checked And WriteLeadin And ContCount < Contours.ContoursCount - 1 Then
                 MaxElmtCount = TotElmtCount + CInt(txtSplit.Text)
                 Return ContCount + 1
             End If
