@@ -477,7 +477,9 @@ ErrorHandler:
 
     Private Sub NumericTextChanged(ByVal sender As Object, Optional ByVal DefVal As String = "0")
         On Error GoTo ErrorHandler
+        Dim Caret As Integer = sender.SelectionStart
         sender.Text = Replace(Replace(sender.Text, ",", DecSeparator), ".", DecSeparator)
+        sender.SelectionStart = Caret
         If Not IsNumeric(sender.Text) Then
             sender.text = DefVal
         End If
