@@ -536,7 +536,9 @@ Fehler:
     ''' </summary>
     Private Sub NumericTextChanged(ByVal sender As Object, Optional ByVal DefVal As String = "0")
         On Error GoTo Fehler
+        Dim Caret As Integer = sender.SelectionStart
         sender.Text = Replace(Replace(sender.Text, ",", DecSeparator), ".", DecSeparator)
+        sender.SelectionStart = Caret
         If Not IsNumeric(sender.Text) Then
             sender.text = DefVal
         End If
