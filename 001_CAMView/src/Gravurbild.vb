@@ -484,7 +484,9 @@ ErrorHandler:
     End Sub
     Private Sub NumericTextChanged(ByVal sender As Object, Optional ByVal DefVal As String = "0") 'ohne Trennzeichenfehler
         On Error GoTo ErrorHandler
+        Dim Caret As Integer = sender.SelectionStart
         sender.Text = Replace(Replace(sender.Text, ",", DecSeparator), ".", DecSeparator)
+        sender.SelectionStart = Caret
         If Not IsNumeric(sender.Text) Then sender.text = DefVal
         Exit Sub
 ErrorHandler:
