@@ -111,6 +111,19 @@ Public Class ExporterTests
         Assert.Equal("M30", Lines.Last())
     End Sub
 
+    ''' <summary>A laser contour of one Bezier: its arcs are cut at the laser depth (0.2 in BlindMode).</summary>
+    <Fact>
+    Public Sub Reichenbacher_CutsLaserCurvesAtTheLaserDepth()
+        Dim Name As String = Setup(108)
+        AllContours.Clear()
+        LaserContours.Contours(LaserContours.addContour()).addBezier(New PointF(0, 0), New PointF(100, 0), New PointF(30, 50), New PointF(70, 50), False, 2)
+        Dim Exp As New Reichenbacher
+        Exp.Batch(Values(), True)
+        Dim Moves() As String = File.ReadAllLines(Name & ".mpf").Where(Function(l) l Like "G[123] X*").ToArray()
+        Assert.NotEmpty(Moves)
+        Assert.All(Moves, Sub(l) Assert.EndsWith(" Z-0.2", l))
+    End Sub
+
     <Fact>
     Public Sub RANC_3M_WritesMovesArcsAndCircles()
         Dim Name As String = Setup(109)
@@ -186,6 +199,20 @@ Public Class ExporterTests
         Dim Text As String = File.ReadAllText(Name & ".lst")
         Assert.StartsWith("BD", Text)
         Assert.Contains("BEGIN_EINRICHTEPLAN_INFO", Text)
+    End Sub
+
+    ''' <summary>A tool number saved with the settings is shown again when the panel opens anew.</summary>
+    <Fact>
+    Public Sub TrumpfT3030_ShowsItsSavedSettingsAgain()
+        Setup(111)
+        Dim Exp As New PPC_General(New PPC_Draft)
+        Try
+            Exp.txtToolnumber.Text = "77"
+            Exp.SaveSettings()
+            Assert.Equal("77", New PPC_General(New PPC_Draft).txtToolnumber.Text)
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(RegFolder & "\PPC\PPC_Draft", False)
+        End Try
     End Sub
 
     <Fact>
