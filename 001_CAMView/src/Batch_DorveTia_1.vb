@@ -474,12 +474,15 @@ BackupFileError:
     End Sub
 
     Private Sub FontScaleToolStripMenuItem_Click_1(sender As Object, e As EventArgs) Handles FontScaleToolStripMenuItem.Click
+        On Error GoTo L1
         Dim input As String
         input = InputBox("Bitte Skalierung in % eintragen." & vbCrLf & "Please enter Font-Scale in %", "FontScale", Vars.Ini_FontScale.ToString)
         If IsNumeric(input) Then
-            Vars.Ini_FontScale = Convert.ToInt32(input)
+            Vars.Ini_FontScale = CInt(input)
         End If
+        Exit Sub
 
+L1:     ErrorReporting()
     End Sub
 
     Private Sub DestDirToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DestDirToolStripMenuItem.Click
@@ -492,6 +495,8 @@ BackupFileError:
         Dim result As DialogResult = FileOpen.ShowDialog
         If result = DialogResult.OK Then
             If FileOpen.FileName = "" Then Exit Sub
+        Else
+            Exit Sub
         End If
         DefaultDest = System.IO.Path.GetDirectoryName(FileOpen.FileName)
 
