@@ -498,14 +498,18 @@ Fehler:
 #End Region
 
     Private Sub FontScaleToolStripMenuItem_Click_1(sender As Object, e As EventArgs) Handles FontScaleToolStripMenuItem.Click
+        On Error GoTo Fehler
         Dim output As String
 
         output = InputBox("Bitte Skalierung in % eintragen." & vbNewLine & "Please enter Font-Scale in %", "FontScale", Ini_FontScale.ToString)
 
         If IsNumeric(output) Then
-            Ini_FontScale = Convert.ToInt32(output)
+            Ini_FontScale = CInt(output)
 
         End If
+        Exit Sub
+Fehler:
+        ErrorReporting()
     End Sub
 
     Private Sub DestDirToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DestDirToolStripMenuItem.Click
