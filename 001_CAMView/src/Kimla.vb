@@ -45,8 +45,6 @@ Module Kimla
             Dim mySLineS As String
             Dim i As Integer
             Dim CrPos As String
-            Dim eqzpos As Integer
-            Dim MaxFound As Integer
             Dim oTeil As Object = "", az As Integer
 
             AllContours.Clear()
@@ -75,7 +73,6 @@ Module Kimla
             ' culture's decimal separator, for example "," from "0,5".
             DecSeparator = Mid(0.5, 2, 1)
             mySLine = Trim(inp.ReadLine)
-            Dim zei As Integer = 0
             While mySLine <> "" OrElse Not inp.EndOfStream
                 mySLine = UCase(mySLine)
                 ' Text after "*" or "(" is a comment and is removed before parsing.
@@ -214,7 +211,7 @@ Module Kimla
         If Add Then
             If LastZ <> zval Then
                 If IniFileContours(PartNum).ContoursCount > 0 Then
-                    Dim conntfoiund As Boolean = False
+                    Dim PartFound As Boolean = False
 
                     ' Parts are keyed by the depth rounded to whole units. Z 1.6 and Z 2.4 both
                     ' land in part "2". Math.Round rounds halves to even, so Z 2.5 also gives "2".
@@ -223,12 +220,12 @@ Module Kimla
                         For i = 0 To PartCount
                             If IniFileContours(i).Id = Math.Round(zval, 0).ToString Then
                                 PartNum = i
-                                conntfoiund = True
+                                PartFound = True
                             End If
                         Next
                     End If
 
-                    If Not conntfoiund Then
+                    If Not PartFound Then
                         PartCount = PartCount + 1
                         ReDim Preserve IniFileContours(PartCount)
                         IniFileContours(PartCount) = New theContours(Color.Black, ContoursType.tmpContour, False)
@@ -264,8 +261,7 @@ Module Kimla
         Dim Ycenter As Single = 0
         Dim Radius As Single = 0
         Dim zval As Single = LastZ
-        Dim Restag As Single = 0
-        Dim Resttag2 As Single = 0
+        Dim ArcRadius As Single = 0
         Dim fp As PointF, fq As Single, fr As Single
         Dim actWidth As Single = 0
 
@@ -311,25 +307,25 @@ Module Kimla
 
         If Radius <> 0S Then
             CalcArc2Pt_Radius(LastPos, New PointF(xVal, yVal), If(Cw, -Radius, Radius), fp, fr, fq)
-            Restag = Math.Abs(Radius)
+            ArcRadius = Math.Abs(Radius)
             Xcenter = fp.X : Ycenter = fp.Y
         Else
-            Restag = Math.Sqrt((xVal - Xcenter) ^ 2 + (yVal - Ycenter) ^ 2)
+            ArcRadius = Math.Sqrt((xVal - Xcenter) ^ 2 + (yVal - Ycenter) ^ 2)
         End If
         If Add Then
             If LastZ <> zval Then
                 If IniFileContours(PartNum).ContoursCount > 0 Then
-                    Dim conntfoiund As Boolean = False
+                    Dim PartFound As Boolean = False
                     If PartCount > 0 Then
                         For i = 0 To PartCount
                             If IniFileContours(i).Id = Math.Round(zval, 0).ToString Then
                                 PartNum = i
-                                conntfoiund = True
+                                PartFound = True
                             End If
                         Next
                     End If
 
-                    If Not conntfoiund Then
+                    If Not PartFound Then
 
                         PartCount = PartCount + 1
                         ReDim Preserve IniFileContours(PartCount)
@@ -351,7 +347,7 @@ Module Kimla
                 ContourStarted = True
             End If
 
-            IniFileContours(PartNum).Contours(ActCtr).AddArc3PtNC(LastPos, New PointF(xVal, yVal), New PointF(Xcenter, Ycenter), If(Cw, -Restag, Restag), False, zval, actWidth, actWidth)
+            IniFileContours(PartNum).Contours(ActCtr).AddArc3PtNC(LastPos, New PointF(xVal, yVal), New PointF(Xcenter, Ycenter), If(Cw, -ArcRadius, ArcRadius), False, zval, actWidth, actWidth)
         End If
         LastPos.X = xVal
         LastPos.Y = yVal
