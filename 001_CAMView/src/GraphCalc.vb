@@ -784,13 +784,13 @@ L0:
         Dim rang As Single = Single.Parse(Angle) * Math.PI / 180
         ' With a the angle in radians, each point relative to Origin becomes (x*cos a + y*sin a,
         ' y*cos a - x*sin a). Example: a = 90 degrees turns (1,0) into (0,-1).
-        Dim cosang As Single = Math.Sin(rang), sinang As Single = Math.Cos(rang)
+        Dim sinang As Single = Math.Sin(rang), cosang As Single = Math.Cos(rang)
         For i = 0 To points.Count - 1
 
             x = points(i).X - Origin.X : y = points(i).Y - Origin.Y
 
-            points(i).X = (x * sinang) + (y * cosang) + Origin.X
-            points(i).Y = (-x * cosang) + (y * sinang) + Origin.Y
+            points(i).X = (x * cosang) + (y * sinang) + Origin.X
+            points(i).Y = (-x * sinang) + (y * cosang) + Origin.Y
 
         Next
         Exit Sub
@@ -812,9 +812,9 @@ L0:
 
         ' Two points closer than theta (strictly) are both moved to their midpoint.
         If GraphCalc.IsEqualPoint(pt1, pt2, theta) Then
-            pt1.X = CType((pt1.X + pt2.X) / 2, Single)
+            pt1.X = (pt1.X + pt2.X) / 2
             pt2.X = pt1.X
-            pt1.Y = CType((pt1.Y + pt2.Y) / 2, Single)
+            pt1.Y = (pt1.Y + pt2.Y) / 2
             pt2.Y = pt1.Y
         End If
         Exit Sub
@@ -1250,12 +1250,12 @@ L0:
             tmpcos = (Endpoint.X - Startpoint.X)
             tmpsin = Endpoint.Y - Startpoint.Y
             tmpdist = tmpcos * tmpcos + tmpsin * tmpsin
-            Dim xay As Single = (Endpoint.X + Startpoint.X) / 2
-            Dim yay As Single = (Endpoint.Y + Startpoint.Y) / 2
+            Dim xMid As Single = (Endpoint.X + Startpoint.X) / 2
+            Dim yMid As Single = (Endpoint.Y + Startpoint.Y) / 2
             ' The x of the old centre projected onto the perpendicular bisector of the chord.
             ' Example: chord (0,0)-(2,0) with old centre x 1.1 gives x 1.
-            Centerpoint.X = (Centerpoint.X * tmpsin * tmpsin + xay * tmpcos * tmpcos + (yay - Centerpoint.Y) * tmpcos * tmpsin) / tmpdist
-            Centerpoint.Y = (Centerpoint.Y * tmpcos * tmpcos + yay * tmpsin * tmpsin + (xay - Centerpoint.X) * tmpcos * tmpsin) / tmpdist
+            Centerpoint.X = (Centerpoint.X * tmpsin * tmpsin + xMid * tmpcos * tmpcos + (yMid - Centerpoint.Y) * tmpcos * tmpsin) / tmpdist
+            Centerpoint.Y = (Centerpoint.Y * tmpcos * tmpcos + yMid * tmpsin * tmpsin + (xMid - Centerpoint.X) * tmpcos * tmpsin) / tmpdist
             Radius = coef * CalcLineLength(Centerpoint, Startpoint)
         End If
         Exit Sub
