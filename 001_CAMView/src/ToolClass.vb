@@ -39,9 +39,9 @@ Partial Module Vars
                 Next
             End If
             If result < 0 Then
-                Dim myntm As New ToolClass
-                myntm.ToolNumber = ToolNumber.Trim
-                TorchList.Add(myntm)
+                Dim NewTool As New ToolClass
+                NewTool.ToolNumber = ToolNumber.Trim
+                TorchList.Add(NewTool)
                 result = TorchList.Count - 1
             End If
             Return result
