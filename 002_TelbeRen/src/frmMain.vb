@@ -143,11 +143,11 @@ Public Class frmMain
     Dim content As String = ""
     Dim getok As Boolean = True
 
-    Dim onedrivelink As String = "http://www.updateserver.example/download/update/CamView2021/version.txt"
+    Dim VersionFileURL As String = DownloadDir & "version.txt"
 
     AddStateInfo("Open connection to server")
     Try
-      content = aWebClient.DownloadString(onedrivelink)
+      content = aWebClient.DownloadString(VersionFileURL)
     Catch ex As Exception
       AddStateInfo("Error while connecting to server: " & ex.Message)
       getok = False
