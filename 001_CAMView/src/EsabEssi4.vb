@@ -149,7 +149,6 @@ Module EsabEssi4
             ActContSupp = 0
             ReDim SplitData(0)
             FoundContourBegin = False
-            Dim TorchSaver As Integer = 0
             ActFileCount = -1
             akt_Pos = New PointF(0, 0)
             OldPos = New PointF(0, 0)

@@ -114,11 +114,8 @@ Module EsabEssi8
 
             DXFFile = New System.IO.StreamReader(Filename)
 
-            Dim GWert As String = "3"
-            Dim KWert As String = "#"
             Dim FKBegin As Boolean = False
             Dim EKBegin As Boolean = False
-            Dim FKGw As Integer = 0
             Dim SplitLine(0) As String
             Dim SpeedOn As Boolean = False
             Dim ContourActive As Integer = 0

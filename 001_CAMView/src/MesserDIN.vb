@@ -86,7 +86,6 @@ Module MesserDIN 'Import CNC Messer
             Dim Distofftorches As Single = 0
             Dim BlockMode As Boolean = False
             Dim blnNewLayer As Boolean = False
-            Dim ISONC As Boolean = True
             Dim CommentMode As Boolean = False
 
             ' The base size of 10 is scaled by the percentage setting: a scale of 150 gives 15.
