@@ -93,7 +93,7 @@ Partial Public Class CAMView
         Dim lsCommandLineargs() As String
         ' Element 0 of GetCommandLineArgs is the program path, so a count above 1 means at least
         ' one real argument was given.
-        lsCommandLineargs = Environment.GetCommandLineArgs().ToArray()
+        lsCommandLineargs = Environment.GetCommandLineArgs()
         If lsCommandLineargs.Count > 1 Then
             For Each s As String In lsCommandLineargs
                 If s.ToString.Trim.ToLower = "-t" Or s.ToString.Trim.ToLower = "/t" Then

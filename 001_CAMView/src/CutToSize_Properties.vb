@@ -197,10 +197,10 @@ Err_Renamed:
         ' Values above the picture height or at most zero reset to the full height. With a height
         ' of 300, 450 or -5 becomes 300 and 120 stays 120.
         If getIVal(CStr(sender.text), Oripic.Height) > Oripic.Height Then
-            sender.text = CStr(Oripic.Height.ToString)
+            sender.text = Oripic.Height.ToString
         Else
             If getIVal(CStr(sender.text), Oripic.Height) <= 0 Then
-                sender.text = CStr(Oripic.Height.ToString)
+                sender.text = Oripic.Height.ToString
             Else
                 sender.text = CStr(getIVal(CStr(sender.text), Oripic.Height).ToString)
             End If
@@ -218,10 +218,10 @@ Err_Renamed:
 
         ' Same clamping against the picture width.
         If getIVal(CStr(sender.text), Oripic.Width) > Oripic.Width Then
-            sender.text = CStr(Oripic.Width.ToString)
+            sender.text = Oripic.Width.ToString
         Else
             If getIVal(CStr(sender.text), Oripic.Width) <= 0 Then
-                sender.text = CStr(Oripic.Width.ToString)
+                sender.text = Oripic.Width.ToString
             Else
                 sender.text = CStr(getIVal(CStr(sender.text), Oripic.Width).ToString)
             End If

@@ -223,11 +223,11 @@ ErrHandler:
     ''' Either separator becomes the local one, and text that is not numeric is cleared.
     ''' </summary>
     Private Sub CheckNumericText(ByVal sender As Object, ByVal index As Integer)
-        Dim Caret As Integer = CType(sender, System.Object).SelectionStart
-        CType(sender, System.Object).Text = Replace(Replace(CType(sender, System.Object).Text, ",", CStr(DecSeparator)), ".", CStr(DecSeparator))
-        CType(sender, System.Object).SelectionStart = Caret
-        If IsNumeric(CType(sender, System.Object).Text) = False Then
-            CType(sender, System.Object).Text = ""
+        Dim Caret As Integer = sender.SelectionStart
+        sender.Text = Replace(Replace(sender.Text, ",", CStr(DecSeparator)), ".", CStr(DecSeparator))
+        sender.SelectionStart = Caret
+        If IsNumeric(sender.Text) = False Then
+            sender.Text = ""
         End If
     End Sub
 

@@ -24,20 +24,18 @@ Namespace My
             'this routine is used when someone double clicks on a file and starts the app already running
             On Error GoTo ErrMsg
 
-            Dim CommandLine() As String = System.Environment.GetCommandLineArgs().ToArray()
-
             ' Only the first argument is used; a second launch with no file does nothing.
             If e.CommandLine.Count < 1 Then Exit Sub
             'process command line arguments
             'if p2p file, assume savepoint
-            If LCase(Path.GetExtension(e.CommandLine(0).ToString)) = ".p2p" Then
+            If LCase(Path.GetExtension(e.CommandLine(0))) = ".p2p" Then
                 ' Extension is lowercased first, so ".P2P" also opens as a saved job; any other
                 ' extension is tried as a background image.
-                Call ReadP2PFile(e.CommandLine(0).ToString)
+                Call ReadP2PFile(e.CommandLine(0))
 
             Else
                 'test for background image
-                OpenBackgroundImage(e.CommandLine(0).ToString)
+                OpenBackgroundImage(e.CommandLine(0))
             End If
             ' Without this exit the normal path would fall into the error handler below.
             Exit Sub
