@@ -461,8 +461,7 @@ errhand:
 
         ' Falls back to "NoConfigurationName" when the attribute is missing, and that will match
         ' no configuration.
-        Dim sKey As String = GetText(myXml, "", "MachineName", "NoConfigurationName")
-        GetSettingName = sKey
+        GetSettingName = GetText(myXml, "", "MachineName", "NoConfigurationName")
 
         Exit Function
 errhand:

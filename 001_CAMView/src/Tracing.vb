@@ -64,8 +64,7 @@ ErrorHandler:
                 ' Nothing.
                 If dbRows.Length = 0 Then Return Nothing
 
-                Dim adbRow As DataRow = dbRows.First
-                Return adbRow
+                Return dbRows.First
 ErrorHandler:
                 ErrorReporting()
                 Resume Next
