@@ -38,9 +38,9 @@ ErrorHandler:
 
         Catch ex As Exception
             ErrorReporting()
-            ' Style 48 is the exclamation icon. The text asks the user to check that a PDF reader
+            ' The text asks the user to check that a PDF reader
             ' is installed.
-            MsgBox("Beim Aufruf des PDF-Dokuments ist ein Fehler aufgetreten!" & vbNewLine & "Bitte prüfen Sie ob auf Ihrem System ein PDF-Reader installiert ist.", 48)
+            MsgBox("Beim Aufruf des PDF-Dokuments ist ein Fehler aufgetreten!" & vbNewLine & "Bitte prüfen Sie ob auf Ihrem System ein PDF-Reader installiert ist.", MsgBoxStyle.Exclamation)
         End Try
     End Sub
 

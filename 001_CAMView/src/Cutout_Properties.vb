@@ -81,7 +81,7 @@ Fehler:
             ' Apply sets KeepConts just before disposing, so hiding the panel any other way
             ' discards the cutout like Cancel. The flag is reset after every visibility change.
             If Not KeepConts Then cmdCancel_Click(Nothing, Nothing)
-            Cutout_Type = 0
+            Cutout_Type = cSettings.CutoutMode.nonea
         End If
 
         KeepConts = False
@@ -263,7 +263,7 @@ Fehler:
         Select Case LCase(cmbForm.SelectedItem)
             Case LCase(Translation.GetText("_1030_902", "Rechteck"))
                 TxtVal2.Enabled = True
-                Cutout_Type = 1
+                Cutout_Type = cSettings.CutoutMode.Rechteck
             Case LCase(Translation.GetText("_1030_901", "Rund"))
                 TxtVal2.Enabled = False
                 Cutout_Type = 2

@@ -710,7 +710,7 @@ ErrorTrap:
             PreviewContour.Clear()
             PreviewContour.addContour()
 
-            If Cutout_Type = 1 Then
+            If Cutout_Type = cSettings.CutoutMode.Rechteck Then
                 ' The shape is centered on the cursor. For example, cursor (50, 40) with DimX 20
                 ' and DimY 10 gives corners (40, 35) and (60, 45).
                 PreviewContour.Contours(0).addRectangle(New PointF(XPos - Cutout_DimX / 2, YPos - Cutout_DimY / 2), New PointF(XPos + Cutout_DimX / 2, YPos + Cutout_DimY / 2), True, 0, 0)
@@ -730,7 +730,7 @@ ErrorTrap:
             ' Cutouts accumulate, because CutoutContour is not cleared and each click adds one
             ' more.
             actContourNumber = CutoutContour.addContour()
-            If Cutout_Type = 1 Then
+            If Cutout_Type = cSettings.CutoutMode.Rechteck Then
                 ' Placed coordinates are rounded to one decimal while the preview is not, so 12.34
                 ' becomes 12.3. A placed cutout can sit up to 0.05 away from what was shown.
                 CutoutContour.Contours(actContourNumber).addRectangle( _
@@ -765,7 +765,7 @@ ErrorTrap:
             Dim lDimY As Single = If(Cutout_Type = 2, Cutout_DimX, Cutout_DimY)
             If YPos - lDimY / 2 < 0 Then YPos = lDimY / 2
             If YPos + lDimY / 2 > PBPicture.Height Then YPos = PBPicture.Height - lDimY / 2
-            If Cutout_Type = 1 Then
+            If Cutout_Type = cSettings.CutoutMode.Rechteck Then
                 PreviewContour.Contours(0).addRectangle(New PointF(XPos - Cutout_DimX / 2, YPos - Cutout_DimY / 2), New PointF(XPos + Cutout_DimX / 2, YPos + Cutout_DimY / 2), True, 0, 0)
             ElseIf Cutout_Type = 2 Then
                 PreviewContour.Contours(0).addCircle(New PointF(XPos, YPos), Cutout_DimX / 2, True, 0, 0)
@@ -798,7 +798,7 @@ ErrorTrap:
             actContourNumber = CutToSizeContour.addContour()
 
 
-            If Cutout_Type = 1 Then
+            If Cutout_Type = cSettings.CutoutMode.Rechteck Then
                 CutToSizeContour.Contours(actContourNumber).addRectangle( _
                 New PointF(Math.Round(XPos - Cutout_DimX / 2, 1), Math.Round(YPos - Cutout_DimY / 2, 1)), _
                 New PointF(Math.Round(XPos + Cutout_DimX / 2, 1), Math.Round(YPos + Cutout_DimY / 2, 1)), True, 0, 2)

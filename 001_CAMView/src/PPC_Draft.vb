@@ -69,8 +69,8 @@ Public Class PPC_Draft
         TypeXC_Coord.Exactness = 3
         TypeYC_Coord.Exactness = 3
 
-        SpgType = 0
-        Punchtype = 0
+        SpgType = CByte(Vars.SpgTypeType.Without_Punching_NoApSpindle)
+        Punchtype = CByte(Vars.PunchtypeType.Nothing)
         SplitFullCircles = 2
     End Sub
 
