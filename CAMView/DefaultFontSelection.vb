@@ -21,8 +21,6 @@ Public Class DefaultFontSelection
         InitFonts()
 
         txtScale.Text = Vars.Ini_FontScale.ToString
-        SavedFontColor = Vars.Ini_FontColor
-        SavedFontFamily = Vars.Ini_FontFamily
         Exit Sub
 L0:
         ErrorReporting()
