@@ -38,8 +38,7 @@ ErrorHandler:
 
         Catch ex As Exception
             ErrorReporting()
-            ' The text asks the user to check that a PDF reader
-            ' is installed.
+            ' The text asks the user to check that a PDF reader is installed.
             MsgBox("Beim Aufruf des PDF-Dokuments ist ein Fehler aufgetreten!" & vbNewLine & "Bitte prüfen Sie ob auf Ihrem System ein PDF-Reader installiert ist.", MsgBoxStyle.Exclamation)
         End Try
     End Sub
