@@ -333,13 +333,17 @@ BatchError:
     End Sub
 
     Private Sub Enable_Timers()
+        On Error GoTo Fehler
         ' Interval is in milliseconds, so the seconds in txtRepInterval are multiplied by 1000
         ' (300 gives 300000). Timer.Interval must be at least 1, so a result of 0 makes this
-        ' setter throw.
+        ' setter throw; the error is reported and the timer is left as it was.
         TimerRepeat.Interval = getIVal(txtRepInterval.Text, 0) * 1000
         TimerRepeat.Enabled = True
         ProgState.Style = ProgressBarStyle.Marquee
         ProgState.Value = 5
+        Exit Sub
+Fehler:
+        ErrorReporting()
     End Sub
 
     Private Sub Superbatch_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -347,8 +347,10 @@ Fehler:
         ProgState.Value = 0
     End Sub
     Private Sub Enable_Timers()
+        On Error GoTo Fehler
         ' The textbox holds seconds and the timer takes milliseconds, so 300 becomes 300000.
-        ' Timer.Interval rejects values below 1, so the box must hold a positive whole number.
+        ' Timer.Interval rejects values below 1: an empty, zero or non-numeric box is reported
+        ' and leaves the timer as it was.
         TimerRepeat.Interval = getIVal(txtRepInterval.Text, 0) * 1000
         TimerRepeat.Enabled = True
         ' The marquee style marks that the timer is waiting, and Value has no visible effect in
@@ -356,6 +358,9 @@ Fehler:
         ProgState.Style = ProgressBarStyle.Marquee
         ProgState.Value = 5
 
+        Exit Sub
+Fehler:
+        ErrorReporting()
     End Sub
 
     Private Sub Superbatch_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -484,7 +484,7 @@ Fehler:
         Resume Next
     End Sub
 
-    Private Sub ToolStripMenuItem54_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem54.Click
+    Private Sub ToolStripMenuItem54_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         SpeziellerNullpunktToolStripMenuItem_Click(sender, e)
 
     End Sub

@@ -264,7 +264,6 @@ err_:
 		atext.Layer = aLayer
 		atext.Color = New AciColor(aColor)
 		Angle *= -1
-		atext.ObliqueAngle = Angle
 		atext.Rotation = Angle
 		dxf.AddEntity(atext)
 		Exit Sub

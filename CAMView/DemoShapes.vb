@@ -921,11 +921,11 @@ ErrorOut:
 
             '- correct origin of shape
             For i = 0 To actContour.Elements.Count - 1
-                ' BottomLeft_X becomes the smallest X (never above 0) and BottomLeft_Y the largest
-                ' Y (never below 0) over all element end points. A four-sided Polygon of Diameter1
-                ' 20 gives -10 and 10.
-                If actContour.Elements(i).Startpoint.X < Values.BottomLeft_X Then Values.BottomLeft_X = actContour.Elements(i).Startpoint.X
-                If actContour.Elements(i).Endpoint.X < Values.BottomLeft_X Then Values.BottomLeft_X = actContour.Elements(i).Endpoint.X
+                ' BottomLeft_X becomes minus the smallest X and BottomLeft_Y the largest Y (both
+                ' never below 0) over all element end points. A four-sided Polygon of Diameter1 20
+                ' gives 10 and 10.
+                If -actContour.Elements(i).Startpoint.X > Values.BottomLeft_X Then Values.BottomLeft_X = -actContour.Elements(i).Startpoint.X
+                If -actContour.Elements(i).Endpoint.X > Values.BottomLeft_X Then Values.BottomLeft_X = -actContour.Elements(i).Endpoint.X
 
                 If actContour.Elements(i).Startpoint.Y > Values.BottomLeft_Y Then Values.BottomLeft_Y = actContour.Elements(i).Startpoint.Y
                 If actContour.Elements(i).Endpoint.Y > Values.BottomLeft_Y Then Values.BottomLeft_Y = actContour.Elements(i).Endpoint.Y
@@ -980,10 +980,10 @@ ErrorOut:
 
             '- correct origin of shape
             For i = 0 To actContour.Elements.Count - 1
-                ' Same rule as in Star. The values start at 0, so BottomLeft_X only goes down to
-                ' the smallest X and BottomLeft_Y only up to the largest Y found.
-                If actContour.Elements(i).Startpoint.X < Values.BottomLeft_X Then Values.BottomLeft_X = actContour.Elements(i).Startpoint.X
-                If actContour.Elements(i).Endpoint.X < Values.BottomLeft_X Then Values.BottomLeft_X = actContour.Elements(i).Endpoint.X
+                ' Same rule as in Star. The values start at 0, so BottomLeft_X only goes up to
+                ' minus the smallest X and BottomLeft_Y only up to the largest Y found.
+                If -actContour.Elements(i).Startpoint.X > Values.BottomLeft_X Then Values.BottomLeft_X = -actContour.Elements(i).Startpoint.X
+                If -actContour.Elements(i).Endpoint.X > Values.BottomLeft_X Then Values.BottomLeft_X = -actContour.Elements(i).Endpoint.X
 
                 If actContour.Elements(i).Startpoint.Y > Values.BottomLeft_Y Then Values.BottomLeft_Y = actContour.Elements(i).Startpoint.Y
                 If actContour.Elements(i).Endpoint.Y > Values.BottomLeft_Y Then Values.BottomLeft_Y = actContour.Elements(i).Endpoint.Y

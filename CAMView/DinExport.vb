@@ -209,28 +209,24 @@ ErrorHandle:
 
         For cCont = 0 To ContoursToDo.ContoursCount - 1
             If ContoursToDo.Contours(cCont).ElementCount > 0 Then
-                ' Lead-in and lead-out are skipped when the first element is Bezier, Bezierspline
-                ' or Curve. Keep this test identical to the one after the element loop.
-                If (ContoursToDo.Contours(cCont).Elements(0).Type <> ElementType.Bezier) And (ContoursToDo.Contours(cCont).Elements(0).Type <> ElementType.Bezierspline) And (ContoursToDo.Contours(cCont).Elements(0).Type <> ElementType.Curve) Then
-                    If WriteLeadin Then
-                        If Trim(txtStartRapid.Text) <> "" Then
-                            output.WriteLine(txtStartRapid.Text)
-                        End If
-                        If RadioZ_Yes.Checked Then
-                            output.WriteLine("G0 Z" & GetZPosition_Rapid())
-                        End If
-                        output.Write("G0 X")
-                        WritePosition_X(ContoursToDo.Contours(cCont).Elements(0).Startpoint.X, output)
-                        output.Write(" Y")
-                        WritePosition_Y(ContoursToDo.Contours(cCont).Elements(0).Startpoint.Y, output)
-                        output.WriteLine()
-                        If Trim(txtEndRapid.Text) <> "" Then
-                            output.WriteLine(txtEndRapid.Text)
-                        End If
+                If WriteLeadin Then
+                    If Trim(txtStartRapid.Text) <> "" Then
+                        output.WriteLine(txtStartRapid.Text)
+                    End If
+                    If RadioZ_Yes.Checked Then
+                        output.WriteLine("G0 Z" & GetZPosition_Rapid())
+                    End If
+                    output.Write("G0 X")
+                    WritePosition_X(ContoursToDo.Contours(cCont).Elements(0).Startpoint.X, output)
+                    output.Write(" Y")
+                    WritePosition_Y(ContoursToDo.Contours(cCont).Elements(0).Startpoint.Y, output)
+                    output.WriteLine()
+                    If Trim(txtEndRapid.Text) <> "" Then
+                        output.WriteLine(txtEndRapid.Text)
+                    End If
 
-                        If Trim(txtStartContour.Text) <> "" Then
-                            output.WriteLine(txtStartContour.Text)
-                        End If
+                    If Trim(txtStartContour.Text) <> "" Then
+                        output.WriteLine(txtStartContour.Text)
                     End If
                 End If
             End If
@@ -359,16 +355,14 @@ ErrorHandle:
                 End Select
             Next
             If ContoursToDo.Contours(cCont).ElementCount > 0 Then
-                If (ContoursToDo.Contours(cCont).Elements(0).Type <> ElementType.Bezier) And (ContoursToDo.Contours(cCont).Elements(0).Type <> ElementType.Bezierspline) And (ContoursToDo.Contours(cCont).Elements(0).Type <> ElementType.Curve) Then
-                    If WriteLeadin Then
-                        ' The closing rapid is skipped when the height text is empty, although the
-                        ' lead-in rapid is not.
-                        If RadioZ_Yes.Checked And (txtZRapidHeight.Text <> "") Then
-                            output.WriteLine("G0 Z" & GetZPosition_Rapid())
-                        End If
-                        If Trim(txtEndContour.Text) <> "" Then
-                            output.WriteLine(txtEndContour.Text)
-                        End If
+                If WriteLeadin Then
+                    ' The closing rapid is skipped when the height text is empty, although the
+                    ' lead-in rapid is not.
+                    If RadioZ_Yes.Checked And (txtZRapidHeight.Text <> "") Then
+                        output.WriteLine("G0 Z" & GetZPosition_Rapid())
+                    End If
+                    If Trim(txtEndContour.Text) <> "" Then
+                        output.WriteLine(txtEndContour.Text)
                     End If
                 End If
             End If

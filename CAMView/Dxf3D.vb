@@ -53,7 +53,7 @@ Public Class Dxf3D
                 Dim aResult As DialogResult = Savedxf3D.ShowDialog
                 If aResult = System.Windows.Forms.DialogResult.OK Or aResult = System.Windows.Forms.DialogResult.Yes Then
                     OutDir = IO.Path.GetDirectoryName(Savedxf3D.FileName)
-                    Outfile = Savedxf3D.FileName
+                    Outfile = IO.Path.ChangeExtension(Savedxf3D.FileName, Nothing)
                     OutfilePartNr = 0
                 End If
             End If

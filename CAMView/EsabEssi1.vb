@@ -553,7 +553,7 @@ Module EsabEssi1
                         If RelativeCutter Then                              ' in Inches
                             For TmpInt = 1 To TmpStr.Length - 1
                                 TmpStr(TmpInt) = (CInt(TmpStr(TmpInt)) * 25.4).ToString
-                                If TmpInt >= 3 Then
+                                If TmpInt >= 4 Then
                                     Exit For
                                 End If
                             Next

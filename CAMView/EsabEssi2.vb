@@ -570,7 +570,7 @@ Module EsabEssi2
 
                             For L As Integer = 1 To FoundLine.Length - 1
                                 FoundLine(L) = (CInt(FoundLine(L)) * 25.4).ToString
-                                If L >= 3 Then Exit For
+                                If L >= 4 Then Exit For
                             Next
                         End If
                         ' The previous position is saved before the new one is computed. It is the

@@ -498,14 +498,14 @@ Module EsabEssi3
                                 End If
                         End Select
                     Else
-                        ' Inch mode scales only parts 1 to 3 by 25.4, before the shared divide by
+                        ' Inch mode scales only parts 1 to 4 by 25.4, before the shared divide by
                         ' 10. Example: "+10+20" becomes 254 and 508, giving the absolute point
                         ' (25.4, -50.8).
                         If AbsCoords = True Then
                             Dim u As Integer
                             For u = 1 To z.Length - 1
                                 z(u) = (CInt(z(u)) * 25.4).ToString
-                                If u >= 3 Then Exit For
+                                If u >= 4 Then Exit For
                             Next
                         End If
 

@@ -574,14 +574,14 @@ Module EsabEssi4
                                 End If
                         End Select
                     Else 'Koordinaten
-                        ' After code 85 and until code 84, the parts up to index 3 are multiplied
+                        ' After code 85 and until code 84, the parts up to index 4 are multiplied
                         ' by 25.4 before the usual divide by 10. CInt is applied to the text
                         ' first, so "+10" becomes "254" and ends up as 25.4. The loop stops at
-                        ' index 3, so the direction sign at index 5 stays text.
+                        ' index 4, so the direction sign at index 5 stays text.
                         If skipIO Then 'Numeric in inch to mm
                             For Z = 1 To SplitData.Length - 1
                                 SplitData(Z) = (CInt(SplitData(Z)) * 25.4).ToString
-                                If Z >= 3 Then Exit For
+                                If Z >= 4 Then Exit For
                             Next
                         End If
 

@@ -561,10 +561,10 @@ Module EsabEssi5
                         If InACInit = True Then
                             For Ctr As Integer = 1 To SplitStr.Length - 1
                                 ' Inch values become millimetres before the tenth-unit scaling
-                                ' below, so "+10" becomes 254. Only the parts at positions 1 to 3
+                                ' below, so "+10" becomes 254. Only the parts at positions 1 to 4
                                 ' are converted.
                                 SplitStr(Ctr) = CInt(SplitStr(Ctr)) * 25.4
-                                If Ctr >= 3 Then Exit For
+                                If Ctr >= 4 Then Exit For
                             Next
                         End If
                         '-> save lastpos

@@ -480,10 +480,10 @@ Module EsabEssi6
 
                     Else
                         ' Each entry is scaled by 25.4, e.g. 10 becomes 254. The loop stops
-                        ' after index 3.
+                        ' after index 4.
                         If Is1000 = True Then
                             For j = 1 To messarray.Length - 1
-                                messarray(j) = (CInt(messarray(j)) * 25.4).ToString : If j >= 3 Then Exit For
+                                messarray(j) = (CInt(messarray(j)) * 25.4).ToString : If j >= 4 Then Exit For
                             Next
                         End If
                         ' The previous point must be saved before TempPos is overwritten. It

@@ -538,7 +538,7 @@ Module EsabEssi7
                         If WurzelpunktSetzen Then
                             For I As Integer = 1 To Names.Length - 1
                                 Names(I) = (CInt(Names(I)) * 25.4).ToString 'in raus bei in auf mm geandert
-                                If I >= 3 Then Exit For
+                                If I >= 4 Then Exit For
                             Next
                         End If
 

@@ -574,7 +574,7 @@ Module EsabEssi8
                             ' values in 1/10 inch
                             For i = 1 To SplitLine.Length - 1
                                 SplitLine(i) = (CInt(SplitLine(i)) * 25.4).ToString
-                                If i >= 3 Then Exit For
+                                If i >= 4 Then Exit For
                             Next
                         End If
 

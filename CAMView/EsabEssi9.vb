@@ -522,7 +522,7 @@ Module EsabEssi9
                         If Milling = True Then
                             For ctr = 1 To strarr.Length - 1
                                 strarr(ctr) = (CInt(strarr(ctr)) * 25.4).ToString
-                                If ctr >= 3 Then Exit For
+                                If ctr >= 4 Then Exit For
                             Next
                         End If
 

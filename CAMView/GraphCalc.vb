@@ -37,7 +37,7 @@ Module GraphCalc
             Dim y2p As Double = elt1.Endpoint.Y
             Dim gi, gtg, gtg1, gtg2 As Boolean
 
-            Dim gd1 As Boolean = True
+            Dim gd1 As Boolean = (elt1.Radius = 0.0)
 
             If gd1 Then
                 dx1 = x2p - x1
@@ -46,9 +46,9 @@ Module GraphCalc
                 dx1 = dx1 / lg1
                 dy1 = dy1 / lg1
             Else
-                xc1 = 0.0  'xc1
-                yc1 = 0.0  'yc1
-                r1 = 0.0
+                xc1 = elt1.Centerpoint.X
+                yc1 = elt1.Centerpoint.Y
+                r1 = elt1.Radius
             End If
 
             'test de superposition
@@ -1252,10 +1252,11 @@ L0:
             tmpdist = tmpcos * tmpcos + tmpsin * tmpsin
             Dim xMid As Single = (Endpoint.X + Startpoint.X) / 2
             Dim yMid As Single = (Endpoint.Y + Startpoint.Y) / 2
+            Dim xOld As Single = Centerpoint.X
             ' The x of the old centre projected onto the perpendicular bisector of the chord.
             ' Example: chord (0,0)-(2,0) with old centre x 1.1 gives x 1.
             Centerpoint.X = (Centerpoint.X * tmpsin * tmpsin + xMid * tmpcos * tmpcos + (yMid - Centerpoint.Y) * tmpcos * tmpsin) / tmpdist
-            Centerpoint.Y = (Centerpoint.Y * tmpcos * tmpcos + yMid * tmpsin * tmpsin + (xMid - Centerpoint.X) * tmpcos * tmpsin) / tmpdist
+            Centerpoint.Y = (Centerpoint.Y * tmpcos * tmpcos + yMid * tmpsin * tmpsin + (xMid - xOld) * tmpcos * tmpsin) / tmpdist
             Radius = coef * CalcLineLength(Centerpoint, Startpoint)
         End If
         Exit Sub

@@ -164,9 +164,9 @@ Module Kimla
 
 
     Private Sub LineElement(Vars As Object(), Add As Boolean)
-        ' An X or Y word missing from the block is read as 0. A missing Z keeps the last depth.
-        Dim xval As Single = 0
-        Dim yval As Single = 0
+        ' An X, Y or Z word missing from the block keeps the last position and depth.
+        Dim xval As Single = LastPos.X
+        Dim yval As Single = LastPos.Y
         Dim zval As Single = LastZ
         Dim actWidth As Single = 0
 
@@ -255,8 +255,8 @@ Module Kimla
     End Sub
 
     Private Sub ArcElement(Vars As Object(), Cw As Boolean, Add As Boolean)
-        Dim xVal As Single = 0
-        Dim yVal As Single = 0
+        Dim xVal As Single = LastPos.X
+        Dim yVal As Single = LastPos.Y
         Dim Xcenter As Single = 0
         Dim Ycenter As Single = 0
         Dim Radius As Single = 0

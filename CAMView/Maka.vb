@@ -122,10 +122,9 @@ Public Class Maka
         End If
         For c = 0 To ContoursToDo.ContoursCount - 1
             If ContoursToDo.Contours(c).ElementCount > 0 Then
-                ' The rapid move and M03 are written only for a contour whose first element is not
-                ' a Bezier, spline or curve, and only at the top level. The recursive calls pass
+                ' The rapid move and M03 are written only at the top level. The recursive calls pass
                 ' False, so the arcs built from a curve never add their own lead-in.
-                If (ContoursToDo.Contours(c).Elements(0).Type <> ElementType.Bezier) And (ContoursToDo.Contours(c).Elements(0).Type <> ElementType.Bezierspline) And (ContoursToDo.Contours(c).Elements(0).Type <> ElementType.Curve) And WriteLeadin Then
+                If WriteLeadin Then
                     output.Write("G0 X")
                     WritePosition_X(ContoursToDo.Contours(c).Elements(0).Startpoint.X, output)
                     output.Write(" Y")
@@ -238,7 +237,7 @@ Public Class Maka
             If ContoursToDo.Contours(c).ElementCount > 0 Then
                 ' This condition must stay the same as the lead-in condition above, so that every
                 ' M03 gets a matching retract and M05.
-                If (ContoursToDo.Contours(c).Elements(0).Type <> ElementType.Bezier) And (ContoursToDo.Contours(c).Elements(0).Type <> ElementType.Bezierspline) And (ContoursToDo.Contours(c).Elements(0).Type <> ElementType.Curve) And WriteLeadin Then
+                If WriteLeadin Then
                     ' With an empty rapid height, no retract is written, but M05 still follows.
                     If txtZRapidHeight.Text <> "" Then
                         output.WriteLine("G0 Z" & GetZPosition_Rapid(txtZRapidHeight.Text))

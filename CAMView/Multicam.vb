@@ -179,9 +179,9 @@ Module Multicam
     Private FixedWidth As Single = 0.0F
 
     Private Sub LineElement(ByVal Vars As Object(), ByVal Add As Boolean)
-        Dim NewX As Single = 0.0F
-        Dim NewY As Single = 0.0F
-        ' Z keeps its last value when the line has no Z word.
+        ' X, Y and Z keep their last values when the line has no word for them.
+        Dim NewX As Single = LastPos.X
+        Dim NewY As Single = LastPos.Y
         Dim NewZ As Single = LastZ
         Dim NewWidth As Single = 0.0F
         For ai = 0 To UBound(Vars)
@@ -234,8 +234,8 @@ Module Multicam
     End Sub
 
     Private Sub ArcElement(ByVal Vars As Object(), ByVal Cw As Boolean, ByVal Add As Boolean)
-        Dim NewX As Single = 0.0F
-        Dim NewY As Single = 0.0F
+        Dim NewX As Single = LastPos.X
+        Dim NewY As Single = LastPos.Y
         Dim NewI As Single = 0.0F
         Dim NewJ As Single = 0.0F
         Dim NewZ As Single = LastZ

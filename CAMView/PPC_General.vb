@@ -612,19 +612,20 @@ ErrorHandler:
 
         For i = 0 To Contours_to_Prepare.ContoursCount - 1
             actPPC.actContourNumber = i
-            For ii = 0 To Contours_to_Prepare.Contours(i).ElementCount - 1
+            For ii = Contours_to_Prepare.Contours(i).ElementCount - 1 To 0 Step -1
                 Select Case Contours_to_Prepare.Contours(i).Elements(ii).Type
                     Case ElementType.Bezier
                         tmpContour.Clear()
                         Dim idummy As Color
                         tmpContour.addContour(idummy, idummy)
                         ConvertBezierToArcs(Contours_to_Prepare.Contours(i).Elements(ii).Curvepoints, tmpContour.Contours(0), Contours_to_Prepare.Contours(i).Elements(ii).Depth, Contours_to_Prepare.Contours(i).Elements(ii).LineWidth, 0.1F)
-                        ' The curve element is removed and its arcs are appended at the end of the
-                        ' contour. Bezier curves use a tolerance of 0.1 and other curves 0.2.
+                        ' The curve element is replaced by its arcs, in its place. The loop runs
+                        ' backwards, so the arcs are not visited again. Bezier curves use a
+                        ' tolerance of 0.1 and other curves 0.2.
                         Contours_to_Prepare.Contours(i).DelElement(ii)
                         If tmpContour.Contours(0).ElementCount > 0 Then
                             For iii = 0 To tmpContour.Contours(0).ElementCount - 1
-                                Contours_to_Prepare.Contours(i).AddElement(tmpContour.Contours(0).Elements(iii), -1)
+                                Contours_to_Prepare.Contours(i).InsertElement(tmpContour.Contours(0).Elements(iii), ii + iii)
                             Next
                         End If
                     Case ElementType.Curve
@@ -635,7 +636,7 @@ ErrorHandler:
                         Contours_to_Prepare.Contours(i).DelElement(ii)
                         If tmpContour.Contours(0).ElementCount > 0 Then
                             For iii = 0 To tmpContour.Contours(0).ElementCount - 1
-                                Contours_to_Prepare.Contours(i).AddElement(tmpContour.Contours(0).Elements(iii), -1)
+                                Contours_to_Prepare.Contours(i).InsertElement(tmpContour.Contours(0).Elements(iii), ii + iii)
                             Next
                         End If
                 End Select

@@ -289,6 +289,8 @@ L0:
 
             If OriFile = "" Then
                 MsgBox("No File selected!")
+                cmdOk.Enabled = True
+                cmdFileOpen.Enabled = True
                 Exit Sub
             End If
 
@@ -483,12 +485,17 @@ L0:
     End Sub
 
     Private Sub Enable_Timers()
+        On Error GoTo L0
         ' The field holds seconds and the timer needs milliseconds, so the default of 300 gives
-        ' 300000 ms, a run every five minutes.
+        ' 300000 ms, a run every five minutes. An interval below 1 is reported and leaves the
+        ' timer as it was.
         TimerRepeat.Interval = (getIVal(txtRepInterval.Text, 0) * 1000)
         TimerRepeat.Enabled = True
         ProgState.Style = ProgressBarStyle.Marquee
         ProgState.Value = 5
+        Exit Sub
+L0:
+        Call ErrorReporting()
     End Sub
 
     Private Sub Superbatch_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -103,6 +103,7 @@ Public Class Timecalculation
                                 ' a rapid move from the last position.
                                 .Total_Leadin_Leadout_Count += 1
                                 .Total_RapidLength += CalcDist(Lastpos.X, Lastpos.Y, ContoursToCalculate.Contours(count).Elements(count2).Startpoint.X, ContoursToCalculate.Contours(count).Elements(count2).Startpoint.Y)
+                                Lastpos = ContoursToCalculate.Contours(count).Elements(count2).Startpoint
 
                             Case Else
                                 ' Only the first element of a contour gets a rapid move and a

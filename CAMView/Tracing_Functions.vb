@@ -92,8 +92,8 @@ ErrorHandler:
                             ' Key packs a pixel as 100000*(X+1)+Y+1, so (2,5) gives 300006. Y+1
                             ' must stay below 100000 for keys to be unique, and X+1 above about
                             ' 21474 overflows Integer.
-                            TracingDT.AddPosition(100000 * (X + 1) + Y + 1, X, Y, Vars.PBPicture.GetPixel(X, Y).ToArgb)
-                            TracingDT.AddPosition(100000 * (X + 2) + Y + 1, X + 1, Y, Vars.PBPicture.GetPixel(X + 1, Y).ToArgb)
+                            TracingDT.AddPosition(100000 * (X + 1) + Y + 1, X, Y, Vars.PBPicture.GetPixel(X, Y).ToArgb, 0)
+                            TracingDT.AddPosition(100000 * (X + 2) + Y + 1, X + 1, Y, Vars.PBPicture.GetPixel(X + 1, Y).ToArgb, 0)
                         End If
                     End If
                 Next
@@ -104,8 +104,8 @@ ErrorHandler:
                 Col0 = Vars.PBPicture.GetPixel(X, Y)
                 Col1 = Vars.PBPicture.GetPixel(X, Y + 1)
                 If Col0.ToArgb <> Col1.ToArgb Then
-                    TracingDT.AddPosition(100000 * (X + 1) + Y + 1, X, Y, Vars.PBPicture.GetPixel(X, Y).ToArgb)
-                    TracingDT.AddPosition(100000 * (X + 1) + Y + 2, X, Y + 1, Vars.PBPicture.GetPixel(X, Y + 1).ToArgb)
+                    TracingDT.AddPosition(100000 * (X + 1) + Y + 1, X, Y, Vars.PBPicture.GetPixel(X, Y).ToArgb, 0)
+                    TracingDT.AddPosition(100000 * (X + 1) + Y + 2, X, Y + 1, Vars.PBPicture.GetPixel(X, Y + 1).ToArgb, 0)
                 End If
             Next
         Next

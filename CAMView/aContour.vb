@@ -60,7 +60,7 @@ Partial Public Class aContour
     Public Sub CreateFillColorBlend(ByVal MultifillColors As List(Of MultiColorSteps), ByVal Angle As Single)
         ' The caller's list is stored, not copied, so the swaps below reorder the caller's list as
         ' well.
-        MultiFillColors = MultifillColors
+        Me.MultiFillColors = MultifillColors
         Dim xSec As New MultiColorSteps(Color.Beige, 0)
 
         'Sort Colorsteps

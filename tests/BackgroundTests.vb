@@ -136,6 +136,9 @@ Public Class BackgroundTests
         Next
         Cutout_Type = 0
         Dim Panel As Global.CAMView.CutToSize_Properties = OpenPanel(Pic, "HintergrundZuschneidenToolStripMenuItem_Click", "CutToSize_Properties")
+        ' the crop button of the background toolbar shows the same panel
+        TestSupport.MainForm.ToolStripMenuItem54.PerformClick()
+        Assert.True(Panel.Visible)
         Assert.Equal(1, Cutout_Type) ' Rechteck, set when the panel's list is bound
         Assert.Equal(DrawStateEnum.CutToSize, DrawState)
         Panel.txtVal1.Text = "10"

@@ -27,7 +27,7 @@ Public Class DxfTimecalcTests
         c.addArc(New PointF(50, 50), 10, 30, 270, False)
         c.addCircle(New PointF(5, 5), 3, False)
         c.addRectangle(New PointF(10, 10), New PointF(40, 30), False)
-        c.addText(New PointF(1, 2), New PointF(20, 2), "Hallo", 5, 0, False)
+        c.addText(New PointF(1, 2), New PointF(20, 2), "Hallo", 5, 30, False)
         c.addBezier(New PointF(0, 0), New PointF(40, 0), New PointF(10, 20), New PointF(30, 20), False)
 
         Dim Folder As String = TestSupport.NewFolder()
@@ -48,6 +48,10 @@ Public Class DxfTimecalcTests
         ' The rectangle is closed, the Bezier a cubic spline through its 4 control points.
         Assert.Contains(New KeyValuePair(Of Integer, String)(70, "1"), Entities.SkipWhile(Function(p) p.Value <> "LWPOLYLINE").TakeWhile(Function(p) p.Value <> "TEXT"))
         Assert.Contains(New KeyValuePair(Of Integer, String)(73, "4"), Entities.SkipWhile(Function(p) p.Value <> "SPLINE"))
+        ' The text turned by 30 degrees, Y mirrored, and not slanted.
+        Dim Text = Entities.SkipWhile(Function(p) p.Value <> "TEXT").Skip(1).TakeWhile(Function(p) p.Key <> 0).ToList
+        Assert.Contains(New KeyValuePair(Of Integer, String)(50, "-30.0"), Text)
+        Assert.DoesNotContain(Text, Function(p) p.Key = 51 AndAlso Val(p.Value) <> 0)
     End Sub
 
     ''' <summary>
@@ -84,6 +88,18 @@ Public Class DxfTimecalcTests
         Finally
             Report.Close()
         End Try
+    End Sub
+
+    ''' <summary>Punched points in a row: each rapid runs from the point before, 10 + 10 mm.</summary>
+    <Fact>
+    Public Sub Estimation_RapidsRunFromPunchToPunch()
+        TestSupport.Init()
+        Dim c As aContour = AllContours.Contours(AllContours.addContour(Color.Black, Color.Empty))
+        c.addPoint(New PointF(10, 0))
+        c.addPoint(New PointF(20, 0))
+        Dim Calc As New Timecalculation
+        GetType(Timecalculation).GetMethod("CalculateContours", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Calc, New Object() {AllContours})
+        Assert.Equal(20, Calc.CalculationResults.Total_RapidLength, 3)
     End Sub
 
 End Class

@@ -87,6 +87,7 @@ Public Class ExporterTests
     <Fact>
     Public Sub Maka_WritesMovesArcsAndDepths()
         Dim Name As String = Setup(106)
+        AllContours.Contours(AllContours.addContour()).addBezier(New PointF(200, 0), New PointF(240, 0), New PointF(210, 20), New PointF(230, 20), False, 2)
         Dim Exp As New Maka
         Exp.Z_Axis = 1
         Exp.Batch(Values(), True)
@@ -96,6 +97,8 @@ Public Class ExporterTests
         Assert.Contains("G1 X50 Y20 Z-2", Lines)
         Assert.Contains("G2 X70 Y40 Z-2 I50 J40", Lines)
         Assert.Contains("G2 X90 Y100 Z-3 I100 J100", Lines)
+        ' a contour that begins with a curve is reached by a rapid move and cut with the spindle on
+        Assert.Equal("M03", Lines(Array.IndexOf(Lines, "G0 X200 Y0") + 1))
     End Sub
 
     <Fact>
@@ -199,6 +202,24 @@ Public Class ExporterTests
         Dim Text As String = File.ReadAllText(Name & ".lst")
         Assert.StartsWith("BD", Text)
         Assert.Contains("BEGIN_EINRICHTEPLAN_INFO", Text)
+    End Sub
+
+    ''' <summary>Two curves in a row become arcs in their places, so the path stays in one piece.</summary>
+    <Fact>
+    Public Sub TrumpfT3030_KeepsConvertedCurvesInPathOrder()
+        Setup(111)
+        Dim c As New theContours(Color.Black, ContoursType.tmpContour, False)
+        Dim Contour As aContour = c.Contours(c.addContour())
+        Contour.addLine(New PointF(0, 0), New PointF(10, 0), False)
+        Contour.addBezier(New PointF(10, 0), New PointF(20, 0), New PointF(12, 5), New PointF(18, 5), False)
+        Contour.addBezier(New PointF(20, 0), New PointF(30, 0), New PointF(22, -5), New PointF(28, -5), False)
+        Contour.addLine(New PointF(30, 0), New PointF(40, 0), False)
+        GetType(PPC_General).GetMethod("Prepare_Contours_Array", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(New PPC_General(New PPC_Draft), New Object() {c})
+        Assert.DoesNotContain(Contour.Elements, Function(e) e.Type = ElementType.Bezier)
+        For i As Integer = 1 To Contour.ElementCount - 1
+            Assert.True(Math.Abs(Contour.Elements(i).Startpoint.X - Contour.Elements(i - 1).Endpoint.X) < 0.01, "element " & i & " starts where the one before ends")
+        Next
+        Assert.Equal(40, Contour.Elements.Last.Endpoint.X, 2)
     End Sub
 
     ''' <summary>A tool number saved with the settings is shown again when the panel opens anew.</summary>

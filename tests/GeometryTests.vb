@@ -48,6 +48,9 @@ Public Class GeometryTests
         c.AddArc3PtNC(New PointF(10, 0), New PointF(-10, 0), New PointF(0.05, 0.04), 10)
         NearPoint(0, 0.04, c.Elements(3).Centerpoint)
         Near(180.46, c.Elements(3).Arcang)
+        ' and across a diagonal chord: (10.5, 0) for the chord (0,0)-(10,10) goes to (10.25, -0.25)
+        c.AddArc3PtNC(New PointF(0, 0), New PointF(10, 10), New PointF(10.5, 0), 10)
+        NearPoint(10.25, -0.25, c.Elements(4).Centerpoint)
     End Sub
 
     <Fact>
@@ -189,6 +192,8 @@ Public Class GeometryTests
         Assert.Equal(1, AllContours.ContoursCount)
         Assert.Equal(2, AllContours.Contours(0).ElementCount)
         Dim Lines() As String = File.ReadAllLines(Path.Combine(Folder, "curve.din"))
+        ' a contour that begins with a curve gets its rapid move to the start too
+        Assert.Contains("G0 X0 Y0", Lines)
         Assert.Contains(Lines, Function(l) l.StartsWith("G2 ") Or l.StartsWith("G3 "))
         Assert.Contains(Lines, Function(l) l.StartsWith("G2 X60 Y0") Or l.StartsWith("G3 X60 Y0") Or l.StartsWith("G1 X60 Y0"))
     End Sub

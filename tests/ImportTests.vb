@@ -163,13 +163,14 @@ Public Class ImportTests
     Public Sub KimlaReadsIntoTheFileListAndClearsTheOldImport()
         TestSupport.Init()
         CNFileContours.addContour(Color.Black)
-        Read("kimla", LicenceType.CAMVIEW_Import_Kimla, "part.nc", {"G0 X0 Y0", "G1 X10 Y0", "G2 X20 Y0 I15 J0"}.Concat(ArcsByR).ToArray)
+        Read("kimla", LicenceType.CAMVIEW_Import_Kimla, "part.nc", {"G0 X0 Y0", "G1 X10 Y0", "G2 X20 Y0 I15 J0"}.Concat(ArcsByR).Concat({"G1 Y45"}).ToArray)
         Assert.Equal(0, CNFileContours.ContoursCount)
         Dim Part = IniFileContours(0).Contours(0)
         AssertLine(Part.Elements(0), 0, 0, 10, 0)
         AssertPt(15, 0, Part.Elements(1).Centerpoint)
         AssertPt(20, 0, Part.Elements(1).Endpoint)
         AssertArcsByR(Part.Elements.Skip(3).ToList)
+        AssertLine(Part.Elements.Last, 160, 40, 160, 45)
     End Sub
 
     ''' <summary>From (130,30): G3 and G2 with R10 the short way, G2 with R-10 the long way.</summary>
@@ -188,12 +189,14 @@ Public Class ImportTests
     Public Sub MulticamReadsEngravingsAndClearsTheOldImport()
         TestSupport.Init()
         CNFileContours.addContour(Color.Black)
-        Read("multicam", LicenceType.CAMVIEW_Import_Multicam, "part.cnc", {"G0 X0 Y0", "G1 X10 Y0", "G2 X20 Y0 I15 J0"}.Concat(ArcsByR).ToArray)
+        Read("multicam", LicenceType.CAMVIEW_Import_Multicam, "part.cnc", {"G0 X0 Y0", "G1 X10 Y0", "G2 X20 Y0 I15 J0"}.Concat(ArcsByR).Concat({"G1 Y45"}).ToArray)
         Assert.Equal(0, CNFileContours.ContoursCount)
         Assert.Equal(1, GravContours.ContoursCount)
         AssertLine(GravContours.Contours(0).Elements(0), 0, 0, 10, 0)
         AssertPt(15, 0, GravContours.Contours(0).Elements(1).Centerpoint)
         AssertArcsByR(GravContours.Contours(0).Elements.Skip(3).ToList)
+        ' a move without X keeps the last X
+        AssertLine(GravContours.Contours(0).Elements.Last, 160, 40, 160, 45)
     End Sub
 
     ''' <summary>Essi 1-5 and 9 count in 1/10 mm, Essi 6-8 in 1/100 mm.</summary>
@@ -221,18 +224,25 @@ Public Class ImportTests
         Next
     End Sub
 
-    ''' <summary>After code 85, X and Y count in inches: "+10" is 254 tenths of a millimetre.</summary>
+    ''' <summary>
+    ''' After code 85, X and Y and the arc centre offsets count in inches: "+10" is 254 tenths of a
+    ''' millimetre.
+    ''' </summary>
     <Theory>
+    <InlineData(1, 88, 10)>
     <InlineData(2, 89, 10)>
+    <InlineData(3, 90, 10)>
     <InlineData(4, 91, 10)>
+    <InlineData(5, 92, 10)>
     <InlineData(6, 93, 100)>
     <InlineData(7, 97, 100)>
     <InlineData(8, 98, 100)>
     <InlineData(9, 125, 10)>
     Public Sub EsabEssiReadsInchCoordinates(ByVal Nr As Integer, ByVal Lic As Integer, ByVal Divider As Single)
         TestSupport.Init()
-        Read("esabessi_" & Nr, Lic, "part.esi", "81", "85", "7", "+10+0")
+        Read("esabessi_" & Nr, Lic, "part.esi", "81", "85", "7", "+10+0", "+30+0+10+10-")
         AssertPt(254 / Divider, 0, Elements(CNFileContours, Global.CAMView.ElementType.Line).Last.Endpoint)
+        AssertPt(508 / Divider, -254 / Divider, Elements(CNFileContours, Global.CAMView.ElementType.Arc).Last.Centerpoint)
     End Sub
 
     ' ---- the rules ----

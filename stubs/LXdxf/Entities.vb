@@ -74,7 +74,6 @@ Namespace LXdxf.Entities
         Public Position As Vector2
         Public Height As Double
         Public Rotation As Double
-        Private mOblique As Double
 
         Public Sub New(ByVal value As String, ByVal position As Vector2, ByVal height As Double)
             Me.Value = value
@@ -82,24 +81,11 @@ Namespace LXdxf.Entities
             Me.Height = height
         End Sub
 
-        ''' <summary>
-        ''' DXF allows a slant of -85 to 85 degrees; other values throw.
-        ''' </summary>
-        Public Property ObliqueAngle As Double
-            Get
-                Return mOblique
-            End Get
-            Set(ByVal value As Double)
-                If value < -85 Or value > 85 Then Throw New ArgumentOutOfRangeException("ObliqueAngle")
-                mOblique = value
-            End Set
-        End Property
-
         Friend Overrides Sub Write(ByVal w As DxfWriter, ByVal owner As String)
             w.EntityHead("TEXT", owner, Me)
             w.Code(100, "AcDbText")
             w.Num(10, Position.X) : w.Num(20, Position.Y) : w.Num(30, 0) : w.Num(40, Height)
-            w.Code(1, Value) : w.Num(50, Rotation) : w.Num(51, mOblique) : w.Code(7, "Standard")
+            w.Code(1, Value) : w.Num(50, Rotation) : w.Code(7, "Standard")
             w.Code(100, "AcDbText")
         End Sub
     End Class
