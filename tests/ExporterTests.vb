@@ -207,7 +207,7 @@ Public Class ExporterTests
     ''' <summary>Two curves in a row become arcs in their places, so the path stays in one piece.</summary>
     <Fact>
     Public Sub TrumpfT3030_KeepsConvertedCurvesInPathOrder()
-        Setup(111)
+        TestSupport.Init()
         Dim c As New theContours(Color.Black, ContoursType.tmpContour, False)
         Dim Contour As aContour = c.Contours(c.addContour())
         Contour.addLine(New PointF(0, 0), New PointF(10, 0), False)
