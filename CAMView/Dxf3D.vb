@@ -690,7 +690,7 @@ ErrorHandler:
                                 Output.WriteLine(GetZ(Contours.Contours(X).Elements(Y).Startdepth / DepthFaktor))
                             End If
                             Output.WriteLine(" 40")
-                            Output.WriteLine(Contours.Contours(X).Elements(Y).Radius.ToString("########0.000"))
+                            Output.WriteLine(GetPositionString(Contours.Contours(X).Elements(Y).Radius, DecSeparator, "########0.000"))
                         Case ElementType.Arc
                             Output.WriteLine("  0")
                             Output.WriteLine("ARC")
@@ -961,7 +961,7 @@ ErrorHandler:
         Try
             ' Plate Z and the cutter angle are reduced to whole numbers with CInt. Text that
             ' cannot be converted is reported and left as typed.
-            sender.Text = CInt(Replace(Replace(sender.Text, ",", DecSeparator), ".", DecSeparator)).ToString
+            sender.Text = CInt(Replace(Replace(sender.Text, ",", RealDecSeparator), ".", RealDecSeparator)).ToString
         Catch ex As Exception
             ErrorReporting()
         End Try
@@ -979,7 +979,7 @@ ErrorHandler:
 
     Private Sub TextToolAng_Validating(sender As Object, e As System.EventArgs) Handles TextToolAng.Validating
         Try
-            sender.Text = CInt(Replace(Replace(sender.Text, ",", DecSeparator), ".", DecSeparator)).ToString
+            sender.Text = CInt(Replace(Replace(sender.Text, ",", RealDecSeparator), ".", RealDecSeparator)).ToString
         Catch ex As Exception
             ErrorReporting()
         End Try

@@ -736,7 +736,9 @@ error_ex:
             ' RegFolder in the current user hive.
             Dim mKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\" & "ESAB_ESSI" & MyImportType)
 
-            ' A missing key keeps the defaults, or the values from the previous import.
+            ' A missing key keeps the defaults.
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = True
             If mKey Is Nothing Then Exit Sub
 
             MinTorchDist = CInt(mKey.GetValue("MinTorchDist", 0))

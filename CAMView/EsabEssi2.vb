@@ -7,8 +7,7 @@ Module EsabEssi2
 
     Private LastPos As New System.Drawing.PointF
     ''' <summary>
-    ''' CoordsAbsolute is set from the registry only when the key exists. Otherwise the mode left by
-    ''' the previous file carries over.
+    ''' CoordsAbsolute is set from the registry when the key exists, and is absolute otherwise.
     ''' </summary>
     Private CoordsAbsolute As Boolean = True
     Private ActCtr As Integer
@@ -764,7 +763,8 @@ L0:
             Dim key As Microsoft.Win32.RegistryKey
 
             key = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\ESAB_ESSI" & MyImportType)
-            ' If the key is missing, the module fields keep their current values.
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = True
             If key Is Nothing Then Exit Sub
 
             MinTorchDist = key.GetValue("MinTorchDist", 0)

@@ -661,12 +661,13 @@ ErrHandle:
 
     ''' <summary>
     ''' Reads options from the registry key for this import type under the current user. If the key
-    ''' is missing, the values already in the module fields are kept, including any set by an
-    ''' earlier import or by codes 81 and 82.
+    ''' is missing, the values already in the module fields are kept.
     ''' </summary>
     Private Sub LoadSetting(Optional ByVal aFunction As Int32 = -1)
         Try
             Dim regkey1 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(Vars.RegFolder & "\ESAB_ESSI" & MyImportType)
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = True
             If regkey1 Is Nothing Then Exit Sub
 
             MinTorchDist = CInt(regkey1.GetValue("MinTorchDist", 0))

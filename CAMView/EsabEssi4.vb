@@ -756,6 +756,8 @@ ERROR_HANDLER:
         Try
 
             Dim aKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(Vars.RegFolder & "\" & "ESAB_ESSI" & MyImportType)
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = True
             If aKey Is Nothing Then Exit Sub
 
             MinTorchDist = aKey.GetValue("MinTorchDist", 0)

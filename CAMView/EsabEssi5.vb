@@ -729,9 +729,11 @@ L0:
     Private Sub LoadSetting(Optional ByVal aFunction As Integer = -1)
         Try
             ' Settings are read from the key "ESAB_ESSI" plus MyImportType below RegFolder. When
-            ' the key is missing, the current module values stay in force.
+            ' the key is missing, the other module values stay in force.
             Dim ActKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\ESAB_ESSI" & MyImportType)
 
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = True
             If ActKey Is Nothing Then Exit Sub
 
             ' This value is added to every torch spacing read from command 37.

@@ -725,6 +725,8 @@ ErrorHandler:
             ' Settings are kept under one key per import type, here ESAB_ESSI6 below
             ' RegFolder.
             RegKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\ESAB_ESSI" & MyImportType)
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = True
             If RegKey Is Nothing Then Exit Sub
             MinTorchDist = RegKey.GetValue("MinTorchDist", 0)
             MaxCCThickness = RegKey.GetValue("MaxCCThickness", 20)

@@ -770,8 +770,9 @@ Errorhandler:
             ' Settings come from the current user's key RegFolder\ESAB_ESSI7.
             myRegKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\ESAB_ESSI" & MyImportType)
 
-            ' When the key is missing, the module values stay as they were. These include
-            ' CoordsAbsolute as left by codes 81 and 82 in the previous file.
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = True
+            ' When the key is missing, the other module values stay as they were.
             If myRegKey Is Nothing Then
                 Exit Sub
             Else

@@ -1137,8 +1137,9 @@ L0:     ErrorReporting()
 
         Try
             Key = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\ESAB_ESSI" & MyImportType)
-            ' Without the key, every setting keeps its previous value, including CoordsAbsolute as
-            ' last changed by commands 81 or 82 in an earlier file.
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = True
+            ' Without the key, every other setting keeps its previous value.
             If Key Is Nothing Then Exit Sub
 
             ' Values are converted implicitly. A value that does not convert throws, and the catch

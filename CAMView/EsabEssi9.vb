@@ -781,9 +781,11 @@ L0:
             Dim MyKey As Microsoft.Win32.RegistryKey
             MyKey = My.Computer.Registry.CurrentUser.OpenSubKey(RegFolder & "\ESAB_ESSI" & MyImportType)
 
-            ' A missing key leaves every field as it was. The registry defaults below differ from
-            ' the field initializers: MaxCCThickness 20 against 25, and absolute coordinates with
-            ' divider 100 against relative coordinates with divider 10.
+            ' A missing key leaves every other field as it was. The registry defaults below differ
+            ' from the field initializers: MaxCCThickness 20 against 25, and absolute coordinates
+            ' with divider 100 against relative coordinates with divider 10.
+            ' Codes 81 and 82 hold for one file only: each read starts in the default mode.
+            CoordsAbsolute = False
             If MyKey Is Nothing Then Return
 
             'Get File settings

@@ -1212,7 +1212,7 @@ errhandler: : Call ErrorReporting()
 
         atxt = Trim(InputStream.ReadLine)
 
-        Do While Mid(atxt, 1, 1) <> "#" And Not InputStream.EndOfStream
+        Do While Mid(atxt, 1, 1) <> "#"
 
             Try
                 If atxt <> "" Then
@@ -1238,8 +1238,8 @@ errhandler: : Call ErrorReporting()
                                         ReDim Punkte(0)
                                         zaehler = 0
 
-                                        For i As Integer = 1 To getSVal(values(7))
-                                            ReDim Preserve Punkte(i)
+                                        For i As Integer = 1 To getSVal(values(6))
+                                            ReDim Preserve Punkte(i - 1)
                                             Punkte(i - 1) = New Point(getSVal(values(7 + zaehler)), getSVal(values(8 + zaehler)))
                                             zaehler = zaehler + 2
                                         Next
@@ -1269,6 +1269,7 @@ errhandler: : Call ErrorReporting()
                 ErrorReporting()
             End Try
 
+            If InputStream.EndOfStream Then Exit Do
             atxt = Trim(InputStream.ReadLine)
         Loop
 
@@ -1758,6 +1759,9 @@ errhandler: : Call ErrorReporting()
                                         For n = 0 To Contours.Contours(j).ElementCount - 1
                                             Contours.Contours(i).AddElement(Contours.Contours(j).Elements(n).GetCopy, -1)
                                         Next
+                                        Do While Contours.Contours(j).ElementCount > 0
+                                            Contours.Contours(j).delLastElement(Contours.Contours(j).ElementCount)
+                                        Loop
                                     End If
                                 End If
                             End If
@@ -1998,6 +2002,7 @@ errhandler: : Call ErrorReporting()
                 Next
 
                 If radiussum >= 340 Then
+                    RetElement = Contour.Elements(CPtr).GetCopy
                     Return True
                 End If
 

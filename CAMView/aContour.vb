@@ -65,17 +65,19 @@ Partial Public Class aContour
 
         'Sort Colorsteps
         If MultiFillColors.Count > 1 Then
-            For a As Integer = 0 To MultiFillColors.Count - 2
-                ' Swaps the colour and step values of neighbours whose aStep is smaller than the
-                ' next one's; xSec is only scratch space.
-                If MultiFillColors(a).aStep < MultiFillColors(a + 1).aStep Then
-                    xSec.aColor = MultiFillColors(a).aColor
-                    xSec.aStep = MultiFillColors(a).aStep
-                    MultiFillColors(a).aColor = MultiFillColors(a + 1).aColor
-                    MultiFillColors(a).aStep = MultiFillColors(a + 1).aStep
-                    MultiFillColors(a + 1).aColor = xSec.aColor
-                    MultiFillColors(a + 1).aStep = xSec.aStep
-                End If
+            For b As Integer = 1 To MultiFillColors.Count - 1
+                For a As Integer = 0 To MultiFillColors.Count - 2
+                    ' Swaps the colour and step values of neighbours whose aStep is smaller than the
+                    ' next one's; xSec is only scratch space.
+                    If MultiFillColors(a).aStep < MultiFillColors(a + 1).aStep Then
+                        xSec.aColor = MultiFillColors(a).aColor
+                        xSec.aStep = MultiFillColors(a).aStep
+                        MultiFillColors(a).aColor = MultiFillColors(a + 1).aColor
+                        MultiFillColors(a).aStep = MultiFillColors(a + 1).aStep
+                        MultiFillColors(a + 1).aColor = xSec.aColor
+                        MultiFillColors(a + 1).aStep = xSec.aStep
+                    End If
+                Next
             Next
 
         End If
@@ -843,6 +845,7 @@ err_:
         aContour.MultiFillColors = Me.MultiFillColors
 
         aContour.NbTorches = Me.NbTorches
+        aContour.DistTorches = Me.DistTorches
         aContour.ToolType = Me.ToolType
         aContour.Checked = Me.Checked
         aContour.ContourColor = Me.ContourColor
@@ -889,6 +892,8 @@ err_:
                             ' length 30 and Precision 10, dz is -0.1 and the segments end at
                             ' depths -1, -2 and -3.
                             aContour.addLine(New PointF(CType(ptX1, Single), CType(ptY1, Single)), New PointF(CType(ptX2, Single), CType(ptY2, Single)), False, Elements(a).StartDepth + dz * ArcLen, Elements(a).StartDepth + dz * ArcLen, PtZ1)
+                            ' addLine takes a start depth of 0 as omitted, so it is set here.
+                            aContour.LastElement.Startdepth = PtZ1
                             ArcLen += Precision
                             PtZ1 = Elements(a).StartDepth + dz * ArcLen
                             ptX1 = ptX2
@@ -901,6 +906,7 @@ err_:
                         aContour.addLine(New PointF(CType(ptX1, Single), CType(ptY1, Single)), Elements(a).Endpoint, False, Elements(a).Depth, Elements(a).Depth, PtZ1)
                     Else
                         aContour.addLine(Elements(a).Startpoint, Elements(a).Endpoint, False, Elements(a).Depth, Elements(a).Depth, Elements(a).StartDepth)
+                        aContour.LastElement.Startdepth = Elements(a).StartDepth
                     End If
                 ElseIf Elements(a).Type = ElementType.Rectangle Then
                     ' Passing 0 as Startdepth makes addLine fall back to Depth, so each rectangle

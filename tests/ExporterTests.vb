@@ -84,6 +84,25 @@ Public Class ExporterTests
         Assert.Equal(2, AllContours.Contours(0).ElementCount)
     End Sub
 
+    ''' <summary>With a plate thickness of 2.5 saved, a comma culture writes the same DXF as a period culture.</summary>
+    <Fact>
+    Public Sub Dxf3D_WritesTheSameFileUnderACommaCulture()
+        Dim Texts As New List(Of String)
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            For Each CultureName As String In {"en-US", "de-DE"}
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(CultureName)
+                Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegFolder & "\DXF3D").SetValue("txtPlatteZ", "2.5")
+                Dim Name As String = Setup(100)
+                TestSupport.DismissDialogs(Sub() TestSupport.MainForm.DxfExportToolStripMenuItem.PerformClick(), True)
+                Texts.Add(File.ReadAllText(Name & ".dxf"))
+            Next
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+        Assert.Equal(Texts(0), Texts(1))
+    End Sub
+
     <Fact>
     Public Sub Maka_WritesMovesArcsAndDepths()
         Dim Name As String = Setup(106)

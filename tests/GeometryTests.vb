@@ -153,6 +153,50 @@ Public Class GeometryTests
         Assert.Equal(1, d.ElementCount)
     End Sub
 
+    ''' <summary>Colour steps given in rising order are sorted from the largest step down, the order the fill paints them in.</summary>
+    <Fact>
+    Public Sub CreateFillColorBlend_SortsTheStepsDownwards()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.CreateFillColorBlend(New List(Of MultiColorSteps) From {New MultiColorSteps(Color.Red, 0.2), New MultiColorSteps(Color.Green, 0.5), New MultiColorSteps(Color.Blue, 1.0)}, 0)
+        Assert.Equal({Color.Blue, Color.Green, Color.Red}, c.MultiFillColors.Select(Function(s) s.aColor))
+    End Sub
+
+    ''' <summary>An arc that ramps down from the surface keeps that ramp when cut into chords, and a copy keeps its torch spacing.</summary>
+    <Fact>
+    Public Sub ConvertToLines_KeepsTheRampFromTheSurface_AndGetCopyTheTorches()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.addArc2Pt(New PointF(10, 0), New PointF(0, 10), New PointF(0, 0), 10, 0, 0, -3)
+        Dim r As New aContour(Color.Black, Nothing) With {.NbTorches = 2, .DistTorches = 300}
+        r.AddReversedElement(c.Elements(0))
+        r.ConvertToLines(1)
+        Near(0, r.Elements(0).Startdepth)
+        Near(-3, r.LastElement.Depth)
+        Near(300, r.GetCopy.DistTorches)
+    End Sub
+
+    ''' <summary>Two half circles make a full circle, and the first of them is handed back.</summary>
+    <Fact>
+    Public Sub ContainsFullCircle_OfArcsOnly_HandsBackTheFirstArc()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.addArc2Pt(New PointF(10, 0), New PointF(-10, 0), New PointF(0, 0), 10)
+        c.addArc2Pt(New PointF(-10, 0), New PointF(10, 0), New PointF(0, 0), 10)
+        Dim Found As aElement = Nothing
+        Assert.True(ContainsFullCircle(c, Found))
+        NearPoint(10, 0, Found.Startpoint)
+    End Sub
+
+    ''' <summary>Two contours of one tool that start at the same point become one; the other is left empty.</summary>
+    <Fact>
+    Public Sub StickTexts_JoinsContoursThatStartTogether()
+        TestSupport.Init()
+        Dim t As New theContours(Color.Black, ContoursType.tmpContour)
+        t.Contours(t.addContour()).addLine(New PointF(0, 0), New PointF(10, 0))
+        t.Contours(t.addContour()).addLine(New PointF(0, 0), New PointF(0, 10))
+        StickTexts(t, 0.5)
+        Assert.Equal(2, t.Contours(0).ElementCount)
+        Assert.Equal(0, t.Contours(1).ElementCount)
+    End Sub
+
     <Fact>
     Public Sub GetMaxRadiusCenterpointInContour_FindsTheLargestArc()
         Dim c As New aContour(Color.Black, Nothing)

@@ -62,6 +62,21 @@ Public Class ImportTests
         Assert.Equal(New Size(30, 20), PBPicture.Size)
     End Sub
 
+    ''' <summary>A package of the older layout: a curve (count at field 6) and a line as the last line.</summary>
+    <Fact>
+    Public Sub Pic2PlateReadsTheOlderLayout()
+        TestSupport.Init()
+        Licences(LicenceType.CAMVIEW_Import_P2P) = True
+        Dim Cont As String = WriteFile("oldpart.cont", "#1", "999;0", "6;0;0;0;20;0;3;0;0;10;5;20;0", "1;0;20;0;30;0")
+        Dim FileName As String = Path.Combine(TestSupport.NewFolder(), "oldpart.p2p")
+        Global.CAMView.Zip.AddFileToZip(FileName, Cont, True)
+        Global.CAMView.Utils.ReadGeoFile(FileName, "pic2plate")
+        Dim Curve = AllContours.Contours(0).Elements(0)
+        Assert.Equal(3, Curve.Curvepoints.Length)
+        AssertPt(20, 0, Curve.Endpoint)
+        AssertLine(AllContours.Contours(0).LastElement, 20, 0, 30, 0)
+    End Sub
+
     <Fact>
     Public Sub PictureOpensAsBackground()
         TestSupport.Init()
@@ -243,6 +258,30 @@ Public Class ImportTests
         Read("esabessi_" & Nr, Lic, "part.esi", "81", "85", "7", "+10+0", "+30+0+10+10-")
         AssertPt(254 / Divider, 0, Elements(CNFileContours, Global.CAMView.ElementType.Line).Last.Endpoint)
         AssertPt(508 / Divider, -254 / Divider, Elements(CNFileContours, Global.CAMView.ElementType.Arc).Last.Centerpoint)
+    End Sub
+
+    ''' <summary>
+    ''' Without saved settings each file starts in the reader's default mode (absolute; reader 9
+    ''' relative), whatever code 81 or 82 the file before chose: the last move is 20 long when
+    ''' absolute, 30 when relative.
+    ''' </summary>
+    <Theory>
+    <InlineData(1, 88, 10, "82", 20)>
+    <InlineData(2, 89, 10, "82", 20)>
+    <InlineData(3, 90, 10, "82", 20)>
+    <InlineData(4, 91, 10, "82", 20)>
+    <InlineData(5, 92, 10, "82", 20)>
+    <InlineData(6, 93, 100, "82", 20)>
+    <InlineData(7, 97, 100, "82", 20)>
+    <InlineData(8, 98, 100, "82", 20)>
+    <InlineData(9, 125, 10, "81", 30)>
+    Public Sub EsabEssiStartsEachFileInItsDefaultMode(ByVal Nr As Integer, ByVal Lic As Integer, ByVal Divider As Single, ByVal Code As String, ByVal Length As Single)
+        TestSupport.Init()
+        Registry.CurrentUser.DeleteSubKeyTree(RegFolder & "\ESAB_ESSI" & Nr, False)
+        Read("esabessi_" & Nr, Lic, "first.esi", Code, "7", "+10+0")
+        Read("esabessi_" & Nr, Lic, "second.esi", "7", "+10+0", "+30+0")
+        Dim Last = Elements(CNFileContours, Global.CAMView.ElementType.Line).Last
+        Assert.Equal(Length / Divider, Last.Endpoint.X - Last.Startpoint.X, 2)
     End Sub
 
     ' ---- the rules ----
