@@ -99,6 +99,7 @@ Public Class ExporterTests
             Next
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = Culture
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(RegFolder & "\DXF3D", False)
         End Try
         Assert.Equal(Texts(0), Texts(1))
     End Sub
