@@ -785,11 +785,13 @@ err_:
         ' stays as it was.
         If aMark Then
             ' Removes every element, then copies back the rebuilt list; AddElement stores copies,
-            ' so nothing is shared with the temporary contour.
+            ' so nothing is shared with the temporary contour. AddElement adds no highlights, so
+            ' they are rebuilt from the new elements.
             delLastElement(ElementCount)
             For a = 0 To aContour.ElementCount - 1
                 AddElement(aContour.Elements(a))
             Next
+            RefreshHighlights()
         End If
         aContour = Nothing
         Exit Sub
@@ -824,6 +826,7 @@ err_:
             For a As Integer = 0 To aContour.ElementCount - 1
                 AddElement(aContour.Elements(a))
             Next
+            RefreshHighlights()
         End If
         aContour = Nothing
         Exit Sub

@@ -174,6 +174,20 @@ Public Class GeometryTests
         Near(300, r.GetCopy.DistTorches)
     End Sub
 
+    ''' <summary>A circle split into arcs, and a rectangle cut into lines, keep a highlight at each element's ends.</summary>
+    <Fact>
+    Public Sub ConvertCircleToArcs_AndRectangleToLines_KeepTheHighlights()
+        Dim c As New aContour(Color.Black, Nothing)
+        c.addCircle(New PointF(0, 0), 10)
+        c.ConvertCircleToArcs(2)
+        Assert.Equal(3, c.HighlightCount)
+        NearPoint(10, 0, c.Highlights(1).Position)
+        Dim r As New aContour(Color.Black, Nothing)
+        r.addRectangle(New PointF(0, 0), 20, 10, False)
+        r.ConvertRectangleToLines()
+        Assert.Equal(5, r.HighlightCount)
+    End Sub
+
     ''' <summary>Two half circles make a full circle, and the first of them is handed back.</summary>
     <Fact>
     Public Sub ContainsFullCircle_OfArcsOnly_HandsBackTheFirstArc()
